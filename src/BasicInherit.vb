@@ -241,4 +241,13 @@ Public MustInherit Class BasicInherit
     ''' </summary>
     Private m_intFontSize As Short = 11
 
+    ''' <summary>
+    ''' The object itself, so a control built in a With New block can be added to a collection.
+    ''' </summary>
+    Public ReadOnly Property Self As BasicInherit
+        Get
+            Return Me
+        End Get
+    End Property
+
 End Class

@@ -1,4 +1,3 @@
-Imports GearTrax.GTXDatabase
 Imports System.Data.SqlTypes
 Imports System.Reflection.Assembly
 Imports Microsoft.VisualBasic.Compatibility
@@ -88,8 +87,8 @@ Partial Module CreateControls
             For Each enumbevtyp As Object In [Enum].GetValues(GetType(Bevel.BevelType))       'Adds a list of bevel types
                 .Items.Add(enumbevtyp)
             Next
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             ' The combo is bound to both objBevel01 and objBevel02, so it is marked Both. The
             ' per-part controls below bind one object and are marked Pinion or Gear to match.
@@ -125,8 +124,8 @@ Partial Module CreateControls
             For Each enumbevMan As Object In [Enum].GetValues(GetType(Bevel.ManuFacturingMethod))
                 .Items.Add(enumbevMan)
             Next
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
 
@@ -150,7 +149,7 @@ Partial Module CreateControls
             .Top = columnY
             .Height = defaultHeight
 
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
 
             ' This button is pinion only and binds just objBevel01, although the combo beside it
             ' binds both objects.
@@ -183,8 +182,8 @@ Partial Module CreateControls
             For Each enumbevclass As Object In [Enum].GetValues(GetType(Bevel.AGMA))
                 .Items.Add(enumbevclass)
             Next
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
 
@@ -214,8 +213,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Diametral_Pitch"
@@ -246,8 +245,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Modular"
@@ -274,8 +273,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Circular_Pitch"
@@ -304,8 +303,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Spiral_Angle"
@@ -334,8 +333,8 @@ Partial Module CreateControls
             For Each enumbevhand As Object In [Enum].GetValues(GetType(Bevel.SpiralDirection))
                 .Items.Add(enumbevhand)
             Next
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Pinion     'Ignores the Gear for this property, as it should always be calculated backwards to match the pinion!
 
@@ -364,8 +363,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Pressure_Angle"
@@ -393,8 +392,8 @@ Partial Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
 
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Spiral_Tooth_Generating_Diameter"
@@ -423,8 +422,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Coefficient_Addendum"
@@ -452,8 +451,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Coefficient_Clearance"
@@ -481,8 +480,8 @@ Partial Module CreateControls
             .Left = columnX2
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "Coefficient_Fillet"
@@ -504,7 +503,7 @@ Partial Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
 
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
 
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Whole_Depth"
@@ -537,8 +536,8 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             ' Unlike whole depth, the fillet radius box binds both objects and is marked Both,
             ' although it is still a single read-only box.
@@ -573,7 +572,7 @@ Partial Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
 
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
 
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "K_Factor"
@@ -614,8 +613,8 @@ Partial Module CreateControls
             For Each enumciUnits As Object In [Enum].GetValues(GetType(ciUnits))
                 .Items.Add(enumciUnits)
             Next
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel02)
 
             .ForPinionGearBoth = PinionGearBoth.Both
 
@@ -648,7 +647,7 @@ Partial Module CreateControls
             ' The gear ratio box and its side button bind only to objAPBevel02 and set no
             ' ForPinionGearBoth. This differs from the per-part boxes, which bind to objBevel01 or
             ' objBevel02.
-            .Components.Add(GTXDatabase.DefaultGTX.objAPBevel02)
+            .Components.Add(DefaultGTX.objAPBevel02)
             .PropertyName = "Gear_Ratio"
         End With
 
@@ -663,7 +662,7 @@ Partial Module CreateControls
             .Top = columnY
             .Height = defaultHeight
 
-            .Components.Add(GTXDatabase.DefaultGTX.objAPBevel02)
+            .Components.Add(DefaultGTX.objAPBevel02)
 
             .UniqueName = "BevelGearRatio"
             .PropertyName = "Gear_Ratio"
@@ -721,7 +720,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "intNumberOfTeeth"
             .TabIndex = 3
@@ -745,7 +744,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "intNumberOfTeeth"
             .TabIndex = 3
@@ -762,7 +761,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Diameter_Pitch"
             .TabIndex = 3
@@ -787,7 +786,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Diameter_Pitch"
             .TabIndex = 4
@@ -804,7 +803,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Diameter_Outside"
             .TabIndex = 3
@@ -829,7 +828,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Diameter_Outside"
             .TabIndex = 4
@@ -845,7 +844,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Addendum"
             .TabIndex = 3
@@ -868,7 +867,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Addendum"
             .TabIndex = 4
@@ -884,7 +883,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Dedendum"
             .TabIndex = 3
@@ -907,7 +906,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Dedendum"
             .TabIndex = 4
@@ -925,7 +924,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Coefficient_Addendum_Modification"
             .TabIndex = 3
@@ -950,7 +949,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Coefficient_Addendum_Modification"
             .TabIndex = 4
@@ -967,7 +966,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Addendum_Modification"
             .TabIndex = 3
@@ -992,7 +991,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Addendum_Modification"
             .TabIndex = 4
@@ -1009,7 +1008,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Backlash"
             .TabIndex = 3
@@ -1034,7 +1033,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Backlash"
             .TabIndex = 4
@@ -1050,7 +1049,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Tooth_Thickness"
             .TabIndex = 3
@@ -1073,7 +1072,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Tooth_Thickness"
             .TabIndex = 4
@@ -1089,7 +1088,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Angle_Pitch"
             .TabIndex = 3
@@ -1112,7 +1111,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Angle_Pitch"
             .TabIndex = 4
@@ -1132,7 +1131,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objAPBevel02)
+            .Components.Add(DefaultGTX.objAPBevel02)
             .PropertyName = "Sum_of_Pitch_Angles"
             .TabIndex = 3
         End With
@@ -1156,7 +1155,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Angle_Face"
             .TabIndex = 3
@@ -1180,7 +1179,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Angle_Face"
             .TabIndex = 4
@@ -1197,7 +1196,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Angle_Root"
             .TabIndex = 3
@@ -1221,7 +1220,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Angle_Root"
             .TabIndex = 4
@@ -1238,7 +1237,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Face_Width"
             .TabIndex = 3
@@ -1262,7 +1261,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Face_Width"
             .TabIndex = 4
@@ -1278,7 +1277,7 @@ Partial Module CreateControls
             .Top = columnY
             .Height = defaultHeight
 
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
 
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .UniqueName = "BevelFaceWidth"
@@ -1297,7 +1296,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Web_Thickness"
             .TabIndex = 3
@@ -1321,7 +1320,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Web_Thickness"
             .TabIndex = 4
@@ -1338,7 +1337,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Mounting_Distance"
             .TabIndex = 3
@@ -1362,7 +1361,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Mounting_Distance"
             .TabIndex = 4
@@ -1379,7 +1378,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Crown_To_Back"
             .TabIndex = 3
@@ -1403,7 +1402,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Crown_To_Back"
             .TabIndex = 4
@@ -1420,7 +1419,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Crown_To_Back_Face"
             .TabIndex = 3
@@ -1444,7 +1443,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Crown_To_Back_Face"
             .TabIndex = 4
@@ -1461,7 +1460,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Face_to_Back"
             .TabIndex = 3
@@ -1486,7 +1485,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Face_to_Back"
             .TabIndex = 4
@@ -1503,7 +1502,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Crown_To_Apex"
             .TabIndex = 3
@@ -1528,7 +1527,7 @@ Partial Module CreateControls
             .Top = columnY
             .Width = defaultWidth
             .Height = defaultHeight
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Crown_To_Apex"
             .TabIndex = 4
@@ -1557,7 +1556,7 @@ Partial Module CreateControls
             .Text = ""
             .Width = 12
             .Height = 12
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel01)
+            .Components.Add(DefaultGTX.objBevel01)
             .ForPinionGearBoth = PinionGearBoth.Pinion
             ' The two visibility boxes use different property names, VisibleBevelp and
             ' VisibleBevelg. Other pinion and gear pairs share one property name and are told
@@ -1575,7 +1574,7 @@ Partial Module CreateControls
             .Text = ""
             .Width = 12
             .Height = 12
-            .Components.Add(GTXDatabase.DefaultGTX.objBevel02)
+            .Components.Add(DefaultGTX.objBevel02)
             .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "VisibleBevelg"
             .Checked = True

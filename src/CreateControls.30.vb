@@ -4,11 +4,6 @@ Imports GearTrax.AutoSizingControls
 
 ''' <summary>CreateControls.vb is the portion of the program that adds controls to the various tabs within GearTrax.</summary>
 Module CreateControls
-    Private columnY As Short
-    Private columnSpacingX As Short
-    Private columnSpacingY As Short
-    Private defaultHeight As Short
-    Private defaultWidth As Short
     ''' <summary>
     ''' Builds the pitting section of the spur sizing tab and adds every control to
     ''' colSpurExpSizingPitting. It temporarily changes the module-wide defaultHeight and
@@ -86,7 +81,7 @@ Module CreateControls
             ' The pinion box is tied to objSpurGear1 and the gear box to objSpurGear2. Both use
             ' the same PropertyName and differ only in the object and in ForPinionGearBoth.
             .Components.Add(objSpurGear1)
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Poissons_Ratio"
         End With
         Dim txtPoissonRatio2 As New TextBoxKC
@@ -99,7 +94,7 @@ Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear2)
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Gear
+            .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Poissons_Ratio"
         End With
 
@@ -125,7 +120,7 @@ Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear1)
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Modulus_of_Elasticity_KSI"
         End With
         Dim txtModulus2 As New TextBoxKC
@@ -138,7 +133,7 @@ Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear2)
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Gear
+            .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Modulus_of_Elasticity_KSI"
         End With
         columnY = CShort(columnY + (columnSpacingY + 5))
@@ -165,7 +160,7 @@ Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear1)
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Cp_PoissonsRatio"
         End With
 
@@ -316,7 +311,7 @@ Module CreateControls
             .Height = defaultHeight
             .Components.Add(objSpurSizingp)
             .PropertyName = "Kac"
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
         End With
 
         'Sc - Actual Contact Stress:
@@ -341,7 +336,7 @@ Module CreateControls
             .Height = defaultHeight
             .Components.Add(objSpurSizingg)
             .PropertyName = "sc"
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Gear
+            .ForPinionGearBoth = PinionGearBoth.Gear
         End With
 
         'Sac - Allowable Contact Stress:
@@ -367,7 +362,7 @@ Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear1)
-            .ForPinionGearBoth = GearDataOBJ.PinionGearBoth.Both
+            .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "sac"
         End With
 

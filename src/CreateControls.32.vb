@@ -135,7 +135,7 @@ Partial Friend Module CreateControls
             .Top = 60
             .Left = intx2
             .FontSize = 14
-            .Text_Alignment = Enums.TextAlignment.Center
+            .Text_Alignment = TextAlignment.Center
         End With
         ' The column header row starts at 80, below the title at 60. All later rows step down from
         ' here.
@@ -151,7 +151,7 @@ Partial Friend Module CreateControls
             .Left = (intx2 + defaultWidth / 2)
             .Top = columnY
             .FontSize = 14
-            .Text_Alignment = Enums.TextAlignment.Center
+            .Text_Alignment = TextAlignment.Center
         End With
 
         objLabel = New LabelKC
@@ -162,7 +162,7 @@ Partial Friend Module CreateControls
             .FontSize = 14
             .Left = (intx3 + defaultWidth / 2)
             .Top = columnY
-            .Text_Alignment = Enums.TextAlignment.Center
+            .Text_Alignment = TextAlignment.Center
         End With
 
         ' Every row advances columnY by columnSpacingY; the label, the pinion field and the gear
@@ -193,7 +193,7 @@ Partial Friend Module CreateControls
             ' objSpurSizingp/g. Each row must use the object that actually holds its property.
             .Components.Add(objAPSpurGear1)
             .PropertyName = "RPM"
-            .ForPinionGearBoth = Enums.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
         End With
 
         objtxtRPM_LBLG = New TextBoxKC
@@ -210,7 +210,7 @@ Partial Friend Module CreateControls
             .Height = defaultHeight
             .Components.Add(objAPSpurGear2)
             .PropertyName = "RPM"
-            .ForPinionGearBoth = Enums.PinionGearBoth.Gear
+            .ForPinionGearBoth = PinionGearBoth.Gear
         End With
 
         columnY = columnY + columnSpacingY
@@ -235,7 +235,7 @@ Partial Friend Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurSizingp)
-            .ForPinionGearBoth = Enums.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Transmitted_Pinion_Torque_T"
         End With
 
@@ -251,7 +251,7 @@ Partial Friend Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurSizingg)
-            .ForPinionGearBoth = Enums.PinionGearBoth.Gear
+            .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Transmitted_Pinion_Torque_T"
         End With
 
@@ -335,7 +335,7 @@ Partial Friend Module CreateControls
             ' Material strengths bind to objSpurGear1/2, a third pair of objects distinct from the
             ' sizing and AP objects.
             .Components.Add(objSpurGear1)
-            .ForPinionGearBoth = Enums.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Tensile_Strength_Ultimate_PSI"
         End With
 
@@ -350,7 +350,7 @@ Partial Friend Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear2)
-            .ForPinionGearBoth = Enums.PinionGearBoth.Gear
+            .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Tensile_Strength_Ultimate_PSI"
         End With
 
@@ -375,7 +375,7 @@ Partial Friend Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear1)
-            .ForPinionGearBoth = Enums.PinionGearBoth.Pinion
+            .ForPinionGearBoth = PinionGearBoth.Pinion
             .PropertyName = "Safe_Bending_Strength_PSI"
         End With
 
@@ -390,7 +390,7 @@ Partial Friend Module CreateControls
             .Width = defaultWidth
             .Height = defaultHeight
             .Components.Add(objSpurGear2)
-            .ForPinionGearBoth = Enums.PinionGearBoth.Gear
+            .ForPinionGearBoth = PinionGearBoth.Gear
             .PropertyName = "Safe_Bending_Strength_PSI"
         End With
 
@@ -412,7 +412,7 @@ Partial Friend Module CreateControls
             .Components.Add(objSpurGear2)
             ' One combobox writes the same LoadingType to both objSpurGear1 and objSpurGear2, so
             ' pinion and gear always share a loading type.
-            .ForPinionGearBoth = Enums.PinionGearBoth.Both
+            .ForPinionGearBoth = PinionGearBoth.Both
             .PropertyName = "LoadingType"
             .FontStyle = FontStyle.Regular
         End With

@@ -14,7 +14,7 @@ Partial Module CreateControls
 
         ' The grid's left edge and width fix where the button column sits, so its Left and Width
         ' must be set before tempLeft is computed below.
-        Dim PropertyGrid1 As New ToolStrip.PropertyGridKC
+        Dim PropertyGrid1 As New PropertyGridKC
         colSplinesExpAnnotate.Add(PropertyGrid1)
 
         With PropertyGrid1
@@ -46,7 +46,7 @@ Partial Module CreateControls
         tempLeft -= 35
         tempLeft -= 20
 
-        Dim btnSplineLoadDefaultAnno As New ToolStrip.ButtonTxtKC
+        Dim btnSplineLoadDefaultAnno As New ButtonTxtKC
         colSplinesExpAnnotate.Add(btnSplineLoadDefaultAnno)
 
         With btnSplineLoadDefaultAnno
@@ -65,7 +65,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += columnSpacingY
 
-        Dim btnSplineSaveasDefault As New ToolStrip.ButtonTxtKC
+        Dim btnSplineSaveasDefault As New ButtonTxtKC
         colSplinesExpAnnotate.Add(btnSplineSaveasDefault)
 
         With btnSplineSaveasDefault
@@ -84,7 +84,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += columnSpacingY
 
-        Dim btnSplineInsertasTable As New ToolStrip.ButtonTxtKC
+        Dim btnSplineInsertasTable As New ButtonTxtKC
         colSplinesExpAnnotate.Add(btnSplineInsertasTable)
 
         With btnSplineInsertasTable
@@ -103,7 +103,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += columnSpacingY
 
-        Dim btnSplineInsertasText As New ToolStrip.ButtonTxtKC
+        Dim btnSplineInsertasText As New ButtonTxtKC
         colSplinesExpAnnotate.Add(btnSplineInsertasText)
 
         With btnSplineInsertasText
@@ -132,7 +132,7 @@ Partial Module CreateControls
 
         columnY = 90
 
-        Dim LabelKC10 As New ToolStrip.LabelKC
+        Dim LabelKC10 As New LabelKC
         colSplinesExpGoNoGo.Add(LabelKC10)
         With LabelKC10
             .Text = "For ANSI Splines Only"
@@ -147,7 +147,7 @@ Partial Module CreateControls
 
         columnY += columnSpacingY
 
-        Dim LabelKC153 As New ToolStrip.LabelKC
+        Dim LabelKC153 As New LabelKC
         colSplinesExpGoNoGo.Add(LabelKC153)
         With LabelKC153
             .Text = "Standard: ANSI B92.2M-1980 (R1989)"
@@ -161,7 +161,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += columnSpacingY
 
-        Dim LabelKC3 As New ToolStrip.LabelKC
+        Dim LabelKC3 As New LabelKC
         colSplinesExpGoNoGo.Add(LabelKC3)
         With LabelKC3
             .Text = objOptions.Language.INTERNAL.ToString
@@ -172,7 +172,7 @@ Partial Module CreateControls
             .Text_Alignment = TextAlignment.Center
         End With
 
-        Dim LabelKC2 As New ToolStrip.LabelKC
+        Dim LabelKC2 As New LabelKC
         colSplinesExpGoNoGo.Add(LabelKC2)
 
         With LabelKC2
@@ -186,7 +186,7 @@ Partial Module CreateControls
 
         columnY += columnSpacingY
 
-        Dim lblCADAGO As New ToolStrip.LabelKC
+        Dim lblCADAGO As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO)
         With lblCADAGO
             .Text = objOptions.Language.Type_of_Gage.ToString & ":"
@@ -197,7 +197,7 @@ Partial Module CreateControls
             .Left = tempLeftINT - defaultWidth - 10
         End With
 
-        Dim cmbCADAGO As New ToolStrip.ComboBoxKC
+        Dim cmbCADAGO As New ComboBoxKC
         colSplinesExpGoNoGo.Add(cmbCADAGO)
         With cmbCADAGO
             ' A quarter width in, plus a width of 1.5 times defaultWidth, puts the combo's centre
@@ -224,7 +224,7 @@ Partial Module CreateControls
             .FontStyle = System.Drawing.FontStyle.Regular
         End With
 
-        Dim cmbCADAGO2 As New ToolStrip.ComboBoxKC
+        Dim cmbCADAGO2 As New ComboBoxKC
         colSplinesExpGoNoGo.Add(cmbCADAGO2)
         With cmbCADAGO2
             .Left = tempLeftEXT + defaultWidth * 0.25
@@ -249,7 +249,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 5
 
-        Dim lblCADAGO6 As New ToolStrip.LabelKC
+        Dim lblCADAGO6 As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO6)
         With lblCADAGO6
             .Text = objOptions.Language.Major_Diameter.ToString & ":"
@@ -259,7 +259,7 @@ Partial Module CreateControls
             .Left = tempLeftINT - defaultWidth - 10
         End With
 
-        Dim txtCADAGO1 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO1 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO1)
         With txtCADAGO1
             ' All gage boxes are read-only: they only display values from the bound spline object.
@@ -275,7 +275,7 @@ Partial Module CreateControls
             .PropertyName = "Gage_Major_Diameter"
         End With
 
-        Dim txtCADAGO2 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO2 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO2)
         With txtCADAGO2
             .IsReadOnly = True
@@ -293,7 +293,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 5
 
-        Dim lblCADAGO1 As New ToolStrip.LabelKC
+        Dim lblCADAGO1 As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO1)
         With lblCADAGO1
             .Text = objOptions.Language.Minor_Diameter.ToString & ":"
@@ -302,7 +302,7 @@ Partial Module CreateControls
             .Left = tempLeftINT - defaultWidth - 10
         End With
 
-        Dim txtMED As New ToolStrip.TextBoxKC
+        Dim txtMED As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtMED)
         With txtMED
             .IsReadOnly = True
@@ -315,7 +315,7 @@ Partial Module CreateControls
             .PropertyName = "Diameter_Minor_Maximum_GoNoGo"
         End With
 
-        Dim txtMED2 As New ToolStrip.TextBoxKC
+        Dim txtMED2 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtMED2)
         With txtMED2
             .IsReadOnly = True
@@ -334,7 +334,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 5
 
-        Dim lblCADAGO7 As New ToolStrip.LabelKC
+        Dim lblCADAGO7 As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO7)
         With lblCADAGO7
             .Text = objOptions.Language.Gage_Tooth_Thickness.ToString & ":"
@@ -344,7 +344,7 @@ Partial Module CreateControls
         End With
 
         ' This row has only an internal box. The external column is left empty.
-        Dim txtCADAGO8 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO8 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO8)
         With txtCADAGO8
             .IsReadOnly = True
@@ -360,7 +360,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 5
 
-        Dim lblCADAGO5 As New ToolStrip.LabelKC
+        Dim lblCADAGO5 As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO5)
         With lblCADAGO5
             .Text = objOptions.Language.Gage_Space_Width.ToString & ":"
@@ -370,7 +370,7 @@ Partial Module CreateControls
         End With
 
         ' This row has only an external box. The internal column is left empty.
-        Dim txtCADAGO5 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO5 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO5)
         With txtCADAGO5
             .IsReadOnly = True
@@ -386,7 +386,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 5
 
-        Dim lblCADAGO9 As New ToolStrip.LabelKC
+        Dim lblCADAGO9 As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO9)
         With lblCADAGO9
             .Text = objOptions.Language.Pin_Diameter.ToString & ":"
@@ -395,7 +395,7 @@ Partial Module CreateControls
             .Left = tempLeftINT - defaultWidth - 10
         End With
 
-        Dim txtCADAGO6 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO6 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO6)
         With txtCADAGO6
             .IsReadOnly = True
@@ -408,7 +408,7 @@ Partial Module CreateControls
             .PropertyName = "Pin_Diameter_GoNoGo"
         End With
 
-        Dim txtCADAGO7 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO7 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO7)
         With txtCADAGO7
             .IsReadOnly = True
@@ -424,7 +424,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 5
 
-        Dim lblCADAGO3 As New ToolStrip.LabelKC
+        Dim lblCADAGO3 As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO3)
         With lblCADAGO3
             .Text = "Between Pins"
@@ -433,7 +433,7 @@ Partial Module CreateControls
             .Left = tempLeftINT - defaultWidth - 10
         End With
 
-        Dim txtCADAGO3 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO3 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO3)
         With txtCADAGO3
             .IsReadOnly = True
@@ -448,7 +448,7 @@ Partial Module CreateControls
             .PropertyName = "Measurement_Over_Pins_NotGo_Sector_Plug"
         End With
 
-        Dim txtCADAGO4 As New ToolStrip.TextBoxKC
+        Dim txtCADAGO4 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtCADAGO4)
         With txtCADAGO4
             .IsReadOnly = True
@@ -464,7 +464,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 5
 
-        Dim lblCADAGO8 As New ToolStrip.LabelKC
+        Dim lblCADAGO8 As New LabelKC
         colSplinesExpGoNoGo.Add(lblCADAGO8)
         With lblCADAGO8
             .Text = "Teeth in Sector"
@@ -473,7 +473,7 @@ Partial Module CreateControls
             .Left = tempLeftINT - defaultWidth - 10
         End With
 
-        Dim txtNOT As New ToolStrip.TextBoxKC
+        Dim txtNOT As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtNOT)
         With txtNOT
             .IsReadOnly = True
@@ -486,7 +486,7 @@ Partial Module CreateControls
             .PropertyName = "intNumberOfTeethGoNoGoSector"
         End With
 
-        Dim txtNOT2 As New ToolStrip.TextBoxKC
+        Dim txtNOT2 As New TextBoxKC
         colSplinesExpGoNoGo.Add(txtNOT2)
         With txtNOT2
             .IsReadOnly = True
@@ -504,7 +504,7 @@ Partial Module CreateControls
         columnY += columnSpacingY
         columnY += 50
 
-        Dim btnSplineCreateGoNotGoINT As New ToolStrip.ButtonImgKC
+        Dim btnSplineCreateGoNotGoINT As New ButtonImgKC
         colSplinesExpGoNoGo.Add(btnSplineCreateGoNotGoINT)
         With btnSplineCreateGoNotGoINT
             ' Image 0 is shown when the button is enabled and image 6 when it is disabled.
@@ -525,7 +525,7 @@ Partial Module CreateControls
         End With
 
 
-        Dim btnSplineCreateGoNotGoEXT As New ToolStrip.ButtonImgKC
+        Dim btnSplineCreateGoNotGoEXT As New ButtonImgKC
         colSplinesExpGoNoGo.Add(btnSplineCreateGoNotGoEXT)
         With btnSplineCreateGoNotGoEXT
             .Image = Form1.ImageList1.Images(0)

@@ -1,8 +1,4 @@
 Module DefaultGTX
-    Public tabGearTraxSelectedIndex As Int16
-    Public blnOpeningFile As Boolean
-    Public objSpurGear1 As Spur
-    Public objSpurGear2 As Spur
 
     Public Enum SerialNumberType
         Please_Select = 0

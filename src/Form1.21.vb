@@ -291,6 +291,9 @@ Partial Public Class Form1
 
     End Sub
 
+    Public Sub CreateDataFile(ByVal FileType As DataFileType, ByVal objAP As AssyPosition)
+    End Sub
+
     Private Sub mnuCreateCSVFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateCSVFile.Click
 
         Select Case tabGearTraxSelectedIndex

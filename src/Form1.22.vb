@@ -151,7 +151,7 @@ Partial Public Class Form1
 
         objForm = frmGearTrax
 
-        Select Case objDefaultGTX.tabGearTraxSelectedIndex
+        Select Case DefaultGTX.tabGearTraxSelectedIndex
 
             Case 0
                 strAssyName = objSpurAssy.Name_Assembly
@@ -184,9 +184,9 @@ Partial Public Class Form1
 
         ' Revised: 01 Oct 2010
 
-        Call subFileSaveAsAssembly(sender, e, objDefaultGTX.tabGearTraxSelectedIndex)
+        Call subFileSaveAsAssembly(sender, e, DefaultGTX.tabGearTraxSelectedIndex)
 
-        Select Case objDefaultGTX.tabGearTraxSelectedIndex
+        Select Case DefaultGTX.tabGearTraxSelectedIndex
 
             Case 0
 
@@ -323,9 +323,9 @@ Partial Public Class Form1
 
         ' Revised: 01 Oct 2010
 
-        Call subFileSaveAssembly(sender, e, objDefaultGTX.tabGearTraxSelectedIndex)
+        Call subFileSaveAssembly(sender, e, DefaultGTX.tabGearTraxSelectedIndex)
 
-        Select Case objDefaultGTX.tabGearTraxSelectedIndex
+        Select Case DefaultGTX.tabGearTraxSelectedIndex
 
             Case 0
 
@@ -478,7 +478,7 @@ Partial Public Class Form1
 
             objAssemblyGearTeq.strFullAssyName = objForm.OpenFileDialog1.FileName
             OpenAssembly(objAssemblyGearTeq.strFullAssyName)
-            iCurrentSaveType = objDefaultGTX.tabGearTraxSelectedIndex
+            iCurrentSaveType = DefaultGTX.tabGearTraxSelectedIndex
 
         Else
 

@@ -488,4 +488,48 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Points the controls of mycol at the current design objects. Opening a file or loading the
+    ''' options puts new objects into the module fields (objSpurGear1, objAPSpurGear1, objOptions ...),
+    ''' while each control still holds the old one in its Components. An item that no module field
+    ''' holds any more is replaced by the field value of the same type (and the same strName where
+    ''' several fields share the type).
+    ''' </summary>
+    Public Sub ResetObjectComponent(mycol As Collection)
+        Dim colFields As New List(Of System.Reflection.FieldInfo)
+        For Each t As Type In New Type() {GetType(DefaultGTX), GetType(Default1), GetType(Module1)}
+            colFields.AddRange(t.GetFields(System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Static))
+        Next
+        Dim colCurrent As New List(Of Object)
+        For Each f As System.Reflection.FieldInfo In colFields
+            Dim o As Object = f.GetValue(Nothing)
+            If o IsNot Nothing AndAlso Not f.FieldType.IsValueType AndAlso f.FieldType IsNot GetType(String) Then colCurrent.Add(o)
+        Next
+
+        For Each myKey As Object In mycol
+            If TypeOf myKey Is BasicInherit AndAlso CType(myKey, BasicInherit).Components IsNot Nothing Then
+                Dim colNew As New Collection
+                For Each objOld As Object In CType(myKey, BasicInherit).Components
+                    Dim objNew As Object = objOld
+                    If objOld IsNot Nothing AndAlso Not colCurrent.Contains(objOld) Then
+                        Dim colSameType As List(Of Object) = colCurrent.FindAll(Function(o) o.GetType Is objOld.GetType)
+                        If colSameType.Count = 1 Then
+                            objNew = colSameType(0)
+                        Else
+                            Dim pName As System.Reflection.PropertyInfo = objOld.GetType.GetProperty("strName")
+                            If pName IsNot Nothing Then
+                                Dim strOld As String = pName.GetValue(objOld)
+                                For Each o As Object In colSameType
+                                    If pName.GetValue(o) = strOld Then objNew = o : Exit For
+                                Next
+                            End If
+                        End If
+                    End If
+                    colNew.Add(objNew)
+                Next
+                CType(myKey, BasicInherit).Components = colNew
+            End If
+        Next
+    End Sub
+
 End Class

@@ -71,6 +71,15 @@ Partial Public Class Form1
 
     Private m_Image As Bitmap
 
+    ' Set by PIX_MouseMove when the pointer is within the grab band of an edge; read by MouseDown.
+    Private OverTopEdge, OverBottomEdge, OverLeftEdge, OverRightEdge As Boolean
+    ' PIX width and height, cached by PIX_Resize.
+    Private FWID, FHI As Integer
+    ' True from a press on the title band until the mouse is released; MouseMove then moves the form.
+    Private Dragging As Boolean
+    ' Height of this window when the graphics window was first tethered under it; 0 when untethered.
+    Private bg As Integer
+
     Private myTextAtStart As String = ""
 
     ''' <summary>

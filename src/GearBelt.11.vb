@@ -14,16 +14,6 @@ Partial Public Class GearBelt
 #Region "  By other x"
 
     ''' <summary>
-    ''' Stores into the same field as the setter of colToothEntitiesByLinesArcsBAD. The blnForDXF
-    ''' argument is not read.
-    ''' </summary>
-    WriteOnly Property colToothEntitiesByLinesArcs(ByVal blnForDXF As Boolean) As Microsoft.VisualBasic.Collection
-        Set(value As Microsoft.VisualBasic.Collection)
-            m_colToothEntities = value
-        End Set
-    End Property
-
-    ''' <summary>
     ''' Builds a fresh collection of sketch entities for one tooth on every read. Branches are
     ''' tested in order: the GT 8mm/14mm pitches first, then enum values 40–44, then below 10, 30–41
     ''' (40 and 41 are already taken), below 20, and below 30. Any other value returns an empty

@@ -44,19 +44,19 @@ Public Class TetherButtonKC
 
                 ' The slash runs corner to corner across the whole Width x Height box, not just
                 ' the icon.
-                If DefaultGTX.objOptions.Tether_Graphics_Form Then
+                If Default1.objOptions.Tether_Graphics_Form Then
                     GFX.DrawLine(AnimatedPen, Left, Top, Left + Width, Top + Height)
                 End If
             End Using
 
             If MouseOverText <> "" Then
                 Using MyStringFormat As New StringFormat
-                    If DefaultGTX.objOptions.Tether_Graphics_Form Then
+                    If Default1.objOptions.Tether_Graphics_Form Then
                         ' Strikeout is added to the label's own style so the caption matches the
                         ' slashed icon while tethering is on.
-                        Using MyFont As New Font(DefaultGTX.objOptions.Style.FontLabel.FontFamily, DefaultGTX.objOptions.Style.FontLabel.Size, DefaultGTX.objOptions.Style.FontLabel.Style + FontStyle.Strikeout, GraphicsUnit.Pixel)
+                        Using MyFont As New Font(Default1.objOptions.Style.FontLabel.FontFamily, Default1.objOptions.Style.FontLabel.Size, Default1.objOptions.Style.FontLabel.Style + FontStyle.Strikeout, GraphicsUnit.Pixel)
                             Dim SizeF As SizeF = GFX.MeasureString(strText, MyFont)
-                            Using CaptionBrush As New SolidBrush(DefaultGTX.objOptions.Style.Color_Font_TypicalLabel)
+                            Using CaptionBrush As New SolidBrush(Default1.objOptions.Style.Color_Font_TypicalLabel)
                                 ' The caption starts at Left + intSquare*5, which is Left+70 when
                                 ' Height is 16. That clears the icon at about Left+47 whatever
                                 ' Width is.
@@ -64,9 +64,9 @@ Public Class TetherButtonKC
                             End Using
                         End Using
                     Else
-                        Using MyFont As New Font(DefaultGTX.objOptions.Style.FontLabel.FontFamily, DefaultGTX.objOptions.Style.FontLabel.Size, DefaultGTX.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
+                        Using MyFont As New Font(Default1.objOptions.Style.FontLabel.FontFamily, Default1.objOptions.Style.FontLabel.Size, Default1.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
                             Dim SizeF As SizeF = GFX.MeasureString(strText, MyFont)
-                            Using CaptionBrush As New SolidBrush(DefaultGTX.objOptions.Style.Color_Font_TypicalLabel)
+                            Using CaptionBrush As New SolidBrush(Default1.objOptions.Style.Color_Font_TypicalLabel)
                                 GFX.DrawString(strText, MyFont, CaptionBrush, Left + intSquare * 5, Top, MyStringFormat)
                             End Using
                         End Using
@@ -86,7 +86,7 @@ Public Class TetherButtonKC
                 GFX.DrawLine(AnimatedPen, Left + intThird * 4 - Offset, Top, Left + intThird * 7 - Offset, Top)
                 GFX.DrawLine(AnimatedPen, Left + intThird * 6, Top + intSquare, Left + intThird * 7 - Offset, Top + intSquare)
 
-                If DefaultGTX.objOptions.Tether_Graphics_Form Then GFX.DrawLine(AnimatedPen, Left, Top, Left + Width, Top + Height)
+                If Default1.objOptions.Tether_Graphics_Form Then GFX.DrawLine(AnimatedPen, Left, Top, Left + Width, Top + Height)
             End Using
         End If
     End Sub
@@ -212,10 +212,10 @@ Public Class RedoButton
             ' An empty MouseOverText turns off the caption, even though the text shown comes from
             ' the redo lookup above.
             If MouseOverText <> "" Then
-                Using MyFont As New Font(DefaultGTX.objOptions.Style.FontLabel.FontFamily, DefaultGTX.objOptions.Style.FontLabel.Size, DefaultGTX.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
+                Using MyFont As New Font(Default1.objOptions.Style.FontLabel.FontFamily, Default1.objOptions.Style.FontLabel.Size, Default1.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
                     Using MyStringFormat As New StringFormat
                         Dim SizeF As SizeF = GFX.MeasureString(strText, MyFont)
-                        Using CaptionBrush As New SolidBrush(DefaultGTX.objOptions.Style.Color_Font_TypicalLabel)
+                        Using CaptionBrush As New SolidBrush(Default1.objOptions.Style.Color_Font_TypicalLabel)
                             ' The caption is centred on Left, not on the icon's centre, and sits
                             ' 24 pixels below Top.
                             GFX.DrawString(strText, MyFont, CaptionBrush, Left - (SizeF.Width * 0.5), Top + 24, MyStringFormat)
@@ -260,10 +260,10 @@ Public Class OptionsButton
             End Using
 
             If MouseOverText <> "" Then
-                Using MyFont As New Font(DefaultGTX.objOptions.Style.FontLabel.FontFamily, DefaultGTX.objOptions.Style.FontLabel.Size, DefaultGTX.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
+                Using MyFont As New Font(Default1.objOptions.Style.FontLabel.FontFamily, Default1.objOptions.Style.FontLabel.Size, Default1.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
                     Using MyStringFormat As New StringFormat
                         Dim SizeF As SizeF = GFX.MeasureString(MouseOverText, MyFont)
-                        Using CaptionBrush As New SolidBrush(DefaultGTX.objOptions.Style.Color_Font_TypicalLabel)
+                        Using CaptionBrush As New SolidBrush(Default1.objOptions.Style.Color_Font_TypicalLabel)
                             GFX.DrawString(MouseOverText, MyFont, CaptionBrush, Left - (SizeF.Width * 0.5), Top + 24, MyStringFormat)
                         End Using
                     End Using
@@ -320,10 +320,10 @@ Public Class ExitButton
             End Using
 
             If MouseOverText <> "" Then
-                Using MyFont As New Font(DefaultGTX.objOptions.Style.FontLabel.FontFamily, DefaultGTX.objOptions.Style.FontLabel.Size, DefaultGTX.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
+                Using MyFont As New Font(Default1.objOptions.Style.FontLabel.FontFamily, Default1.objOptions.Style.FontLabel.Size, Default1.objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
                     Using MyStringFormat As New StringFormat
                         Dim SizeF As SizeF = GFX.MeasureString(MouseOverText, MyFont)
-                        Using CaptionBrush As New SolidBrush(DefaultGTX.objOptions.Style.Color_Font_TypicalLabel)
+                        Using CaptionBrush As New SolidBrush(Default1.objOptions.Style.Color_Font_TypicalLabel)
                             ' Right-aligned: the caption ends at Left, so it does not run off the
                             ' right edge of the window.
                             GFX.DrawString(MouseOverText, MyFont, CaptionBrush, Left - SizeF.Width, Top + 24, MyStringFormat)
@@ -370,8 +370,8 @@ Public Class FormFrameKC
         ' colour.
         Using MyFormBrush As New Drawing2D.LinearGradientBrush(New Point(0, 0),
                                             New Point(0, 25),
-                                            DefaultGTX.objOptions.Style.Color_GearTrax_Frame_Upper,
-                                            DefaultGTX.objOptions.Style.Color_GearTrax_Frame_Lower)
+                                            Default1.objOptions.Style.Color_GearTrax_Frame_Upper,
+                                            Default1.objOptions.Style.Color_GearTrax_Frame_Lower)
             ' This fills 26 rows. The inner black lines below start at y 26 so they meet the
             ' bottom of the title bar.
             GFX.FillRectangle(MyFormBrush, 0, 0, Width - 1, 26)
@@ -383,16 +383,16 @@ Public Class FormFrameKC
         If DefaultGTX.chkTetherGraphicsForm.Checked Then
 
             KCTools.KCDrawLine(GFX, 0, 0, 0, Height, Color.Black, 1) 'Draws left, top edge
-            KCTools.KCDrawLine(GFX, 1, 1, 1, Height, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
-            KCTools.KCDrawLine(GFX, 2, 2, 2, Height, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
+            KCTools.KCDrawLine(GFX, 1, 1, 1, Height, Default1.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
+            KCTools.KCDrawLine(GFX, 2, 2, 2, Height, Default1.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
             ' The inner black edge starts below the title bar and stops at Height-3, where it
             ' meets the bottom inner line.
             KCTools.KCDrawLine(GFX, 3, 26, 3, Height - 3, Color.Black, 1) 'Draws left, top edge
         Else
 
             KCTools.KCDrawLine(GFX, 0, 0, 0, Height, Color.Black, 1) 'Draws left, top edge
-            KCTools.KCDrawLine(GFX, 1, 1, 1, Height - 1, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
-            KCTools.KCDrawLine(GFX, 2, 2, 2, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
+            KCTools.KCDrawLine(GFX, 1, 1, 1, Height - 1, Default1.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
+            KCTools.KCDrawLine(GFX, 2, 2, 2, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
             KCTools.KCDrawLine(GFX, 3, 26, 3, Height - 3, Color.Black, 1) 'Draws left, top edge
         End If
         ' When tethered, the outer bottom line is pulled in to 3..Width-4.
@@ -403,20 +403,20 @@ Public Class FormFrameKC
         End If
 
         ' The two frame-colour rows and the inner black row are the same in both modes.
-        KCTools.KCDrawLine(GFX, 2, Height - 2, Width - 2, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
-        KCTools.KCDrawLine(GFX, 1, Height - 3, Width - 1, Height - 3, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
+        KCTools.KCDrawLine(GFX, 2, Height - 2, Width - 2, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
+        KCTools.KCDrawLine(GFX, 1, Height - 3, Width - 1, Height - 3, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
         KCTools.KCDrawLine(GFX, 3, Height - 4, Width - 3, Height - 4, Color.Black, 1)
 
         ' The right edge mirrors the left edge at Width-1 to Width-4, with the same tether split.
         If DefaultGTX.chkTetherGraphicsForm.Checked Then
             KCTools.KCDrawLine(GFX, Width - 1, 0, Width - 1, Height, Color.Black, 1)
-            KCTools.KCDrawLine(GFX, Width - 2, 1, Width - 2, Height, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
-            KCTools.KCDrawLine(GFX, Width - 3, 1, Width - 3, Height, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
+            KCTools.KCDrawLine(GFX, Width - 2, 1, Width - 2, Height, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
+            KCTools.KCDrawLine(GFX, Width - 3, 1, Width - 3, Height, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
             KCTools.KCDrawLine(GFX, Width - 4, 26, Width - 4, Height - 4, Color.Black, 1)
         Else
             KCTools.KCDrawLine(GFX, Width - 1, 0, Width - 1, Height, Color.Black, 1)
-            KCTools.KCDrawLine(GFX, Width - 2, 1, Width - 2, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
-            KCTools.KCDrawLine(GFX, Width - 3, 1, Width - 3, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
+            KCTools.KCDrawLine(GFX, Width - 2, 1, Width - 2, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
+            KCTools.KCDrawLine(GFX, Width - 3, 1, Width - 3, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
             KCTools.KCDrawLine(GFX, Width - 4, 26, Width - 4, Height - 4, Color.Black, 1)
         End If
 
@@ -463,16 +463,16 @@ Public Class FormFrameTopplessKC
 
         KCTools.KCDrawLine(GFX, 0, 0, 0, Height, Color.Black, 1) 'Draws left, top edge
         KCTools.KCDrawLine(GFX, 3, 0, 3, Height - 3, Color.Black, 1) 'Draws left, top edge
-        KCTools.KCDrawLine(GFX, 1, 0, 1, Height - 1, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
-        KCTools.KCDrawLine(GFX, 2, 0, 2, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
+        KCTools.KCDrawLine(GFX, 1, 0, 1, Height - 1, Default1.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
+        KCTools.KCDrawLine(GFX, 2, 0, 2, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1) 'Draws left, top edge
         KCTools.KCDrawLine(GFX, 0, Height - 1, Width - 0, Height - 1, Color.Black, 1)
-        KCTools.KCDrawLine(GFX, 1, Height - 2, Width - 1, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
-        KCTools.KCDrawLine(GFX, 1, Height - 3, Width - 1, Height - 3, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
+        KCTools.KCDrawLine(GFX, 1, Height - 2, Width - 1, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
+        KCTools.KCDrawLine(GFX, 1, Height - 3, Width - 1, Height - 3, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
         KCTools.KCDrawLine(GFX, 3, Height - 4, Width - 3, Height - 4, Color.Black, 1)
 
         KCTools.KCDrawLine(GFX, Width - 1, 0, Width - 1, Height, Color.Black, 1)
-        KCTools.KCDrawLine(GFX, Width - 2, 0, Width - 2, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
-        KCTools.KCDrawLine(GFX, Width - 3, 0, Width - 3, Height - 2, DefaultGTX.objOptions.Style.Color_GearTrax_Frame, 1)
+        KCTools.KCDrawLine(GFX, Width - 2, 0, Width - 2, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
+        KCTools.KCDrawLine(GFX, Width - 3, 0, Width - 3, Height - 2, Default1.objOptions.Style.Color_GearTrax_Frame, 1)
         KCTools.KCDrawLine(GFX, Width - 4, 0, Width - 4, Height - 4, Color.Black, 1)
 
     End Sub

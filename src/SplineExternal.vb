@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports GearTrax.OrderedPropertyGrid
 
+<Serializable(), TypeConverter(GetType(PropertySorter))>
 Partial Public Class SplineExternal
     Inherits SplineInherit
 

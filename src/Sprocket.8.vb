@@ -3,11 +3,6 @@ Imports System.ComponentModel
 Partial Public Class Sprocket
     Inherits HubBore
 
-    ''' <summary>
-    ''' Backing store for intNumberOfStrands. The getter ignores it for chain numbers 84 and above.
-    ''' </summary>
-    Private m_intNumberOfStrands As Integer
-
     <Browsable(False)>
     Public ReadOnly Property T As Double
         Get

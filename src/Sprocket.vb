@@ -348,16 +348,16 @@ Imports GearTrax.OrderedPropertyGrid
 
 
 	<System.ComponentModel.Category("b Part Modeling"), System.ComponentModel.Description("Sets the units for the component, select inches or mm."), OrderedPropertyGrid.PropertyOrder(319)> _
-	Overrides Property Units() As CADImport.Document.ciUnits
+	Overrides Property Units() As ciUnits
 		Get
 			Return m_intUnits
 		End Get
-		Set(ByVal Value As CADImport.Document.ciUnits)
+		Set(ByVal Value As ciUnits)
 			m_intUnits = Value
 			SwitchUnits(m_intUnits)
 		End Set
 	End Property
-	Sub SwitchUnits(ByVal Value As CADImport.Document.ciUnits)
+	Sub SwitchUnits(ByVal Value As ciUnits)
 		Dim sngConversion As Single
 
 		' The setter stores m_intUnits before calling here, so this test always matches on that

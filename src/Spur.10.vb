@@ -9,13 +9,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class Spur
     Inherits GearTrax.Materials
 
-    <NonSerialized>
-    Private m_blnPrecise As Boolean
-    <NonSerialized>
-    Private m_dblDB_Max() As Double
-    <NonSerialized>
-    Private m_colRackBaseEntities As Collection
-
     ''' <summary>
     ''' A new PartFeaturesALL is built on every read. myAP may be Nothing, and then no joined-part
     ''' offset is applied. blnForDXF is passed through to colToothEntities.

@@ -11,12 +11,6 @@ Partial Public Class Spur : Inherits Materials
 
 #Region " Class Members (do not serialize) "
 
-    ''' <summary>
-    ''' These are skipped by serialization and are rebuilt from the gear data.
-    ''' </summary>
-    <NonSerialized()> Private m_colToothEntities As Collection
-    <NonSerialized()> Private m_colRevolveEntities As Collection
-    <NonSerialized()> Private m_colAuxiliarySketch As Collection
 #End Region
 
 #Region " Class Members (Not in Class Data) "

@@ -183,13 +183,6 @@ Partial Public Class Spur
 #End Region
 
 #Region "  Class Variables "
-    ''' <summary>
-    ''' Serialization skips these fields, so they come back as False and Nothing.
-    ''' </summary>
-    <NonSerialized()>
-    Private m_blnPrecise As Boolean
-    <NonSerialized()>
-    Private m_colToothEntities As Collection
 #End Region
 
 #Region "  Properties "

@@ -15,11 +15,6 @@ Partial Public Class Spur
 
 #Region " Fields "
 
-    ''' <summary>
-    ''' A zero here means no diameter has been entered, and the pitch diameter is used instead.
-    ''' NonSerialized keeps this field out of binary serialization.
-    ''' </summary>
-    <NonSerialized()> Private m_dblCustomRollDiameter As Double
 
 #End Region
 

@@ -6,18 +6,6 @@ Imports GearTrax.OrderedPropertyGrid
 Partial Public Class Spur
     Inherits Materials
 
-    ''' <summary>
-    ''' Fields marked NonSerialized are skipped by binary serialization and come back at their
-    ''' default values after a load.
-    ''' </summary>
-    <NonSerialized()>
-    Private m_blnUpdatingCenterDistance As Boolean ' let us know if we are updating the center distance, so we do not end up in a classic programming deadlock 
-
-    <NonSerialized()>
-    Private m_intStep As Int32 ' used in the animation menu
-
-    <NonSerialized()>
-    Private m_intTrochoidPoint As Int32 ' used as a slider in the animation 
 
 #Region "AGMA 2015-01-A01"
 

@@ -355,7 +355,7 @@ Partial Public Class frmGearTrax
 
         ' While the form is being resized only the background and frame controls are painted; the
         ' assembly is not.
-        If ResizeBy <> ResizeGTX.None Then Exit Sub
+        If ResizeBy <> ResizeGTX.Nope Then Exit Sub
 
         SetMenuEnables()
         blnWaitForRefresh = True
