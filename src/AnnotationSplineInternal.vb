@@ -9,7 +9,8 @@ Imports GearTrax.OrderedPropertyGrid
 <Serializable()> _
         <TypeConverter(GetType(PropertySorter))> _
 Public Class AnnotationSplineInternal
-
+    ' Character code of the double quote that wraps each annotation key.
+    Private Const Quote As Integer = 34
 
     ''' <summary>
     ''' Field names do not follow the property names. The Greek-letter fields and several named ones

@@ -111,4 +111,17 @@
             m_zc = Value
         End Set
     End Property
+
+    ''' <summary>
+    ''' The DimensionType slots under the name the callers use. It hides the nested enum
+    ''' EntitiesCI.DimensionOrient here, so that enum is always named through EntitiesCI.
+    ''' </summary>
+    Shadows Property DimensionOrient(ByVal Index As Short) As EntitiesCI.DimensionOrient
+        Get
+            Return DimensionType(Index)
+        End Get
+        Set(ByVal Value As EntitiesCI.DimensionOrient)
+            DimensionType(Index) = Value
+        End Set
+    End Property
 End Class

@@ -178,7 +178,7 @@ Partial Public Class AssyPosition
         Get
             ' Outside PlanetMode.Primary, every gear type other than 0 and Follower returns the
             ' stored angle unchanged and skips all meshing math.
-            If objAssemblyGearTeq.PlanetMode <> PlanetMode.Primary Then
+            If objAssemblyGearTeq.PlanetMode <> Options.PlanetMode.Primary Then
                 Select Case Me.GearType
                     Case 0, Spur.GearType.Follower
                     Case Else
@@ -455,7 +455,7 @@ Partial Public Class AssyPosition
     Public Property intMateType As MateType
         Get
             ' Every read of this property reruns the face gear tooth check. It clears, and may
-            ' set, the error text in column 55 of the parent's dicPropArrayError, and it copies
+            ' set, the error text in slot 55 of the parent's ErrorMessage, and it copies
             ' the tooth count of DefaultGTX.objSpurGear2 into the parent's intFaceGearMateTeeth.
             ' Mate_Type reads the same field without these side effects.
             Const column As Short = 55
@@ -468,15 +468,15 @@ Partial Public Class AssyPosition
                         If TypeOf Me.objComponentParent Is Spur Then
                             Dim objSpurParent As Spur = Me.objComponentParent
 
-                            objSpurParent.dicPropArrayError.Item(column) = ""
+                            objSpurParent.ErrorMessage(column) = ""
 
                             If objSpurParent.External_Internal_Rack = Spur.ExternalInternalRack.Face Then
                                 objSpurParent.intFaceGearMateTeeth = DefaultGTX.objSpurGear2.intNumberOfTeeth
 
                                 If objSpur.intNumberOfTeeth <> objSpurParent.intFaceGearMateTeeth Then
-                                    objSpurParent.dicPropArrayError.Item(column) = "The number of teeth for the face gear mate does not match the number of teeth in the mating gear."
+                                    objSpurParent.ErrorMessage(column) = "The number of teeth for the face gear mate does not match the number of teeth in the mating gear."
                                 Else
-                                    objSpurParent.dicPropArrayError.Item(column) = ""
+                                    objSpurParent.ErrorMessage(column) = ""
                                 End If
 
                             End If

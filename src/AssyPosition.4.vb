@@ -471,7 +471,7 @@ L9040:                            'Calculate Final Circular Thickness and Tooth 
 
                         If TypeOf objMate Is Spur Then
 
-                            If Me.intMateType = AssyPosition.MateType.Gear Then
+                            If Me.intMateType = MateType.Gear Then
 
 
                                 If (objS.intNumberOfTeeth + objMate.intNumberOfTeeth) = 0 Then Return 0

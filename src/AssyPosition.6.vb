@@ -560,7 +560,7 @@ Partial Public Class AssyPosition
 
             DefaultGTX.objAPSpurGear2.dblLPSTC(False, dblNearGear, dblFarGear, dblNearPinion, dblFarPinion, dblDistEngagement, dblContactEngagement, dblContactDisengagement)
             Me.m_dblApproachLength = (dblNearPinion - dblNearGear)
-            Me.m_dblRecessLength = (dblContactDisengagement - dblNearPinion)
+            Me.m_dblRecessLength = (dblDistEngagement - dblNearPinion)
 
           Catch ex As Exception
             Me.m_dblApproachLength = 0#

@@ -5,6 +5,14 @@ Imports GearTrax.OrderedPropertyGrid
 Partial Public Class AssyPosition
 
     ''' <summary>
+    ''' ExtractLinearValue's Places argument for the centre-distance entries: the decimals the
+    ''' entry is read back with.
+    ''' </summary>
+    Public Enum ExtractionMode As Short
+        LinearReadback = 4
+    End Enum
+
+    ''' <summary>
     ''' Shows the pinion and gear values with four fixed decimals and no units. The report
     ''' properties below use the pinion's decimals and units.
     ''' </summary>
@@ -78,7 +86,7 @@ Partial Public Class AssyPosition
         Dim dblRp As Double = objSpurGear1.dblPitchDiameter / 2
         Dim dblRg As Double = dblRp * dblSpurGearRatio
         ' The pressure angle comes from the gear and is used for both members.
-        Dim dblPhi As Double = objSpurGear2.dblPressureAngle * ConvDegToRad        'Convert Phi from Degrees to Radians
+        Dim dblPhi As Double = objSpurGear2.dblPressureAngle * DegToRad        'Convert Phi from Degrees to Radians
         ' For a pressure angle between -90 and 90 degrees, Atan(Tan(x)) returns x, so Psi equals
         ' Phi and Rob is the pinion base radius.
         Dim dblPsi As Double = Atan(Tan(dblPhi) / 1)
@@ -697,7 +705,7 @@ Partial Public Class AssyPosition
                 End If
                 ' Inverse of dblCenterDistanceExtensionBacklash, so the typed backlash round-trips
                 ' through the extension.
-                Me.dblCenterDistanceExtension = dblNewValue / Math.Tan(objGear.dblPressureAngle * ConvDegToRad) / 2
+                Me.dblCenterDistanceExtension = dblNewValue / Math.Tan(objGear.dblPressureAngle * DegToRad) / 2
             End If
         End Set
     End Property
@@ -708,7 +716,7 @@ Partial Public Class AssyPosition
                 Dim objGear As Spur = Me.objComponent
                 ' Radial extension to backlash: 2 * extension * tan(pressure angle). Example: 0.01
                 ' at 20° gives 0.00728.
-                Return Me.dblCenterDistanceExtension * Math.Tan(objGear.dblPressureAngle * ConvDegToRad) * 2
+                Return Me.dblCenterDistanceExtension * Math.Tan(objGear.dblPressureAngle * DegToRad) * 2
             Else
                 Return 0
             End If
@@ -731,8 +739,8 @@ Partial Public Class AssyPosition
                 Dim objGear As Spur = Me.objComponent
                 ' Inverse of the arc-minute getter: tan(value / 120 degrees) * D recovers the
                 ' backlash before it is converted to an extension.
-                Dim dblCenterDist_BL_Backlash As Double = Math.Tan(dblNewValue / 120 * ConvDegToRad) * objGear.dblPitchDiameter
-                Me.dblCenterDistanceExtension = dblCenterDist_BL_Backlash / Math.Tan(objGear.dblPressureAngle * ConvDegToRad) / 2
+                Dim dblCenterDist_BL_Backlash As Double = Math.Tan(dblNewValue / 120 * DegToRad) * objGear.dblPitchDiameter
+                Me.dblCenterDistanceExtension = dblCenterDist_BL_Backlash / Math.Tan(objGear.dblPressureAngle * DegToRad) / 2
             End If
         End Set
     End Property
@@ -746,7 +754,7 @@ Partial Public Class AssyPosition
                     ' atan(B / D) in degrees times 120, which is 60 * 2, gives arc minutes of the
                     ' angle B / (D / 2) at the pitch radius. Example: 0.00728 on a 2.0 pitch
                     ' diameter gives about 25.0 arc minutes.
-                    Return Math.Atan(Me.dblCenterDistanceExtensionBacklash / objGear.dblPitchDiameter) / ConvDegToRad * 120
+                    Return Math.Atan(Me.dblCenterDistanceExtensionBacklash / objGear.dblPitchDiameter) / DegToRad * 120
                 Else
                     Return 0
                 End If

@@ -1276,10 +1276,10 @@ Public Property strNotes() As String
         dblBoreChamfer *= sngK
         dblHubDiameterSide(1) *= sngK
         dblHubFilletSide(1) *= sngK
-        dblHubLengthSide(1) *= sngK
+        dblHubProjectionSide(1) *= sngK
         dblHubDiameterSide(2) *= sngK
         dblHubFilletSide(2) *= sngK
-        dblHubLengthSide(2) *= sngK
+        dblHubProjectionSide(2) *= sngK
     End Sub
 
     ''' <summary>
@@ -1610,7 +1610,7 @@ Public Property strNotes() As String
     ''' bore cut, a keyway cut and a pattern plane. The result is always in Inch units.
     ''' </summary>
     <Browsable(False)> _
-    Default Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, blnForDXF As Boolean) As PartFeaturesALL
+    Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, blnForDXF As Boolean) As PartFeaturesALL
         Get
             ' A full 360 degree turn, so each sketch is the half-section above the axis.
             Dim sngRevolveBy As Single = 360 'degrees
@@ -1664,7 +1664,7 @@ Public Property strNotes() As String
             PartCAD.HubRevolve1.Degrees = sngRevolveBy
             ' A positive hub length adds material. Zero or a negative length turns the revolve
             ' into a cut.
-            If dblHubLengthSide(1) > 0R Then
+            If dblHubProjectionSide(1) > 0R Then
                 PartCAD.HubRevolve1.IsCut = False
             Else
                 PartCAD.HubRevolve1.IsCut = True
@@ -1676,7 +1676,7 @@ Public Property strNotes() As String
             PartCAD.HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
             PartCAD.HubRevolve2.Name = "HubRevolve2"
             PartCAD.HubRevolve2.Degrees = sngRevolveBy
-            If dblHubLengthSide(2) > 0R Then
+            If dblHubProjectionSide(2) > 0R Then
                 PartCAD.HubRevolve2.IsCut = False
             Else
                 PartCAD.HubRevolve2.IsCut = True

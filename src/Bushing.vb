@@ -70,6 +70,12 @@ Public Class Bushing
     End Enum
 
     ''' <summary>
+    ''' The first of the lettered (QD) styles. From here on the bushing is drawn with a flange and
+    ''' hex cap screws; the numbered taper styles before it use set screws.
+    ''' </summary>
+    Public Const TD As MountingStyle = MountingStyle.B_Bushing_0_500_to_1_938_Bore
+
+    ''' <summary>
     ''' Default lets an instance be indexed as Bushing(style, inch). Browsable(False) keeps it out
     ''' of a PropertyGrid.
     ''' </summary>

@@ -11,8 +11,8 @@ Imports GearTrax.GearM
 Imports GearTrax.SolidWorksTools
 Imports GearTrax.RackCutterTeethBase
 Imports GearTrax.SolidWorksTypes
-Imports SldWorks = SolidWorks.Interop.sldworks
-Imports SWConst = SolidWorks.Interop.swconst
+Imports SldWorks
+Imports SwConst
 Imports SWCmSpace = SolidWorks.Interop.swcommands
 
 Partial Module CadRoutines

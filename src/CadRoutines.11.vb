@@ -165,6 +165,93 @@ Partial Module CadRoutines
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' The name of plane 1 (Front), 2 (Top) or 3 (Right) of the part or assembly, as SetPlaneNames
+    ''' read it from the document. Any other number gives "".
+    ''' </summary>
+    Function strPlane(ByVal objDoc As Object, ByVal intPlane As Integer) As String
+        Dim blnAssembly As Boolean = TypeOf objDoc Is SldWorks.AssemblyDoc
+        Select Case intPlane
+            Case 1
+                Return If(blnAssembly, strFrontPlaneAssy, strFrontPlanePart)
+            Case 2
+                Return If(blnAssembly, strTopPlaneAssy, strTopPlanePart)
+            Case 3
+                Return If(blnAssembly, strRightPlaneAssy, strRightPlanePart)
+        End Select
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Reads the names of the first three planes of a new document (Front, Top, Right; they differ
+    ''' with the language of the CAD program). A document with fewer planes keeps the old names.
+    ''' </summary>
+    Private Sub SetPlaneNames(ByVal objDoc As Object, ByVal blnAssembly As Boolean)
+        Dim strNames(2) As String
+        Dim intPlane As Integer = 0
+        Dim objFeature As Object = objDoc.FirstFeature
+        Do While objFeature IsNot Nothing And intPlane < 3
+            If objFeature.GetTypeName = "RefPlane" Then
+                strNames(intPlane) = objFeature.Name
+                intPlane += 1
+            End If
+            objFeature = objFeature.GetNextFeature
+        Loop
+        If intPlane < 3 Then Exit Sub
+        If blnAssembly Then
+            strFrontPlaneAssy = strNames(0) : strTopPlaneAssy = strNames(1) : strRightPlaneAssy = strNames(2)
+        Else
+            strFrontPlanePart = strNames(0) : strTopPlanePart = strNames(1) : strRightPlanePart = strNames(2)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The origin point of the part, selected by name like a plane in GetPlaneObjectByName.
+    ''' Nothing when it cannot be selected.
+    ''' </summary>
+    Function GetOrigin(ByVal objCadPart As Object) As Object
+        Dim objOrigin As Object = Nothing
+        objCadPart.ClearSelection()
+        If objCadPart.SelectByID(strPoint1atOriginPart, "EXTSKETCHPOINT", 0, 0, 0) = True Then
+            objOrigin = objCadPart.SelectionManager.GetSelectedObject2(1)
+        End If
+        objCadPart.ClearSelection()
+        Return objOrigin
+    End Function
+
+    ''' <summary>
+    ''' Closes any open sketch and opens a new one on objPlane, or on the plane mPlane names when
+    ''' objPlane is Nothing, and returns it. With ciPlaneFront and ciTop, objPlane is the sketch
+    ''' already open in the part (CreateToothEntitiesOnly), and the entities go into it.
+    ''' </summary>
+    Private Function InsertNewSketch(ByVal objCadPart As Object, ByVal mPlane As PartFeaturesALL.PlanesCI, ByVal objPlane As Object) As Object
+        If (mPlane = PartFeaturesALL.PlanesCI.ciPlaneFront Or mPlane = PartFeaturesALL.PlanesCI.ciTop) And objPlane IsNot Nothing Then Return objPlane
+        DeactivateSketch(objCadPart)
+        objCadPart.ClearSelection()
+        If objPlane Is Nothing Then
+            objCadPart.SelectByID(strPlane(objCadPart, mPlane), "PLANE", 0, 0, 0)
+        Else
+            objPlane.Select(True)
+        End If
+        objCadPart.InsertSketch2(True)
+        objCadPart.ClearSelection()
+        Return objCadPart.GetActiveSketch2
+    End Function
+
+    ''' <summary>
+    ''' Closes the sketch open in the part; does nothing when none is open.
+    ''' </summary>
+    Private Sub DeactivateSketch(ByVal objCadPart As Object)
+        If objCadPart.GetActiveSketch2 IsNot Nothing Then objCadPart.InsertSketch2(True)
+    End Sub
+
+    ''' <summary>
+    ''' The name of the last feature in the part's feature tree.
+    ''' </summary>
+    Private Function GetLastSWFeature(ByVal objCadPart As Object) As String
+        Return objCadPart.FeatureByPositionReverse(0).Name
+    End Function
+
     Private Function RevolveSketchCI(ByVal objPartCAD As Object,
                                      ByVal objSketch As Object,
                                      ByVal Axis As Object,

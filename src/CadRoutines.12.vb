@@ -174,7 +174,16 @@ Partial Module CadRoutines
 
     End Function
 
-    Public Function CreateDoubleEnvelopingHOB(ByVal myCAD As Object, ByVal objCadPart As Object, ByVal colGuideCurves As GuideCurveSetCI, ByVal mUnits As Double, ByVal RotateRad As Single) As Collection
+    ''' <summary>
+    ''' The thread of a duplex or double-enveloping worm, cut by sweeping the tooth sketch along the
+    ''' guide curves of the set like the hob below (the two worms differ only in their curves). It is
+    ''' a cut when the set's IsCut is True.
+    ''' </summary>
+    Private Function CreateToothCutByGuideCurves(ByVal myCAD As Object, ByVal objCadPart As Object, ByVal colGuideCurves As GuideCurveSetCI, ByVal mUnits As Double, ByVal RotateRad As Single, ByVal blnDuplex As Boolean) As Collection
+        Return CreateDoubleEnvelopingHOB(myCAD, objCadPart, colGuideCurves, mUnits, RotateRad, colGuideCurves.IsCut)
+    End Function
+
+    Public Function CreateDoubleEnvelopingHOB(ByVal myCAD As Object, ByVal objCadPart As Object, ByVal colGuideCurves As GuideCurveSetCI, ByVal mUnits As Double, ByVal RotateRad As Single, Optional ByVal blnCut As Boolean = False) As Collection
         Dim myHOBCollection As Collection
         myHOBCollection = New Collection
 
@@ -325,7 +334,7 @@ Partial Module CadRoutines
         Dim mySwMang As Object
         Dim myTsweep1, myTsweepDef1 As Object
         mySwMang = swModel.FeatureManager
-        myTsweepDef1 = mySwMang.CreateDefinition(swFmSweep)
+        myTsweepDef1 = mySwMang.CreateDefinition(If(blnCut, swFmSweepCut, swFmSweep))
 
 
         myTsweepDef1.AdvancedSmoothing = False

@@ -25,6 +25,48 @@ Partial Module CadRoutines
         Return Nothing
 
     End Function
+    ''' <summary>
+    ''' Like CreateGuideCurveCI, for points given as the rows (X, Y, Z) of arrayPoints. True when the
+    ''' curve was made; fewer than two points make no curve.
+    ''' </summary>
+    Function CreateGuideCurve(ByVal objCadPart As Object, ByVal arrayPoints(,) As Double, ByVal mUnits As Double, ByVal myName As String) As Boolean
+
+        If arrayPoints.GetLength(0) < 2 Then Return False
+        frmGearTrax.DrawStatusText("Creating guide curve: " & myName)
+        objCadPart.ClearSelection()
+        objCadPart.InsertCurveFileBegin()
+        For i As Integer = 0 To arrayPoints.GetUpperBound(0)
+            objCadPart.InsertCurveFilePoint(arrayPoints(i, 0) * mUnits, arrayPoints(i, 1) * mUnits, arrayPoints(i, 2) * mUnits)
+        Next
+        If objCadPart.InsertCurveFileEnd = False Then Return False
+        objCadPart.SelectedFeatureProperties(0, 0, 0, 0, 0, 0, 0, 1, 0, myName)
+        Return True
+
+    End Function
+    ''' <summary>
+    ''' Lofts through the sketches of colSketches in their order, guided by the curve strGuideCurve
+    ''' when that is not "", as a cut or a boss. Returns the loft feature named strName, or Nothing.
+    ''' </summary>
+    Function InsertLoft(ByVal objCadPart As Object, ByVal colSketches As Collection, ByVal strName As String, ByVal blnIsCut As Boolean, ByVal strGuideCurve As String) As Object
+
+        frmGearTrax.DrawStatusText("Creating loft: " & strName)
+        Dim objLoft As Object
+        objCadPart.ClearSelection2(True)
+        ' Mark 1 makes a selection a loft profile and mark 2 a guide curve.
+        For Each objSketch As Object In colSketches
+            If objSketch IsNot Nothing Then objCadPart.Extension.SelectByID2(objSketch.Name, "SKETCH", 0, 0, 0, True, 1, Nothing, 0)
+        Next
+        If strGuideCurve <> "" Then objCadPart.Extension.SelectByID2(strGuideCurve, "REFERENCECURVES", 0, 0, 0, True, 2, Nothing, 0)
+        If blnIsCut = True Then
+            objLoft = objCadPart.FeatureManager.InsertCutBlend(False, True, False, 1, 0, 0, False, 0, 0, 0, True, True)
+        Else
+            objLoft = objCadPart.FeatureManager.InsertProtrusionBlend(False, True, False, 1, 0, 0, 1, 1, True, True, False, 0, 0, 0, True, True, True)
+        End If
+        If objLoft IsNot Nothing And strName <> "" Then objLoft.Name = strName
+        objCadPart.ClearSelection2(True)
+        Return objLoft
+
+    End Function
     Function CreateSplineCI(ByVal objCadPart As Object, ByVal objSketch As Object, _
             ByVal intSplineNumber As Short, ByVal dblSimplify As Double, ByVal myArray() As Double, ByVal mUnits As Double, _
             ByVal Is2d As Boolean, ByVal Construction As Boolean, ByVal Fixed As Boolean, ByVal RotateRad As Single) As Object

@@ -356,6 +356,24 @@ Partial Module CadRoutines
         objCad.CloseDoc(strName)
         Return True
     End Function
+    ''' <summary>
+    ''' Opens a new part from the part template, like StartNewAssembly, and reads its plane names.
+    ''' Nothing when no part can be opened; the caller reports that and sets the part's units.
+    ''' </summary>
+    Public Function StartNewPart(ByVal objCAD As SldWorks.SldWorks, myUnits As String) As Object
+        Dim strTempFileName As String = objOptions.strTemplateFilePart
+
+        If strTempFileName = "" Then
+            strTempFileName = objCAD.GetDocumentTemplate(swDocumentTypes_e.swDocPART, "", 0, 0, 0)
+        ElseIf Not DetermineIfFileExists(strTempFileName) Then
+            MessageBox.Show("Can not find user specified template, attempting to use default template.", "GearTrax", MessageBoxButtons.OK)
+            strTempFileName = objCAD.GetDocumentTemplate(swDocumentTypes_e.swDocPART, "", 0, 0, 0)
+        End If
+
+        Dim objPart As Object = objCAD.NewDocument(strTempFileName, 0, 0, 0)
+        If objPart IsNot Nothing Then SetPlaneNames(objPart, False)
+        Return objPart
+    End Function
     Public Function StartNewAssembly(ByVal objCAD As SldWorks.SldWorks, myUnits As String) As Object
         Dim strTempFileName As String = "", strNewName As String = ""
         Dim blnIsAnAssembly As Boolean = False

@@ -88,6 +88,48 @@ Partial Module CadRoutines
 
     End Sub
 
+    ''' <summary>
+    ''' One-entity relations (Fixed, Horizontal, Vertical) and two-entity relations (Coincident, Equal,
+    ''' Parallel, Colinear), added like the ones above.
+    ''' </summary>
+    Private Sub ConstraintFixedCI(objPart As Object, objSketchAI As Object, objEntity1 As Object)
+        ConstraintCI(objPart, "sgFIXED", objEntity1)
+    End Sub
+    Private Sub ConstraintHorizontalCI(objPart As Object, objSketchAI As Object, objEntity1 As Object)
+        ConstraintCI(objPart, "sgHORIZONTAL2D", objEntity1)
+    End Sub
+    Private Sub ConstraintVerticalCI(objPart As Object, objSketchAI As Object, objEntity1 As Object)
+        ConstraintCI(objPart, "sgVERTICAL2D", objEntity1)
+    End Sub
+    Private Sub ConstraintCoincidentCI(objPart As Object, objSketchAI As Object, objEntity1 As Object, objEntity2 As Object)
+        If objEntity2 Is Nothing Then Exit Sub
+        ConstraintCI(objPart, "sgCOINCIDENT", objEntity1, objEntity2)
+    End Sub
+    Private Sub ConstraintEqualCI(objPart As Object, objSketchAI As Object, objEntity1 As Object, objEntity2 As Object)
+        If objEntity2 Is Nothing Then Exit Sub
+        ConstraintCI(objPart, "sgSAMELENGTH", objEntity1, objEntity2)
+    End Sub
+    Private Sub ConstraintParallelCI(objPart As Object, objSketchAI As Object, objEntity1 As Object, objEntity2 As Object)
+        If objEntity2 Is Nothing Then Exit Sub
+        ConstraintCI(objPart, "sgPARALLEL", objEntity1, objEntity2)
+    End Sub
+    Private Sub ConstraintColinearCI(objPart As Object, objSketchAI As Object, objEntity1 As Object, objEntity2 As Object)
+        If objEntity2 Is Nothing Then Exit Sub
+        ConstraintCI(objPart, "sgCOLINEAR", objEntity1, objEntity2)
+    End Sub
+    Private Sub ConstraintCI(objPart As Object, strRelation As String, objEntity1 As Object, Optional objEntity2 As Object = Nothing)
+        'Use Late binding and verify components are proper objects (not numbers)
+
+        If objEntity1 Is Nothing Then Exit Sub
+
+        objPart.ClearSelection()
+        objEntity1.Select(True)
+        If objEntity2 IsNot Nothing Then objEntity2.Select(True)
+        objPart.SketchAddConstraints(strRelation)
+        objPart.ClearSelection()
+
+    End Sub
+
 #End Region
 
 #Region " DIMENSIONING "
@@ -329,6 +371,23 @@ ErrReturn:
 
         End Try
 
+    End Sub
+    ''
+    ''' <summary>
+    ''' Puts back the two preferences SaveStates switched off and ends the command and the direct
+    ''' entry SaveStates started. Errors are ignored as in SaveStates.
+    ''' </summary>
+    Public Sub RestoreStates(objCAD As Object, objCadPart As Object)
+        Try
+            objCAD.SetUserPreferenceToggle(swUserPreferenceToggle_e.swInputDimValOnCreate, m_blnInputDim)
+            objCAD.SetUserPreferenceToggle(swUserPreferenceToggle_e.swFullyConstrainedSketchMode, m_blnFullyConstrainedSketchMode)
+            If swRevisionNumber(objCAD) > 14 Then
+                objCAD.CommandInProgress = False
+            End If
+            If objCadPart IsNot Nothing Then objCadPart.SetAddToDB(False)
+        Catch ex As Exception
+
+        End Try
     End Sub
     ''
     Public Sub ReBuildPart(objCAD As Object, objCadPart As Object)

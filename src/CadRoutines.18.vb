@@ -335,6 +335,224 @@ Partial Module CadRoutines
     End Sub
 
 
+    ''' <summary>
+    ''' Mates two sprockets or pulleys on one belt or chain, placed like AddCadGearMates by the X and Y
+    ''' offsets and the plane distance. The gear mate is flipped, because a belt turns both wheels
+    ''' the same way.
+    ''' </summary>
+    Public Sub AddCadBeltOrChainMates(objAssy As Object, dblTeeth1 As Double, dblTeeth2 As Double, XDistanceMeters As Double, YDistanceMeters As Double, PlaneDistanceMeters As Double, strPart1 As String, strTrailer1 As String, strPart2 As String, strTrailer2 As String)
+        Dim result As Boolean
+        Dim myMate As Object
+        Dim swAssy As AssemblyDoc
+        Dim swModel As ModelDoc2
+        Dim swApp As SldWorks.SldWorks
+        Dim intErrorCode As Long
+
+        My.Forms.frmGearTrax.DrawStatusText("Adding belt or chain mates")
+
+        strPart1 = strPart1 + strTrailer1
+        strPart2 = strPart2 + strTrailer2
+        swAssy = objAssy
+
+        swApp = GetCAD()
+        swModel = swApp.IActiveDoc2
+        If swModel Is Nothing Then Return
+
+        swApp.ActiveDoc.ActiveView.FrameState = 1
+        swAssy.ClearSelection2(True)
+
+        'AXIS OF THE FIRST WHEEL FROM THE TOP AND THE RIGHT PLANES
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart1, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 2), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(5, 0, YDistanceMeters < 0, Math.Abs(YDistanceMeters), Math.Abs(YDistanceMeters), Math.Abs(YDistanceMeters), 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart1, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 3), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(5, 0, XDistanceMeters <= 0, Math.Abs(XDistanceMeters), Math.Abs(XDistanceMeters), Math.Abs(XDistanceMeters), 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        'FRONT PLANES TOGETHER OR APART BY THE PLANE DISTANCE
+        result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" & strPart1, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" & strPart2, "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        If PlaneDistanceMeters = 0 Then
+            myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        Else
+            myMate = swAssy.AddMate2(5, 0, PlaneDistanceMeters > 0, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        End If
+        swAssy.ClearSelection2(True)
+
+        'GEAR MATE BETWEEN THE TWO AXES, TURNING THE SAME WAY
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart1, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart2, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(10, -1, True, 0.001, 0#, 0#, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+    End Sub
+
+    ''' <summary>
+    ''' Mates a worm wheel to its worm (the worm is placed by AddCadNoneMate), written like
+    ''' AddCadHelicalToWormMates: the wheel stands across the worm at the center distance, the wheel
+    ''' is turned by sngRotationRAD and the worm by sngMoveRAD into mesh (for positioning only), and a
+    ''' gear mate links them in the ratio of teeth to threads, reversed for a left hand set.
+    ''' </summary>
+    Public Sub AddCadWormsMates(objAssy As Object, intTeeth As Integer, intThreads As Integer, Direction As WormGearSet.Direction, CenterDistanceMeters As Double, sngRotationRAD As Single, sngMoveRAD As Single, strWheel As String, strWorm As String)
+        Dim result As Boolean
+        Dim myMate As Object
+        Dim swAssy As AssemblyDoc
+        Dim swModel As ModelDoc2
+        Dim swApp As SldWorks.SldWorks
+        Dim intErrorCode As Long
+
+        My.Forms.frmGearTrax.DrawStatusText("Adding worm mates")
+
+        swAssy = objAssy
+        swApp = GetCAD()
+        swModel = swApp.IActiveDoc2
+        If swModel Is Nothing Then Return
+
+        swApp.ActiveDoc.ActiveView.FrameState = 1
+        swAssy.ClearSelection2(True)
+
+        'WHEEL FRONT PLANE ON THE ASSEMBLY RIGHT PLANE, ITS AXIS ON THE FRONT PLANE
+        result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" & strWheel, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 3), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strWheel, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 1), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        'CENTER DISTANCE FROM THE TOP PLANE, WHICH HOLDS THE WORM AXIS
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strWheel, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 2), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(5, 0, True, Math.Abs(CenterDistanceMeters), Math.Abs(CenterDistanceMeters), Math.Abs(CenterDistanceMeters), 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        'TURN THE WHEEL AND THE WORM INTO MESH, FOR POSITIONING ONLY
+        result = swModel.Extension.SelectByID2(strRightPlanePart + "@" + strWheel, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 1), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate3(6, 0, True, 0, 0, 0, 0.001, 0.001, Math.Abs(sngRotationRAD), Math.Abs(sngRotationRAD), Math.Abs(sngRotationRAD), True, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2(strRightPlanePart + "@" + strWorm, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 3), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate3(6, 0, True, 0, 0, 0, 0.001, 0.001, Math.Abs(sngMoveRAD), Math.Abs(sngMoveRAD), Math.Abs(sngMoveRAD), True, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        'GEAR MATE: ONE WHEEL TURN PER TEETH/THREADS WORM TURNS
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strWheel, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strWorm, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(10, -1, Direction <> WormGearSet.Direction.Right_Hand, 0.001, 0#, 0#, intTeeth / 1000, intThreads / 1000, 0.001, 0.5235987755983, 0.5235987755983, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+    End Sub
+
+    ''' <summary>
+    ''' Puts the nut on the screw: axes and front planes together, then a screw mate that moves the
+    ''' nut one lead (pitch × starts, in meters) per turn.
+    ''' </summary>
+    Public Sub AddCadAcmeNutMates(objAssy As Object, objACME As ACMEScrewThreadSet, strScrew As String, strNut As String)
+        Dim result As Boolean
+        Dim myMate As Object
+        Dim swAssy As AssemblyDoc
+        Dim swModel As ModelDoc2
+        Dim swApp As SldWorks.SldWorks
+        Dim intErrorCode As Long
+        Dim dblLeadMeters As Double = objACME.dblPitch * objACME.intStarts * CadScale(objACME, CadUnits.ciM)
+
+        My.Forms.frmGearTrax.DrawStatusText("Adding screw mates")
+
+        swAssy = objAssy
+        swApp = GetCAD()
+        swModel = swApp.IActiveDoc2
+        If swModel Is Nothing Then Return
+
+        swApp.ActiveDoc.ActiveView.FrameState = 1
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strNut, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strScrew, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" & strNut, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" & strScrew, "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate3(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, True, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strNut, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strScrew, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate3(swMateType_e.swMateScrew, -1, objACME.Hand_Direction <> ACMEScrewThreadSet.Direction.Right_Hand, dblLeadMeters, 0, 0, 1, 1, 0, 0, 0, False, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+    End Sub
+
+    ''' <summary>
+    ''' Mates a cycloidal disc (strPart1) inside its pin ring or internal lobes (strPart2): the ring
+    ''' on the assembly axis, the disc beside it with its axis off by the eccentric radius (in
+    ''' inches), front planes together, and a gear mate in the ratio of the two tooth counts.
+    ''' </summary>
+    Public Sub AddCadCycloidalMates(objAssy As Object, objCS As CycloidalSet, strPart1 As String, strPart2 As String, intTeeth1 As Short, intTeeth2 As Short, dblEccentricRadius As Double)
+        Dim result As Boolean
+        Dim myMate As Object
+        Dim swAssy As AssemblyDoc
+        Dim swModel As ModelDoc2
+        Dim swApp As SldWorks.SldWorks
+        Dim intErrorCode As Long
+        Dim dblEccentricMeters As Double = dblEccentricRadius * 0.0254
+
+        My.Forms.frmGearTrax.DrawStatusText("Adding cycloidal mates")
+
+        swAssy = objAssy
+        swApp = GetCAD()
+        swModel = swApp.IActiveDoc2
+        If swModel Is Nothing Then Return
+
+        swApp.ActiveDoc.ActiveView.FrameState = 1
+        swAssy.ClearSelection2(True)
+
+        'RING ON THE ASSEMBLY AXIS
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart2, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 2), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart2, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 3), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        'DISC AXIS OFF THE TOP PLANE BY THE ECCENTRIC RADIUS, ON THE RIGHT PLANE
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart1, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 2), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        If dblEccentricMeters = 0 Then
+            myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        Else
+            myMate = swAssy.AddMate2(5, 0, False, Math.Abs(dblEccentricMeters), Math.Abs(dblEccentricMeters), Math.Abs(dblEccentricMeters), 1, 1, 0, 0, 0, intErrorCode)
+        End If
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart1, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strPlane(objAssy, 3), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" & strPart1, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" & strPart2, "PLANE", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart1, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
+        result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart2, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
+        myMate = swAssy.AddMate2(10, -1, False, 0.001, 0#, 0#, intTeeth1 / 1000, intTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, intErrorCode)
+        swAssy.ClearSelection2(True)
+
+    End Sub
+
+
 #End Region
 
 End Module

@@ -61,11 +61,11 @@ Partial Module CadRoutines
         ' flip True, and a negative one is passed unchanged with flip False. Zero makes a
         ' coincident mate instead of a distance mate.
         If PlaneDistanceMeters = 0 Then
-            swMate2 = swAssy.AddMate2(swConst.swMateCOINCIDENT, swConst.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swMate2 = swAssy.AddMate2(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
         ElseIf PlaneDistanceMeters > 0 Then
-            swAssy.AddMate2(swConst.swMateDISTANCE, swConst.swMateAlignALIGNED, True, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, True, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
         Else
-            swAssy.AddMate2(swConst.swMateDISTANCE, swConst.swMateAlignALIGNED, False, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
         End If
 
         ' Clearing between mates keeps the entities of one mate out of the next.
@@ -76,7 +76,7 @@ Partial Module CadRoutines
         ' The cycloid axis is placed on carrier Axis2, while the gear mate below uses Axis1 of
         ' strPart2.
         boolstatus = swModel.Extension.SelectByID2("Axis2@" & strCarrier, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
-        swMate2 = swAssy.AddMate3(swConst.swMateCOINCIDENT, swConst.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
+        swMate2 = swAssy.AddMate3(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
 
         swAssy.ClearSelection2(True)
 
@@ -92,7 +92,7 @@ Partial Module CadRoutines
 
         ' Both tooth counts are divided by the same 1000, so the gear ratio is unchanged. For
         ' example, 20 and 60 teeth give 0.02 and 0.06, still a 1:3 ratio.
-        swMate2 = swAssy.AddMate2(swConst.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
+        swMate2 = swAssy.AddMate2(swMateType_e.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
 
     End Sub
 
@@ -187,7 +187,7 @@ Partial Module CadRoutines
             boolstatus = swModel.Extension.SelectByID2(strCarrier, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
 
 
-            swMate2 = swAssy.AddMate3(swConst.swMateCOINCIDENT, swConst.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
+            swMate2 = swAssy.AddMate3(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
 
 
             ' Clear selected part or assembly
@@ -252,11 +252,11 @@ Partial Module CadRoutines
         ' Same sign rule as in the cycloid routine, but the zero case here uses the closest
         ' alignment rather than aligned.
         If PlaneDistanceMeters = 0 Then
-            swMate2 = swAssy.AddMate3(swConst.swMateCOINCIDENT, swConst.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
+            swMate2 = swAssy.AddMate3(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
         ElseIf PlaneDistanceMeters > 0 Then
-            swAssy.AddMate2(swConst.swMateDISTANCE, swConst.swMateAlignALIGNED, True, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, True, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
         Else
-            swAssy.AddMate2(swConst.swMateDISTANCE, swConst.swMateAlignALIGNED, False, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
         End If
 
         ' MATE GEAR************
@@ -265,9 +265,9 @@ Partial Module CadRoutines
         boolstatus = swModel.Extension.SelectByID2("Axis1@" & strSun, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
         ' The two branches differ only in the alignment argument: 1 for a ring gear, -1 otherwise.
         If Not isRing Then
-            swMate2 = swAssy.AddMate2(swConst.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
+            swMate2 = swAssy.AddMate2(swMateType_e.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
         Else
-            swMate2 = swAssy.AddMate2(swConst.swMateGEAR, 1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
+            swMate2 = swAssy.AddMate2(swMateType_e.swMateGEAR, 1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
         End If
         swAssy.ClearSelection2(True)
 
@@ -321,7 +321,7 @@ Partial Module CadRoutines
         ' The carrier axis number here is intPlanet + 2, so intPlanet 1 selects Axis3. That is one
         ' higher than the axis AddCadPlanet1ToCarrierMate picks for the same planet number.
         boolstatus = swModel.Extension.SelectByID2("Axis" & (2 + intPlanet).ToString & "@" & strCarrier, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
-        swMate2 = swAssy.AddMate3(swConst.swMateCOINCIDENT, swConst.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
+        swMate2 = swAssy.AddMate3(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
         ' Clear selected part or assembly
         swAssy.ClearSelection2(True)
 
@@ -331,11 +331,11 @@ Partial Module CadRoutines
         ' Same sign rule as above. Here the upper and lower distance limits are also set to the
         ' distance itself.
         If PlaneDistanceMeters = 0 Then
-            swMate2 = swAssy.AddMate3(swConst.swMateCOINCIDENT, swConst.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
+            swMate2 = swAssy.AddMate3(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
         ElseIf PlaneDistanceMeters > 0 Then
-            swAssy.AddMate2(swConst.swMateDISTANCE, swConst.swMateAlignALIGNED, True, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, True, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, longstatus)
         Else
-            swAssy.AddMate2(swConst.swMateDISTANCE, swConst.swMateAlignALIGNED, False, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, longstatus)
         End If
         ' Clear selected part or assembly
         swAssy.ClearSelection2(True)
@@ -345,7 +345,7 @@ Partial Module CadRoutines
         boolstatus = swModel.Extension.SelectByID2(strTopPlanePart & "@" & strPlanet, "PLANE", 0, 0, 0, True, 0, Nothing, 0)
         ' Together with the axis and front-plane mates, this coincident top-plane mate keeps the
         ' new shaft from turning about its axis relative to the other shaft.
-        swMate2 = swAssy.AddMate3(swConst.swMateCOINCIDENT, swConst.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
+        swMate2 = swAssy.AddMate3(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, False, longstatus)
 
     End Sub
     ' ***************************************************************************
@@ -443,7 +443,7 @@ Partial Module CadRoutines
             ' ForPositioningOnly is True here, so this distance mate only moves the ring into
             ' place and is not kept. The FixComponent call that follows is what holds the ring
             ' there, so the two steps must stay in this order.
-            swAssy.AddMate3(swConst.swMateDISTANCE, swConst.swMateAlignALIGNED, False, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, True, longstatus)
+            swAssy.AddMate3(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, True, longstatus)
 
         End If
         swAssy.ClearSelection2(True)
@@ -460,7 +460,7 @@ Partial Module CadRoutines
             ' MATE GEAR with gear.
             boolstatus = swModel.Extension.SelectByID2("Axis1@" & strPart1, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
             boolstatus = swModel.Extension.SelectByID2("Axis1@" & strPart2, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
-            swMate2 = swAssy.AddMate2(swConst.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
+            swMate2 = swAssy.AddMate2(swMateType_e.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
 
         Else
 
@@ -470,7 +470,7 @@ Partial Module CadRoutines
             boolstatus = swModel.Extension.SelectByID2(strTopPlanePart & "@" & strPart1, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
             boolstatus = swModel.Extension.SelectByID2(strTopPlaneAssy, "PLANE", 0, 0, 0, True, 0, Nothing, 0)
 
-            swMate2 = swAssy.AddMate2(swConst.swMateCOINCIDENT, swConst.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swMate2 = swAssy.AddMate2(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
 
         End If
 
@@ -533,7 +533,7 @@ Partial Module CadRoutines
             ' MATE GEAR with gear.
             boolstatus = swModel.Extension.SelectByID2("Axis1@" & strPart1, "AXIS", 0, 0, 0, False, 0, Nothing, 0)
             boolstatus = swModel.Extension.SelectByID2("Axis1@" & strPart2, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
-            swMate2 = swAssy.AddMate2(swConst.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
+            swMate2 = swAssy.AddMate2(swMateType_e.swMateGEAR, -1, False, 0.001, 0, 0, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, longstatus)
 
         End If
 

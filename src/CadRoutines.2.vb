@@ -111,7 +111,7 @@ Partial Friend Module CadRoutines
         Dim dblCADScale As Double
         ' Every sketch, extrude, plane offset and pattern radius below is multiplied by this
         ' scale.
-        dblCADScale = CadScale(S, ciM)
+        dblCADScale = CadScale(S, CadUnits.ciM)
         '##################################################################################################
         '#                                       START NEW DRAWING                                        #
         '##################################################################################################

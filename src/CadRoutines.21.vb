@@ -442,7 +442,7 @@ Module CadRoutines
             ' A gage model stores the gage enum name as ProductType instead of "SplineExternal".
             ' ProductType therefore tells a plain spline part apart from each gage part.
             Select Case objMainSplineEX.Spline_Gages_EXT
-                Case = SplineExternal.CADCreatingGoNoGo.none
+                Case = SplineExternal.CADCreatingGoNoGo.NotCreatingGoNoGo
                     SetCustomInfo(objCadPart, PreString & "ProductType", "str", "SplineExternal", 0, Action)
                 Case Else
                     SetCustomInfo(objCadPart, PreString & "ProductType", "str", objMainSplineEX.Spline_Gages_EXT.ToString, 0, Action)
@@ -522,7 +522,7 @@ Module CadRoutines
             ' A plug-gage model stores the gage enum name as ProductType instead of
             ' "SplineInternal".
             Select Case objMainSplineInt.Spline_Gages_INT
-                Case = SplineInternal.CADCreatingGoNoGo.none
+                Case = SplineInternal.CADCreatingGoNoGo.NotCreatingGoNoGo
                     SetCustomInfo(objCadPart, PreString & "ProductType", "str", "SplineInternal", 0, Action)
                 Case Else
                     SetCustomInfo(objCadPart, PreString & "ProductType", "str", objMainSplineInt.Spline_Gages_INT.ToString, 0, Action)

@@ -339,7 +339,7 @@ Partial Module CadRoutines
                 strComment = strComment & vbCrLf & "Backlash " & .Backlash.ToString
                 strComment = strComment & vbCrLf & "Addendum Modification Coefficient " & .Addendum_Modification_Coefficient.ToString
                 strComment = strComment & vbCrLf & "Helix Angle " & .Helix_Angle.ToString
-                If .Crowning_Type <> Involute.Crowning.No_Crowning Then
+                If .Crowning_Type <> Spur.Crowning.None Then
                     strComment = strComment & vbCrLf & "Crowning Type " & .Crowning_Type.ToString
                     strComment = strComment & vbCrLf & "Crowning Drop " & .Crowning_Drop.ToString
                 End If
@@ -393,7 +393,7 @@ Partial Module CadRoutines
                 strComment = strComment & vbCrLf & "Standard " & .Standard.ToString
                 If (.Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 _
                     Or .Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989) _
-                    And objSplineEXT.Spline_Gages_EXT <> SplineExternal.SplineGages_EXT.None Then
+                    And objSplineEXT.Spline_Gages_EXT <> SplineExternal.CADCreatingGoNoGo.NotCreatingGoNoGo Then
                     strComment = strComment & vbCrLf & objSplineEXT.Spline_Gages_EXT.ToString
                 End If
                 ' Only ANSI B92.1 records diametral pitch. Every other standard, ANSI B92.2M
@@ -417,7 +417,7 @@ Partial Module CadRoutines
                 strComment = strComment & vbCrLf & "Standard " & .Standard.ToString
                 If (.Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 _
                     Or .Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989) _
-                    And objSplineINT.Spline_Gages_INT <> SplineInternal.SplineGages_INT.None Then
+                    And objSplineINT.Spline_Gages_INT <> SplineInternal.CADCreatingGoNoGo.NotCreatingGoNoGo Then
                     strComment = strComment & vbCrLf & objSplineINT.Spline_Gages_INT.ToString
                 End If
                 If .Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 Then

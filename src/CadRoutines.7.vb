@@ -3,8 +3,8 @@ Imports GearTrax.CadRoutines
 Imports GearTrax.PartFeaturesALL
 Imports GearTrax.WireFeatures
 Imports GearTrax.DrawingsFeatures
-Imports SolidWorks.Interop.sldworks
-Imports SolidWorks.Interop.swconst
+Imports SldWorks
+Imports SwConst
 Imports SolidWorks.Interop.swpublished
 Imports System.Data.OleDb
 

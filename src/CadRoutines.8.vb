@@ -46,8 +46,8 @@ Partial Module CadRoutines
     '2D sketch feature
     Public Function DrawSketch(ByVal objPart As Object, ByVal Col As Collection,
      ByVal mPlane As PartFeaturesALL.PlanesCI, ByVal objPlane As Object, ByRef objRevolveEntity As Object,
-     ByVal strName As String, ByVal mAxis As LineCI, ByVal mUnits As Double,
-     ByVal RotateRad As Single, ByVal blnInternal As Boolean) As Object
+     Optional ByVal strName As String = "", Optional ByVal mAxis As LineCI = Nothing, Optional ByVal mUnits As Double = 1,
+     Optional ByVal RotateRad As Single = 0, Optional ByVal blnInternal As Boolean = False) As Object
         'Purpose: Takes a collection of entities and draws them in the appropriate sketch
 
 

@@ -1,8 +1,8 @@
 #Region " Imports "
 
 Imports System.Math
-Imports SolidWorks.Interop.swconst
-Imports SolidWorks.Interop.sldworks
+Imports SwConst
+Imports SldWorks
 Imports SolidWorks.Interop.swpublished
 Imports SolidWorks.Interop.SolidEdgeFrameworkSupport
 Imports swpublished

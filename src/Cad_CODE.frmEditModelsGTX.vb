@@ -1,3 +1,4 @@
+Imports SwConst
 Partial Public Class frmCadEditModelsGTX
     Inherits System.Windows.Forms.Form
 
@@ -37,11 +38,11 @@ Partial Public Class frmCadEditModelsGTX
                         ' Minor Diameter is controlled by an equation
                     End Try
                     ' This value is stored whether or not the parameter above could be written.
-                    objCadEditPart.Item("Minor Diameter") = mySplineINT.Diameter_Minor_Minimum
+                    objCadEditPart.CustomInfo("Minor Diameter") = mySplineINT.Diameter_Minor_Minimum
                     ' The stored name is read before the rename and used to select the feature. It
                     ' is then replaced by the new name so the next edit can find the renamed
                     ' feature again.
-                    Dim myBaseFeatureName As String = objCadEditPart.Item("BaseFeatureName") ' This will tell me which feature to modify 
+                    Dim myBaseFeatureName As String = objCadEditPart.CustomInfo("BaseFeatureName") ' This will tell me which feature to modify 
                     Dim myFaceWidth As Double = objPartCI.dblFaceWidth
                     Try
                         objCadEditPart.Parameter("D1@" & myBaseFeatureName).SystemValue = myFaceWidth * myFactor
@@ -51,8 +52,8 @@ Partial Public Class frmCadEditModelsGTX
                     Dim myNewName As String = mySplineINT.Pitch_Diametral & " Diametral Pitch, " & mySplineINT.Diameter_Pitch & " P.D."
                     objCadEditPart.Extension.SelectByID2(myBaseFeatureName, "BODYFEATURE", 0, 0, 0, True, 0, Nothing, 1)
                     blnSelected = objCadEditPart.SelectedFeatureProperties(0, 0, 0, 0, 0, 0, 0, True, False, myNewName)
-                    objCadEditPart.Item("BaseFeatureName") = myNewName
-                    objCadEditPart.Item("Internal Spline Length") = mySplineINT.Face_Width
+                    objCadEditPart.CustomInfo("BaseFeatureName") = myNewName
+                    objCadEditPart.CustomInfo("Internal Spline Length") = mySplineINT.Face_Width
                 End If
             End With
         Catch ex As Exception
@@ -98,14 +99,14 @@ Partial Public Class frmCadEditModelsGTX
                                 myBaseDiameter.SystemValue = Math.Abs(myRootLine.Ys * myFactor * 2)
                                 ' This is stored only when the root diameter write above
                                 ' succeeded.
-                                objCadEditPart.Item("Minor Diameter") = mySpurRevising.Diameter_Minor.ToString
+                                objCadEditPart.CustomInfo("Minor Diameter") = mySpurRevising.Diameter_Minor.ToString
                             Catch ex As Exception
                                 ' Minor Diameter is controlled by an equation
                             End Try
                         End If
                     End If
 
-                    Dim myBaseFeatureName As String = objCadEditPart.Item("BaseFeatureName") ' This will tell me which feature to modify 
+                    Dim myBaseFeatureName As String = objCadEditPart.CustomInfo("BaseFeatureName") ' This will tell me which feature to modify 
                     ' Face width and its stored value change only when the base box is checked.
                     ' The rename below always runs.
                     If chkSpurUpdateBase.Checked Then
@@ -115,12 +116,12 @@ Partial Public Class frmCadEditModelsGTX
                         Catch ex As Exception
                             'Calculation Error not applicable
                         End Try
-                        objCadEditPart.Item("GearFaceWidth") = mySpurRevising.Face_Width
+                        objCadEditPart.CustomInfo("GearFaceWidth") = mySpurRevising.Face_Width
                     End If
                     Dim myNewName As String = mySpurRevising.Pitch_Diametral_Normal & " Diametral Pitch, " & mySpurRevising.Diameter_Pitch_Normal & " P.D."
                     objCadEditPart.Extension.SelectByID2(myBaseFeatureName, "BODYFEATURE", 0, 0, 0, True, 0, Nothing, 1)
                     blnSelected = objCadEditPart.SelectedFeatureProperties(0, 0, 0, 0, 0, 0, 0, True, False, myNewName)
-                    objCadEditPart.Item("BaseFeatureName") = myNewName
+                    objCadEditPart.CustomInfo("BaseFeatureName") = myNewName
                 End If
             End With
         Catch ex As Exception
@@ -151,7 +152,7 @@ Partial Public Class frmCadEditModelsGTX
             Dim myToothExtrudeFeatureName As String
             ' A legacy model without a stored extrusion name is left unchanged.
             Try
-                myToothExtrudeFeatureName = objCadEditPart.Item("ToothExtrusionName")
+                myToothExtrudeFeatureName = objCadEditPart.CustomInfo("ToothExtrusionName")
             Catch ex As Exception
                 Return ""
             End Try
@@ -164,7 +165,7 @@ Partial Public Class frmCadEditModelsGTX
             objCadEditPart.Extension.SelectByID2(myToothExtrudeFeatureName, "BODYFEATURE", 0, 0, 0, True, 0, Nothing, 1)
             Dim myNewName As String = "Tooth-Cut, " & mySpurRevising.Gear_Standard.ToString
             blnSelected = objCadEditPart.SelectedFeatureProperties(0, 0, 0, 0, 0, 0, 0, True, False, myNewName)
-            objCadEditPart.Item("ToothExtrusionName") = myNewName
+            objCadEditPart.CustomInfo("ToothExtrusionName") = myNewName
         End If
         Return ""
     End Function
@@ -244,31 +245,31 @@ Partial Public Class frmCadEditModelsGTX
                     swSketchSegment = CType(objSketchItem, SldWorks.SketchSegment)
                     mySketchSegmentsCol.Add(swSketchSegment)
                     Select Case CType(swSketchSegment, SldWorks.ISketchSegment).GetType
-                        Case swSketchTEXT
+                        Case swSketchSegments_e.swSketchTEXT
                             mySketchText = CType(swSketchSegment, SldWorks.SketchText)
                             Debug.Print("Sketch text = " & mySketchText.Text)
-                        Case swSketchLINE
+                        Case swSketchSegments_e.swSketchLINE
                             Debug.Print("Sketch line")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strLine = strLine + 1
                             End If
-                        Case swSketchELLIPSE
+                        Case swSketchSegments_e.swSketchELLIPSE
                             Debug.Print("Sketch ellipse")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strLine = strLine + 1
                             End If
-                        Case swSketchARC
+                        Case swSketchSegments_e.swSketchARC
                             Debug.Print("Sketch arc")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strArc = strArc + 1
                                 swSketchArc = CType(swSketchSegment, SldWorks.SketchArc)
                             End If
-                        Case swSketchPARABOLA
+                        Case swSketchSegments_e.swSketchPARABOLA
                             Debug.Print("Sketch parabola")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strLine = strLine + 1
                             End If
-                        Case swSketchSPLINE
+                        Case swSketchSegments_e.swSketchSPLINE
                             Debug.Print("Sketch spline")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strSpline = strSpline + 1
@@ -356,31 +357,31 @@ Partial Public Class frmCadEditModelsGTX
                     swSketchSegment = CType(objSketchItem, SldWorks.SketchSegment)
                     mySketchSegmentsCol.Add(swSketchSegment)
                     Select Case CType(swSketchSegment, SldWorks.ISketchSegment).GetType
-                        Case swSketchTEXT
+                        Case swSketchSegments_e.swSketchTEXT
                             mySketchText = CType(swSketchSegment, SldWorks.SketchText)
                             Debug.Print("Sketch text = " & mySketchText.Text)
-                        Case swSketchLINE
+                        Case swSketchSegments_e.swSketchLINE
                             Debug.Print("Sketch line")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strLine = strLine + 1
                             End If
-                        Case swSketchELLIPSE
+                        Case swSketchSegments_e.swSketchELLIPSE
                             Debug.Print("Sketch ellipse")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strLine = strLine + 1
                             End If
-                        Case swSketchARC
+                        Case swSketchSegments_e.swSketchARC
                             Debug.Print("Sketch arc")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strArc = strArc + 1
                                 swSketchArc = CType(swSketchSegment, SldWorks.SketchArc)
                             End If
-                        Case swSketchPARABOLA
+                        Case swSketchSegments_e.swSketchPARABOLA
                             Debug.Print("Sketch parabola")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strLine = strLine + 1
                             End If
-                        Case swSketchSPLINE
+                        Case swSketchSegments_e.swSketchSPLINE
                             Debug.Print("Sketch spline")
                             If Not swSketchSegment.ConstructionGeometry Then
                                 strSpline = strSpline + 1
@@ -413,7 +414,7 @@ Partial Public Class frmCadEditModelsGTX
             ' The legacy sketch is renamed to include the backlash, and the name is stored so the
             ' next edit can select it.
             CObj(mySketch).name = "Tooth-Sketch; Backlash: " & mySpurRevising.Backlash
-            objCadEditPart.Item("ToothSketchName") = CObj(mySketch).name
+            objCadEditPart.CustomInfo("ToothSketchName") = CObj(mySketch).name
         End If
         Call frmGearTrax.colGearsRedo()
         Return ""

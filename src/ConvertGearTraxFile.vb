@@ -32,11 +32,12 @@ Module ConvertGearTraxFile
         '
         If InStr(strGTXFile(16), "Internal") Then
             If InStr(strGTXFile(16), "No") Then
-                objSpurGear1.External_Internal_Rack = Spur.ExternalInternalRack.External
+                objSpurGear2.External_Internal_Rack = Spur.ExternalInternalRack.External
             Else
-                objSpurGear1.External_Internal_Rack = Spur.ExternalInternalRack.Internal
+                objSpurGear2.External_Internal_Rack = Spur.ExternalInternalRack.Internal
             End If
         End If
+        ' The pinion is always external; only the gear takes Internal from line 16.
         objSpurGear1.External_Internal_Rack = Spur.ExternalInternalRack.External
         '
         ' Blank OD without units

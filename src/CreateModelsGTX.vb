@@ -1077,7 +1077,7 @@ Module CreateModelsGTX
                                                                           objCS.strName & "Pins-1@" & strAssyName,
                                                                           CShort(objCS.intLobes + 1),
                                                                           CShort(objCS.intLobes),
-                                                                          objCS.dblEccentricRadius
+                                                                          objCS.dblEccentricRadius / objCS.Inch
                                                                           )
                                 Else
                                     Call CadRoutines.AddCadCycloidalMates(objCadAssy,
@@ -1086,7 +1086,7 @@ Module CreateModelsGTX
                                                                           objCS.strName & "INT-1@" & strAssyName,
                                                                           CShort(objCS.intLobes + 1),
                                                                           CShort(objCS.intLobes),
-                                                                          objCS.dblEccentricRadius
+                                                                          objCS.dblEccentricRadius / objCS.Inch
                                                                           )
                                 End If
 
@@ -1177,8 +1177,6 @@ Module CreateModelsGTX
                             ElseIf TypeOf (objC) Is CycloidalSet Then
                                 Dim objCS As CycloidalSet = DirectCast(objC, CycloidalSet)
                                 If objCS.Type_of_Set = CycloidalSet.TypeOfSet.Cycloidal_Pins Then
-                                    ' In this case the eccentric radius is divided by objCS.Inch,
-                                    ' while the Gear mate case above passes it unscaled.
                                     Call CadRoutines.AddCadCycloidalMates(objCadAssy, objCS, objCS.strName & "Lobes-1@" & strAssyName, objCS.strName & "Pins-1@" & strAssyName, CShort(objCS.intLobes + 1), CShort(objCS.intLobes), objCS.dblEccentricRadius / objCS.Inch)
                                 Else
                                     Call CadRoutines.AddCadCycloidalMates(objCadAssy, objCS, objCS.strName & "EXT-1@" & strAssyName, objCS.strName & "INT-1@" & strAssyName, CShort(objCS.intLobes + 1), CShort(objCS.intLobes), objCS.dblEccentricRadius / objCS.Inch)

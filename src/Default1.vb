@@ -99,6 +99,8 @@ Module Default1
     End Function
 
     Public objOptions As New Options
+    ''' <summary>Degrees to radians (multiply by it).</summary>
+    Public Const Radian As Double = Math.PI / 180
 
     Public objEditComp As New frmCadEditModels
     Public Weight_Units As String = "gram"

@@ -105,15 +105,15 @@ Partial Module DefaultGTX
         objSpurGear2.Helix_Direction = HelixDirection.Left_Hand
         ' Only objSpurGear1.Units is tested, and the chosen sizes are applied to both gears.
         If objSpurGear1.Units = GearTrax.ciUnits.Inches Then
-            objSpurGear1.dblBore = 0.5
-            objSpurGear2.dblBore = 0.5
+            objSpurGear1.dblBore(objSpurGear1) = 0.5
+            objSpurGear2.dblBore(objSpurGear2) = 0.5
         Else
             objSpurGear1.dblModule = 2
             objSpurGear2.dblModule = 2
             objSpurGear1.dblFaceWidth = 20
             objSpurGear2.dblFaceWidth = 20
-            objSpurGear1.dblBore = 10
-            objSpurGear2.dblBore = 10
+            objSpurGear1.dblBore(objSpurGear1) = 10
+            objSpurGear2.dblBore(objSpurGear2) = 10
         End If
         objSpurAssy.strFullAssyName = "SpurAssembly01"
 
@@ -129,9 +129,9 @@ Partial Module DefaultGTX
         objSprocketAssy.colAssyComponents.Add(objSprocket01)
         objSprocket01.Part_Color = Color.DarkBlue
         If objSprocket01.Units = GearTrax.ciUnits.Inches Then
-            objSprocket01.dblBore = 0.5
+            objSprocket01.dblBore(objSprocket01) = 0.5
         Else
-            objSprocket01.dblBore = 10
+            objSprocket01.dblBore(objSprocket01) = 10
         End If
         objSprocketAssy.strFullAssyName = "Sprocket01"
 
@@ -144,9 +144,9 @@ Partial Module DefaultGTX
         objGearBeltAssy.colAssyComponents.Add(objGearBelt01)
         objGearBelt01.Part_Color = Color.DarkBlue
         If objGearBelt01.Units = GearTrax.ciUnits.Inches Then
-            objGearBelt01.dblBore = 0.5
+            objGearBelt01.dblBore(objGearBelt01) = 0.5
         Else
-            objGearBelt01.dblBore = 10
+            objGearBelt01.dblBore(objGearBelt01) = 10
         End If
         objGearBeltAssy.strFullAssyName = "GearBelt01"
 
@@ -158,9 +158,9 @@ Partial Module DefaultGTX
         objPulleyAssy.colAssyComponents.Add(objPulley01)
         objPulley01.Part_Color = Color.DarkBlue
         If objPulley01.Units = GearTrax.ciUnits.Inches Then
-            objPulley01.dblBore = 0.5
+            objPulley01.dblBore(objPulley01) = 0.5
         Else
-            objPulley01.dblBore = 10
+            objPulley01.dblBore(objPulley01) = 10
         End If
         objPulleyAssy.strFullAssyName = "Pulley01"
 
@@ -178,9 +178,9 @@ Partial Module DefaultGTX
             1.4
         objWorm01.Part_Color = Color.DarkBlue
         If objWorm01.Units = GearTrax.ciUnits.Inches Then
-            objWorm01.dblBore = 0.5
+            objWorm01.dblBore(objWorm01) = 0.5
         Else
-            objWorm01.dblBore = 10
+            objWorm01.dblBore(objWorm01) = 10
         End If
         objWormAssy.strFullAssyName = "WormGearAssembly01"
 
@@ -198,11 +198,11 @@ Partial Module DefaultGTX
         objBevel01.Part_Color = Color.DarkBlue
         objBevel02.Part_Color = Color.DarkRed
         If objBevel01.Units = GearTrax.ciUnits.Inches Then
-            objBevel01.dblBore = 0.5
-            objBevel02.dblBore = 0.5
+            objBevel01.dblBore(objBevel01) = 0.5
+            objBevel02.dblBore(objBevel02) = 0.5
         Else
-            objBevel01.dblBore = 10
-            objBevel02.dblBore = 10
+            objBevel01.dblBore(objBevel01) = 10
+            objBevel02.dblBore(objBevel02) = 10
         End If
         ' Unlike the bores, the web and the spline lengths below are not branched on Units; they
         ' are multiples of the part's Inch value.

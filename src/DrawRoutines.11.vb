@@ -597,7 +597,7 @@ Partial Module DrawRoutines
         End If
 
     End Sub
-    Public Sub DrawCircle3d(ByVal g As Graphics, ByVal myPen As Pen, ByVal Dia As Double, ByVal Xc As Double, ByVal Yc As Double, ByVal Zc As Double, ByVal sngMateAngle As Single, ByVal sngEW As Single, ByVal sngNS As Single, ByVal NumOfPnts As Integer, ByVal Scale As Single, ByVal Tension As Single, ByVal CenterMark As Boolean, ByVal Transperent As Integer)
+    Public Sub DrawCircle3d(ByVal g As Graphics, ByVal myPen As Pen, ByVal Dia As Double, ByVal Xc As Double, ByVal Yc As Double, ByVal Zc As Double, ByVal sngMateAngle As Single, ByVal sngEW As Single, ByVal sngNS As Single, ByVal NumOfPnts As Integer, ByVal Scale As Single, ByVal Tension As Single, Optional ByVal CenterMark As Boolean = False, Optional ByVal Transperent As Integer = 0)
 
         Dim ptx As Single
         Dim pty As Single
@@ -685,7 +685,7 @@ Partial Module DrawRoutines
         End If
 
     End Sub
-    Public Sub DrawLine3dRev2(ByVal g As Graphics, ByVal myPen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal sngZX As Single, ByVal sngZY As Single, ByVal xc As Double, ByVal yc As Double, ByVal zc As Double, ByVal sngEW As Single, ByVal sngNS As Single, ByVal myRotationRadians As Single, ByVal Scale As Single, ByVal Direction As Short)
+    Public Sub DrawLine3dRev2(ByVal g As Graphics, ByVal myPen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal sngZX As Single, ByVal sngZY As Single, ByVal xc As Double, ByVal yc As Double, ByVal zc As Double, ByVal sngEW As Single, ByVal sngNS As Single, ByVal myRotationRadians As Single, ByVal Scale As Single, Optional ByVal Direction As Short = DepthMode.CR_CT)
         Dim TA, TB, TC, TD, TE, TF As Single
         Dim A, B, C, D, E, F As Single
         Dim SinZx, CosZx, SinYx, CosYx As Single

@@ -46,7 +46,7 @@ Partial Module DrawRoutines
             a = CSng(i / c.intNumberOfTeeth * Math.PI * 2)
             'Add Backlash to Loop Angle
 
-            If myAP.OrientedBacklash(True) > 0 Then
+            If myAP.dblOperatingPitchDiameter(True) > 0 Then
                 Dim dblExDist As Double
                 ' Opening the centre distance by ΔC adds 2·ΔC·tan(pressure angle) of backlash,
                 ' e.g. ΔC = 0.01 at 20° gives about 0.0073.
@@ -55,9 +55,9 @@ Partial Module DrawRoutines
                     ' The DIN allowance is divided by 1000 and 25.4, taking thousandths of a
                     ' millimetre to inches, divided by the cosine of the helix angle for the
                     ' transverse value, then scaled by c.Inch into model units.
-                    dblCB = -(c.intDINUpperToothThicknessAllowance / 1000 / Math.Cos(c.dblHelicalAngle * Deg2Rad) / 25.4 * c.Inch + dblExDist) / myAP.OrientedBacklash(True)     'Use BACKLASH SIGN
+                    dblCB = -(c.intDINUpperToothThicknessAllowance / 1000 / Math.Cos(c.dblHelicalAngle * Deg2Rad) / 25.4 * c.Inch + dblExDist) / myAP.dblOperatingPitchDiameter(True)     'Use BACKLASH SIGN
                 Else
-                    dblCB = (c.dblBacklash + dblExDist) / myAP.OrientedBacklash(True)     'Use BACKLASH SIGN
+                    dblCB = (c.dblBacklash + dblExDist) / myAP.dblOperatingPitchDiameter(True)     'Use BACKLASH SIGN
                 End If
             Else
                 If c.Gear_Standard = Spur.Standards.DIN_867 Then
@@ -223,10 +223,10 @@ Partial Module DrawRoutines
             a = CSng(i / c.intNumberOfTeeth * Math.PI * 2)
             'Add Backlash to Loop Angle
 
-            If myAP.OrientedBacklash(True) > 0 Then
+            If myAP.dblOperatingPitchDiameter(True) > 0 Then
                 Dim dblExDist As Double
                 dblExDist = 2 * myAP.dblCenterDistanceExtension * Math.Tan(c.dblPressureAngle * Deg2Rad)
-                dblCB = (c.dblBacklash + dblExDist) / myAP.OrientedBacklash(True)     'Use BACKLASH SIGN
+                dblCB = (c.dblBacklash + dblExDist) / myAP.dblOperatingPitchDiameter(True)     'Use BACKLASH SIGN
             Else
                 If c.Gear_Standard = Spur.Standards.DIN_867 Then
                     dblCB = (c.intDINUpperToothThicknessAllowance / 1000 / Math.Cos(c.dblHelicalAngle * Deg2Rad)) / 25.4 * c.Inch / c.dblPitchDiameter     'Use BACKLASH SIGN

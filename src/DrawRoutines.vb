@@ -3,6 +3,17 @@ Imports System.Drawing.Drawing2D
 
 Module DrawRoutines
 
+  Private Const DegToRad As Double = Math.PI / 180
+  Private Const Deg2Rad As Double = DegToRad
+  Private Const Rpd As Double = DegToRad
+
+  ''' <summary>
+  ''' The Direction argument of DrawLine3dRev2: the sign its rotation is taken with.
+  ''' </summary>
+  Public Enum DepthMode As Short
+    CR_CT = 1
+  End Enum
+
   Public Sub DrawXYZTriad(ByVal g As Graphics, ByVal X As Single, ByVal Y As Single, ByVal Z As Single, ByVal sngEW As Single,
       ByVal sngNS As Single, ByVal sngArrowScale As Single, ByVal Scale As Single)
 

@@ -512,7 +512,7 @@ Public Class Elliptical
 
 	End Property
 	<Browsable(False)> _
-	Default Public Property dblAngle(index As Int16) As Double
+	Default Public Shadows Property dblAngle(index As Int16) As Double
 		Get
 			Return m_dblAngle(index)
 		End Get

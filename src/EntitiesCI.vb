@@ -84,6 +84,54 @@
     End Property
 
     ''' <summary>
+    ''' Other names the component classes use for the same DimensionType slots.
+    ''' </summary>
+    Property DimensionOrientation(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+
+    Property Dimension(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+
+    Property DimensionOrientInt(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+
+    Property constrain(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+
+    Property Item(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' DimensionPartner, DimensionName, DimX, DimY and Restraint use the same 0 to 2 Index range as
     ''' DimensionType.
     ''' </summary>

@@ -173,9 +173,13 @@ End Enum
 ''' </summary>
 Public Enum enmMaterial As Integer
     Aluminum_6061 = 1
+    Acetal_Homopolymer = 2
     Bronze_Ampco18 = 10
+    G10 = 11
     Cast_Iron = 20
+    Ultem_1000 = 21
     Nylon_66_20pgff = 30
+    Rubber_RTR1219 = 31
     Phenolic = 40
     Steel_1045 = 51
     Steel_1141
@@ -349,3 +353,37 @@ Public Enum ResizeGTX As Integer
     SW
     W
 End Enum
+
+''' <summary>
+''' The component screens in tab order (tabGearTraxSelectedIndex), as Form1.SwitchComponentScreen
+''' takes them.
+''' </summary>
+Public Enum ComponentType As Short
+    Spur = 0
+    Bevel
+    Sprocket
+    GearBelt
+    BeltPulley
+    WormGearSet
+    SplineExternal
+    CycloidalSet
+    Elliptical
+End Enum
+
+Public Class GearTraxObjects
+    ''' <summary>
+    ''' The screens in tab order; the value is the tabGearTraxSelectedIndex of the screen.
+    ''' </summary>
+    Public Enum Enum_Object
+        Spur_Gear = 0
+        Bevel_Gear
+        Sprocket
+        Gear_Belt
+        Belt_Pulleys
+        Worm_Gear
+        Splines
+        Cycloidal
+        Elliptical
+        Options
+    End Enum
+End Class

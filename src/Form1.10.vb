@@ -117,8 +117,8 @@ Partial Public Class Form1
                     MessageBox.Show(Form1.strPROFeature, "GearTrax", MessageBoxButtons.OK)
                     Exit Sub
                 End If
-                ' Only user-defined or ANSI B92.2M internal splines may produce gages.
-                If objSplineINT.Standard <> SplineInherit.InternationalStandard.User_defined And objSplineINT.Standard <> SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
+                ' Only ANSI (B92.1 or B92.2M) internal splines may produce gages.
+                If objSplineINT.Standard <> SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 And objSplineINT.Standard <> SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                     MessageBox.Show("For ANSI splines only.", "GearTrax", MessageBoxButtons.OK)
                     Exit Sub
                 End If
@@ -161,7 +161,7 @@ Partial Public Class Form1
                     MessageBox.Show(Form1.strPROFeature, "GearTrax", MessageBoxButtons.OK)
                     Exit Sub
                 End If
-                If objSplineINT.Standard <> SplineInherit.InternationalStandard.User_defined And objSplineINT.Standard <> SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
+                If objSplineEXT.Standard <> SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 And objSplineEXT.Standard <> SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                     MessageBox.Show("For ANSI splines only.", "GearTrax", MessageBoxButtons.OK)
                     Exit Sub
                 End If

@@ -66,10 +66,10 @@ Partial Public Class Form1
                             Call SwitchComponentScreen(ComponentType.Sprocket)
 
                         Case FormControls.enmGearTraxTabs.Synchronous_Belt_Pulleys.ToString
-                            Call SwitchComponentScreen(ComponentType.BeltPulley)
+                            Call SwitchComponentScreen(ComponentType.GearBelt)
 
                         Case FormControls.enmGearTraxTabs.Belt_Pulleys.ToString
-                            Call SwitchComponentScreen(ComponentType.GearBelt)
+                            Call SwitchComponentScreen(ComponentType.BeltPulley)
 
                         Case FormControls.enmGearTraxTabs.Worm_Gears.ToString
                             Call SwitchComponentScreen(ComponentType.WormGearSet)

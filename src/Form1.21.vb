@@ -291,7 +291,127 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Writes the data sheet of the component at objAP, beside its mate's (the pinion of a gear pair),
+    ''' as Excel, a text table or a CSV. The rows are the properties the property grid shows (public,
+    ''' browsable, plain values), grouped under their category in the grid's order. Files go beside the
+    ''' saved assembly, or beside the program while it is not saved, named after the assembly.
+    ''' </summary>
     Public Sub CreateDataFile(ByVal FileType As DataFileType, ByVal objAP As AssyPosition)
+        Dim colObjects As New List(Of Object)
+        If objAP.objComponentParent IsNot Nothing Then colObjects.Add(objAP.objComponentParent)
+        If objAP.objComponent IsNot Nothing Then colObjects.Add(objAP.objComponent)
+        If colObjects.Count = 0 Then Exit Sub
+
+        Dim CultureInfo As System.Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New System.Globalization.CultureInfo("en-US", False)
+
+        ' Category and name of every property shown by any of the objects, in the grid's order.
+        Dim colProps As New SortedDictionary(Of String, String)
+        For Each o As Object In colObjects
+            For Each p As Reflection.PropertyInfo In o.GetType.GetProperties
+                Dim pType As Type = p.PropertyType
+                If p.CanRead AndAlso p.GetIndexParameters.Length = 0 AndAlso (pType.IsPrimitive OrElse pType.IsEnum OrElse pType Is GetType(String) OrElse pType Is GetType(Decimal)) Then
+                    Dim attBrowsable As BrowsableAttribute = Attribute.GetCustomAttribute(p, GetType(BrowsableAttribute))
+                    Dim attCategory As CategoryAttribute = Attribute.GetCustomAttribute(p, GetType(CategoryAttribute))
+                    If attBrowsable Is Nothing OrElse attBrowsable.Browsable Then
+                        Dim strCategory As String = If(attCategory Is Nothing, "Misc", attCategory.Category)
+                        colProps(strCategory & vbTab & p.Name) = p.Name
+                    End If
+                End If
+            Next
+        Next
+
+        ' Row 0 is the header; a category heading row has empty value cells.
+        Dim colRows As New List(Of String())
+        Dim strHeader(colObjects.Count) As String
+        strHeader(0) = "TERM"
+        For i As Integer = 0 To colObjects.Count - 1
+            strHeader(i + 1) = colObjects(i).strName
+        Next
+        colRows.Add(strHeader)
+        Dim strLastCategory As String = Nothing
+        For Each kv As KeyValuePair(Of String, String) In colProps
+            Dim strCategory As String = Split(kv.Key, vbTab)(0)
+            If strCategory <> strLastCategory Then
+                Dim strHeading(colObjects.Count) As String
+                strHeading(0) = strCategory.ToUpper
+                colRows.Add(strHeading)
+                strLastCategory = strCategory
+            End If
+            Dim strRow(colObjects.Count) As String
+            strRow(0) = Replace(kv.Value, "_", " ")
+            For i As Integer = 0 To colObjects.Count - 1
+                ' A value that cannot be worked out for this design is left empty.
+                Try
+                    Dim p As Reflection.PropertyInfo = colObjects(i).GetType.GetProperty(kv.Value, Type.EmptyTypes)
+                    If p IsNot Nothing Then strRow(i + 1) = Convert.ToString(p.GetValue(colObjects(i)))
+                Catch ex As Exception
+                End Try
+            Next
+            colRows.Add(strRow)
+        Next
+
+        Dim strShortName As String = Replace(Replace(objAssemblyGearTeq.strSimpleAssyName, ".gtx", ""), "\", "")
+        Dim strFile As String
+        If objAssemblyGearTeq.strAssyPath = "File Not Saved" Then
+            strFile = Application.StartupPath & "\" & strShortName
+        Else
+            strFile = objAssemblyGearTeq.strAssyPath & strShortName
+        End If
+
+        Select Case FileType
+            Case DataFileType.Excel
+                Try
+                    Dim objExcel As Object = CreateObject("Excel.Application")
+                    objExcel.Workbooks.Add()
+                    Dim strX(colRows.Count - 1, colObjects.Count) As Object
+                    For r As Integer = 0 To colRows.Count - 1
+                        For c As Integer = 0 To colObjects.Count
+                            strX(r, c) = colRows(r)(c)
+                        Next
+                    Next
+                    objExcel.Range("A1:" & Chr(Asc("A") + colObjects.Count) & colRows.Count).Value = strX
+                    objExcel.Visible = True
+                Catch ex As Exception
+                    MessageBox.Show("Excel is not available on this computer.", "GearTrax", MessageBoxButtons.OK)
+                End Try
+
+            Case DataFileType.Text, DataFileType.CSV
+                If FileType = DataFileType.Text Then strFile &= ".txt" Else strFile &= ".csv"
+                Dim intWidth(colObjects.Count) As Integer
+                For Each strRow As String() In colRows
+                    For c As Integer = 0 To colObjects.Count
+                        intWidth(c) = Math.Max(intWidth(c), Len(strRow(c)) + 2)
+                    Next
+                Next
+                Using sw As New System.IO.StreamWriter(strFile)
+                    If FileType = DataFileType.Text Then
+                        sw.WriteLine("Name: " & strShortName)
+                        sw.WriteLine("Date: " & Date.Now.ToLongDateString & " " & Date.Now.ToLongTimeString)
+                        sw.WriteLine()
+                    End If
+                    For Each strRow As String() In colRows
+                        Dim strLine As String = ""
+                        For c As Integer = 0 To colObjects.Count
+                            If FileType = DataFileType.Text Then
+                                strLine &= "|" & strRow(c) & Space(intWidth(c) - Len(strRow(c)))
+                            Else
+                                strLine &= If(c = 0, "", ",") & Chr(34) & Replace(strRow(c), Chr(34), Chr(34) & Chr(34)) & Chr(34)
+                            End If
+                        Next
+                        sw.WriteLine(strLine & If(FileType = DataFileType.Text, "|", ""))
+                    Next
+                End Using
+                ' The file is written before Notepad is asked to show it; without Notepad the file stays.
+                Try
+                    Shell("notepad.exe " & Chr(34) & strFile & Chr(34), AppWinStyle.NormalFocus)
+                Catch ex As Exception
+                    MessageBox.Show("The data sheet was written to " & strFile & ".", "GearTrax", MessageBoxButtons.OK)
+                End Try
+        End Select
+
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo
     End Sub
 
     Private Sub mnuCreateCSVFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuCreateCSVFile.Click

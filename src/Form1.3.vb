@@ -236,7 +236,7 @@ Partial Public Class Form1
                 colGears.Clear()      'this clears out the collection of any gears created earlier - not really needed in the beginning
                 colGears.Add(DefaultGTX.objCycloidalSet)       'these add the gears added just above to the collection to be passed to CreateComponent subroutine
                 Select Case CType([Enum].Parse(GetType(CycloidalCreation), Replace(Module1.cboCycloidalCreateInCAD.Text, " ", "_")), CycloidalCreation)
-                    Case CycloidalCreation.Model_and_Assembly
+                    Case CycloidalCreation.Models_and_Assembly
                         Dim ReturnValue As DialogResult
                         Dim strAssemblyFilename As String = Replace(Default1.objAssemblyGearTeq.Name_Assembly, ".gtx", "")
                         ' A pin set writes "Pins" and "Lobes" parts. A dual cycloidal set writes

@@ -348,6 +348,75 @@ Partial Public Class Form1
     End Sub
 
 
+    ''' <summary>
+    ''' Ends a press on PIX. A left click that neither resized nor moved the window goes to the drawn
+    ''' control under the pointer: the last one DrawScreen0 paints there becomes objActiveControl and
+    ''' its handler runs. An open edit in Text1 is committed first, and the list, menu strip and grid
+    ''' are closed.
+    ''' </summary>
+    Private Sub PIX_MouseUp(sender As Object, e As MouseEventArgs) Handles PIX.MouseUp
+        Dim blnMoved As Boolean = Dragging AndAlso (System.Windows.Forms.Control.MousePosition.X <> DragX OrElse System.Windows.Forms.Control.MousePosition.Y <> DragY)
+        Dim blnClick As Boolean = blnLMouseDown AndAlso Not blnMoved AndAlso (ResizeBy = ResizeGTX.Nope OrElse ResizeBy = ResizeGTX.Drag)
+
+        MouseIsDown = False
+        Dragging = False
+        ResizeBy = ResizeGTX.Nope
+        blnLMouseDown = False
+        blnRMouseDown = False
+        blnMMouseDown = False
+        PIX.Cursor = Cursors.Arrow
+
+        If blnClick Then
+            ' Taking the focus from Text1 runs Text1_LostFocus for the control it was opened on.
+            If Text1.Focused Then ActiveControl = Nothing
+            ResetControls()
+
+            Dim objHit As Object = Nothing
+            For Each col As Collection In New Collection() {colActive, colControlsForm, colExpandedCollection}
+                For Each o As Object In col
+                    If o.Visible AndAlso o.Enabled AndAlso Not (o.VisibleEnabledOnExpandedOnly AndAlso Not IsExpanded) AndAlso Not (o.VisibleEnabledOnRetractedOnly AndAlso IsExpanded) Then
+                        ' A tab strip is drawn from 32 px left of its Left; a few buttons size by Square.
+                        Dim intL As Integer = o.Left - If(TypeOf o Is TabsKC, 32, 0)
+                        Dim intW As Integer = o.Width + If(TypeOf o Is TabsKC, 24, 0)
+                        If intW = 0 AndAlso o.GetType.GetProperty("Square") IsNot Nothing Then intW = o.Square
+                        If e.X >= intL AndAlso e.X <= intL + intW AndAlso e.Y >= o.Top AndAlso e.Y <= o.Top + o.Height Then objHit = o
+                    End If
+                Next
+            Next
+            objActiveControl = objHit
+            Dim blnEditLabel As Boolean = chkEnableLabelEdit.Checked AndAlso objHit IsNot chkEnableLabelEdit
+
+            Select Case True
+                Case TypeOf objHit Is ButtonImgKC
+                    ButtonImgKC_MouseUp(objHit)
+                    FormControls_MouseUp()
+                Case TypeOf objHit Is TextBoxKC
+                    TextBoxKC_MouseUp(objHit)
+                Case TypeOf objHit Is LabelKC
+                    If blnEditLabel Then LabelKC_MouseUP(objHit)
+                Case TypeOf objHit Is SideButtonKC
+                    SideButtonKC_MouseUp(objHit, blnEditLabel)
+                Case TypeOf objHit Is ButtonTxtKC
+                    ButtonTxtKC_MouseUp(objHit, blnEditLabel)
+                Case TypeOf objHit Is RadioButtonKC
+                    RadioButtonKC_MouseUp(objHit, e)
+                Case TypeOf objHit Is PictureIndexerKC
+                    PictureIndexerKC_MouseUp(objHit, e)
+                Case TypeOf objHit Is NumericUpDownBoxKC
+                    NumericUpDownBoxKC_MouseUp(objHit, e)
+                Case TypeOf objHit Is CheckBoxKC
+                    CheckBoxKC_MouseUp(objHit, blnEditLabel)
+                Case TypeOf objHit Is TabsKC
+                    TabsKC_TabChanged(objHit, blnEditLabel, e)
+                Case TypeOf objHit Is SliderKC
+                    SliderKC_MouseUp(objHit, e)
+                Case objHit IsNot Nothing
+                    FormControls_MouseUp()
+            End Select
+        End If
+        PIX.Refresh()
+    End Sub
+
     Private Sub PIX_MouseDoubleClick(sender As Object, e As MouseEventArgs) Handles PIX.MouseDoubleClick
         If MSX > -1 AndAlso MSX < FWID - 100 AndAlso MSY < 16 Then
             If WindowState = FormWindowState.Maximized Then

@@ -1582,4 +1582,12 @@ Partial Module Formulas
 
     End Function
 
+    ''' <summary>
+    ''' True when the module and tooth count are in the DIN 5480 preferred series, that is when
+    ''' dblDINRefDiaByTeeth finds a reference diameter for them.
+    ''' </summary>
+    Public Function blnDINTeethCheck(ByVal myModule As Double, ByVal intTeeth As Short) As Boolean
+        Return dblDINRefDiaByTeeth(myModule, intTeeth)(0) <> 0
+    End Function
+
 End Module

@@ -9,6 +9,13 @@ Partial Module Formulas
    ''' </summary>
    Public exitFlag As Boolean = False
 #Region "Add_New_Variables_Here"
+   Public Const PI As Double = Math.PI
+   Public Const TwoPI As Double = 2 * Math.PI
+   Public Const DEGREESIN360 As Double = 360
+   ''' <summary>Degrees to radians (multiply by it); RadConvert, DEG_RAD and PIOVER180 are the same factor.</summary>
+   Public Const PIOVER180 As Double = Math.PI / 180
+   Public Const RadConvert As Double = PIOVER180
+   Public Const DEG_RAD As Double = PIOVER180
 #End Region
 #End Region
 #Region "Methods"

@@ -31,14 +31,14 @@ Partial Public Class GearBelt
             Dim objArc As New ArcByCSECI
             Dim colCurveInfo As New Microsoft.VisualBasic.Collection
 
-            ' GT pitches are drawn as one spline from ToothSplineDB rather than from lines and
+            ' GT pitches are drawn as one spline from myDB rather than from lines and
             ' arcs.
             If (Belt_Pitch = BeltPitch.Gates_PolyChain_GT_8mm Or Belt_Pitch = BeltPitch.Gates_PolyChain_GT_14mm) Then
                 colCurveInfo.Add(New SplineCI)
                 ' Collection indices start at 1, so Item(Count) is the entity just added.
                 Dim splnCI As SplineCI = CType(colCurveInfo.Item(colCurveInfo.Count), SplineCI)
                 With splnCI
-                    .DB = Me.ToothSplineDB(False, False)
+                    .DB = Me.myDB(False, False)
                     .Construction = False
                     .Is2d = True
                     ' With the option on, the spline is fixed in the sketch; otherwise it stays
@@ -54,7 +54,7 @@ Partial Public Class GearBelt
                 ' Arc about the origin between the spline's first point and that point mirrored
                 ' across the x axis. It exists only to carry a concentric constraint.
                 objArc = CType(colCurveInfo.Item(colCurveInfo.Count), ArcByCSECI)
-                Dim dbArc() As Double = Me.ToothSplineDB(False, False)
+                Dim dbArc() As Double = Me.myDB(False, False)
                 With objArc
                     .Xs = dbArc(0)
                     .Ys = -dbArc(1)
@@ -260,7 +260,7 @@ Partial Public Class GearBelt
                 colCurveInfo.Add(New SplineCI)
                 Dim splnCI As SplineCI = CType(colCurveInfo.Item(colCurveInfo.Count), SplineCI)
                 With splnCI
-                    .DB = Me.ToothSplineDB(False, False)
+                    .DB = Me.myDB(False, False)
                     .Construction = False
                     .Is2d = True
                     If Default1.objOptions.Constrain_Involute_Sketch Then
@@ -272,7 +272,7 @@ Partial Public Class GearBelt
                 'Section just adds a concentric for symetry in the sketch.
                 colCurveInfo.Add(New ArcByCSECI)
                 objArc = CType(colCurveInfo.Item(colCurveInfo.Count), ArcByCSECI)
-                Dim dbArc() As Double = Me.ToothSplineDB(False, False)
+                Dim dbArc() As Double = Me.myDB(False, False)
                 With objArc
                     .Xs = dbArc(0)
                     .Ys = -dbArc(1)

@@ -6,6 +6,8 @@ Imports GearTrax.DrawRoutines
 Partial Public Class GearBelt
     Inherits HubBore
 
+    Private Const myRad As Double = Math.PI / 180 'radians per degree
+
     ''' <summary>
     ''' Draws one pulley. The revolved body goes first, then the teeth, then the hub. Each belt
     ''' pitch has a tooth-count limit: counts below it use DrawToothANSI and counts at or above it

@@ -149,9 +149,9 @@ Partial Public Class GearBelt
             objPart.HubRevolve1.SketchCI.SketchName = "HubSketchSide1"
             objPart.HubRevolve1.Name = "HubRevolve1"
             objPart.HubRevolve1.Degrees = sngDegrees
-            ' A side-1 value of zero or less turns this hub revolve into a cut instead of added
+            ' A side-1 hub projection of zero or less turns this hub revolve into a cut instead of added
             ' material.
-            If Me(1) > 0 Then
+            If Me.dblHubProjectionSide(1) > 0 Then
                 objPart.HubRevolve1.IsCut = False
             Else
                 objPart.HubRevolve1.IsCut = True
@@ -163,7 +163,7 @@ Partial Public Class GearBelt
             objPart.HubRevolve2.Name = "HubRevolve2"
             objPart.HubRevolve2.Degrees = sngDegrees
             ' Same rule for side 2.
-            If Me(2) > 0 Then
+            If Me.dblHubProjectionSide(2) > 0 Then
                 objPart.HubRevolve2.IsCut = False
             Else
                 objPart.HubRevolve2.IsCut = True

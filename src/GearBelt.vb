@@ -117,16 +117,16 @@ Partial Public Class GearBelt
         End If
 
         'Also convert the bore from in-mm.
-        Me.dblBore = Me.dblBore * sngScale
+        Me.dblBore(Me) = Me.dblBore(Me) * sngScale
         Me.dblBoreChamfer = Me.dblBoreChamfer * sngScale
 
         Me.dblHubDiameterSide(Percent.Gear_Side) = Me.dblHubDiameterSide(Percent.Gear_Side) * sngScale
         Me.dblHubFilletSide(Percent.Gear_Side) = Me.dblHubFilletSide(Percent.Gear_Side) * sngScale
-        ' The default indexed value is scaled for each side along with the diameter and fillet.
-        Me(Percent.Gear_Side) *= sngScale
+        ' The hub projection is scaled for each side along with the diameter and fillet.
+        Me.dblHubProjectionSide(Percent.Gear_Side) *= sngScale
         Me.dblHubDiameterSide(Percent.Splined_Side) = Me.dblHubDiameterSide(Percent.Splined_Side) * sngScale
         Me.dblHubFilletSide(Percent.Splined_Side) = Me.dblHubFilletSide(Percent.Splined_Side) * sngScale
-        Me(Percent.Splined_Side) *= sngScale
+        Me.dblHubProjectionSide(Percent.Splined_Side) *= sngScale
 
     End Sub
 
@@ -213,11 +213,11 @@ Partial Public Class GearBelt
 
             Select Case Me.Belt_Pitch
                 Case BeltPitch.Gates_PolyChain_GT_8mm, BeltPitch.Gates_PolyChain_GT_14mm
-                    Me(intLine) = "PolyChain CAD models are not suitable for manufacturing.  Please use it for documentation purposes only."
+                    strWarnings(intLine) = "PolyChain CAD models are not suitable for manufacturing.  Please use it for documentation purposes only."
                 Case BeltPitch.Gates_PowerGrip_GT_2mm
-                    Me(intLine) = "Gates PowerGrip GT 2mm CAD models may not suitable for manufacturing.  Please use it for documentation purposes only."
+                    strWarnings(intLine) = "Gates PowerGrip GT 2mm CAD models may not suitable for manufacturing.  Please use it for documentation purposes only."
                 Case Else
-                    Me(intLine) = "Starting with 2018 release of GearTrax, synchronous belt pulley CAD models are suitable for manufacturing.  Except PolyChain models."
+                    strWarnings(intLine) = "Starting with 2018 release of GearTrax, synchronous belt pulley CAD models are suitable for manufacturing.  Except PolyChain models."
             End Select
             Return Format(Me.dblPitchDiameter, Me.strDecimals & Me.LengthUnits)
         End Get
@@ -291,10 +291,10 @@ Partial Public Class GearBelt
     <System.ComponentModel.Category("z Hub Data"), System.ComponentModel.Description("Specifies the type of keyway, if any.")>
     Public Overrides Property Keyway() As BoreKeyway
         Get
-            ' For an Int32, Nothing is 0, so a zero slot reads back as Chamfered, and the getter
+            ' For an Int32, Nothing is 0, so a zero slot reads back as Bore_only, and the getter
             ' stores that default into the stream.
             If Me.m_intStream(0) = Nothing Then
-                Me.m_intStream(0) = BoreKeyway.Chamfered
+                Me.m_intStream(0) = BoreKeyway.Bore_only
             End If
             Return CType(Me.m_intStream(0), BoreKeyway)
         End Get
@@ -568,5 +568,11 @@ Partial Public Class GearBelt
 
     Public Bushing As Bushing
     Public Annotation As AnnotationGearBelt
+
+    ''' <summary>Hub side index used by SwitchUnits: 1 is the first side, 2 the second.</summary>
+    Public Enum Percent
+        Gear_Side = 1
+        Splined_Side = 2
+    End Enum
 
 End Class

@@ -203,7 +203,7 @@ Public MustInherit Class HubBore
                 ' And binds tighter than Or here: this reads as (side 1 diameter and projection)
                 ' or (side 2 diameter and projection). Both sides are always evaluated, so this
                 ' read also refreshes their diameter and projection messages.
-                If dblHubDiameterSide(1) > 0 And Me(1) > 0 Or dblHubDiameterSide(2) > 0 And Me(2) > 0 Then
+                If dblHubDiameterSide(1) > 0 And dblHubProjectionSide(1) > 0 Or dblHubDiameterSide(2) > 0 And dblHubProjectionSide(2) > 0 Then
                     Me(intIndex) = ""
                 Else
                     ' The message is only raised when the keyway is Bore_only. With any keyway
@@ -320,7 +320,7 @@ Public MustInherit Class HubBore
     End Property
 
     <Browsable(False)>
-    Default Public Overridable Property dblHubProjectionSide(Index As Short) As Double
+    Public Overridable Property dblHubProjectionSide(Index As Short) As Double
         Get
             ' Messages for sides 1 and 2 go to slots 36 and 37, separate from the 25 and 26 used
             ' by the named side properties.
@@ -1371,7 +1371,7 @@ Whoa:
         Get
             ' No hub is drawn for a diameter under 0.001 or a projection that rounds to zero at
             ' three decimals. The caller gets Nothing, not an empty collection.
-            If dblHubDiameterSide(Index) < 0.001 Or Math.Round(Me(Index), 3) = 0.0# Then Return Nothing
+            If dblHubDiameterSide(Index) < 0.001 Or Math.Round(dblHubProjectionSide(Index), 3) = 0.0# Then Return Nothing
             Dim O As New Collection
             Dim intSide = 1
             Dim intDirection = 1
@@ -1379,7 +1379,7 @@ Whoa:
             If Index = 2 Then intSide = -1
             ' A negative projection builds the hub in the opposite axial direction. Fillet and
             ' chamfer offsets follow that direction.
-            If Me(Index) < 0 Then intDirection = -1
+            If dblHubProjectionSide(Index) < 0 Then intDirection = -1
             Dim L As New LineCI
             Dim A As New ArcByCSECI
             ' The fillet size is used both for the fillet at the component face and for the
@@ -1406,7 +1406,7 @@ Whoa:
             L = O(O.Count)
             L.Xs = intSide * (dblMid + dblHubFilletSide(Index) * intDirection)
             L.Ys = dblHubDiameterSide(Index) / 2
-            L.Xe = intSide * (dblMid + Me(Index) - dblHubFilletSide(Index) * intDirection)
+            L.Xe = intSide * (dblMid + dblHubProjectionSide(Index) - dblHubFilletSide(Index) * intDirection)
             L.Ye = dblHubDiameterSide(Index) / 2
             L.Restraint(0) = EntitiesCI.Restraints.Horizontal
             L(0) = EntitiesCI.DimensionOrient.Vertical
@@ -1419,9 +1419,9 @@ Whoa:
             If dblHubFilletSide(Index) > 0.0# Then
                 O.Add(New LineCI, , , )
                 L = O(O.Count)
-                L.Xs = intSide * (dblMid + Me(Index) - dblHubFilletSide(Index) * intDirection)
+                L.Xs = intSide * (dblMid + dblHubProjectionSide(Index) - dblHubFilletSide(Index) * intDirection)
                 L.Ys = dblHubDiameterSide(Index) / 2
-                L.Xe = intSide * (dblMid + Me(Index))
+                L.Xe = intSide * (dblMid + dblHubProjectionSide(Index))
                 L.Ye = dblHubDiameterSide(Index) / 2 - dblHubFilletSide(Index)
                 L(0) = EntitiesCI.DimensionOrient.FreeLengthHorizontal
                 L.DimensionName(0) = "HubChamferX" & Index.ToString
@@ -1431,9 +1431,9 @@ Whoa:
             ' The hub end face goes from the chamfer (or outer edge) down to the axis.
             O.Add(New LineCI, , , )
             L = O(O.Count)
-            L.Xs = intSide * (dblMid + Me(Index))
+            L.Xs = intSide * (dblMid + dblHubProjectionSide(Index))
             L.Ys = dblHubDiameterSide(Index) / 2 - dblHubFilletSide(Index)
-            L.Xe = intSide * (dblMid + Me(Index))
+            L.Xe = intSide * (dblMid + dblHubProjectionSide(Index))
             L.Ye = 0.0#
             L.Restraint(0) = EntitiesCI.Restraints.Vertical
             L(0) = EntitiesCI.DimensionOrient.Horizontal
@@ -1443,7 +1443,7 @@ Whoa:
             L.DimY(0) = L.Ye * 2
             O.Add(New LineCI, , , )
             L = O(O.Count)
-            L.Xs = intSide * (dblMid + Me(Index))
+            L.Xs = intSide * (dblMid + dblHubProjectionSide(Index))
             L.Ys = 0
             L.Xe = intSide * (dblMid + 0)
             L.Ye = 0

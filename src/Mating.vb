@@ -64,6 +64,23 @@ Public MustInherit Class Mating
             End Try
         End Set
     End Property
+    ''' <summary>The warning shown at slot intIndex of the alert list (strWarnings).</summary>
+    <System.ComponentModel.Browsable(False)>
+    Public ReadOnly Property Alerts(ByVal intIndex As Short) As String
+        Get
+            Return strWarnings(intIndex)
+        End Get
+    End Property
+    ''' <summary>Sets or clears the error text at slot intIndex of the alert list (strWarnings).</summary>
+    <System.ComponentModel.Browsable(False)>
+    Public Property ErrorMessage(ByVal intIndex As Short) As String
+        Get
+            Return strWarnings(intIndex)
+        End Get
+        Set(ByVal Value As String)
+            strWarnings(intIndex) = Value
+        End Set
+    End Property
     <System.ComponentModel.Browsable(False)>
     ReadOnly Property blnLocked() As Boolean
         Get

@@ -508,7 +508,7 @@ Imports System.ComponentModel
 
     ''' <summary>
     ''' The selected value is stored with the settings, so existing members must keep their numbers.
-    ''' Members run one number per year within their own range, 14 to 32 and 117 to 124, with 0 and
+    ''' Members run one number per year within their own range, 1 to 32 and 117 to 124, with 0 and
     ''' 101 set apart. A new year takes the next number in its range, not the next position in the
     ''' list.
     ''' </summary>
@@ -533,6 +533,19 @@ Imports System.ComponentModel
         SolidWorks2008 = 16
         SolidWorks2007 = 15
         SolidWorks2006 = 14
+        SolidWorks2005 = 13
+        SolidWorks2004 = 12
+        SolidWorks2003 = 11
+        SolidWorks2002 = 10
+        SolidWorks2001 = 9
+        SolidWorks2000 = 8
+        SolidWorks1999 = 7
+        SolidWorks1998 = 6
+        SolidWorks1997_2 = 5
+        SolidWorks97Plus = 4
+        SolidWorks97 = 3
+        SolidWorks96 = 2
+        SolidWorks95 = 1
         CAMWorks = 101
         SolidCAM2017 = 117
         SolidCAM2018 = 118
@@ -975,6 +988,18 @@ Description("Defines how much the tooth loft cut should overcut the cone distanc
         Figure_11 = 11
         Figure_12 = 12
         Figure_30 = 30
+        Primary = 3
+        Worm_Drive = 40
+        Worm_Drive_Linked = 41
+        Invalid = 98
+        Invalid_30 = 99
+    End Enum
+
+    ''' <summary>
+    ''' Fixed (0) is the value of PlanetMode.None: with no planet mode the planets do not revolve.
+    ''' </summary>
+    Enum PlanetPosition
+        Fixed = 0
     End Enum
 
     ''' <summary>

@@ -18,7 +18,7 @@ Namespace OrderedPropertyGrid
                 Dim attribute As PropertyOrderAttribute = TryCast(pd.Attributes(GetType(PropertyOrderAttribute)), PropertyOrderAttribute)
                 orderedProperties.Add(New KeyValuePair(Of Integer, String)(If(attribute Is Nothing, Integer.MaxValue, attribute.Order), pd.Name))
             Next
-            Dim propertyNames() As String = (From p In orderedProperties Order By p.Key, p.Value Select p.Value).ToArray
+            Dim propertyNames() As String = (From p In orderedProperties Order By p.Key, p.Value Select strName = p.Value).ToArray
             Return pdc.Sort(propertyNames)
         End Function
     End Class

@@ -96,12 +96,12 @@ Partial Public Class SplineExternal
                 ' Only the two ANSI standards warn here, and only when the stored class number is
                 ' above 7.
                 If m_intClass > 7 Then
-                    Me(intPropertyIndex) = "A non-AGMA class is specified for an AGMA Spline."
+                    strWarnings(intPropertyIndex) = "A non-AGMA class is specified for an AGMA Spline."
                 Else
-                    Me(intPropertyIndex) = ""
+                    strWarnings(intPropertyIndex) = ""
                 End If
             Else
-                Me(intPropertyIndex) = ""
+                strWarnings(intPropertyIndex) = ""
             End If
             Return intClassToleranceJIS
         End Get
@@ -122,12 +122,12 @@ Partial Public Class SplineExternal
                 ' all nonclass values are valid.
             ElseIf Standard = InternationalStandard.ANSI_Diametral_B92_1_1996 Or Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                 If m_intClass > 7 Then
-                    Me(intPropertyIndex) = "A non-AGMA class is specified for an AGMA Spline."
+                    strWarnings(intPropertyIndex) = "A non-AGMA class is specified for an AGMA Spline."
                 Else
-                    Me(intPropertyIndex) = ""
+                    strWarnings(intPropertyIndex) = ""
                 End If
             Else
-                Me(intPropertyIndex) = ""
+                strWarnings(intPropertyIndex) = ""
             End If
             Return m_strClass
         End Get

@@ -5,6 +5,15 @@ Partial Public Class SplineExternal
     Private m_dblAddendum As Double
     Private m_intNumberOfTeethtoGageOver As Short
 
+    ''' <summary>
+    ''' JIS B 1603 names of the first three RootAndFit values, so they compare directly with intFit.
+    ''' </summary>
+    Enum JIS_B_1603_Fit
+        Root_Side_Fit
+        FlatRoot_Side_Fit
+        Major_Diameter_Fit
+    End Enum
+
     <System.ComponentModel.Browsable(False)> Public Property dblAddModCoef() As Double
         Get
             ' For DIN 5482 the coefficient is always derived from the modification, so a value set
@@ -935,13 +944,13 @@ Partial Public Class SplineExternal
                 Dim i = CSng(System.Math.Round(25.4 / Me.dblDiametralPitch, 4))
                 Select Case i
                     Case 0.5F, 0.6F, 0.75F, 0.8F, 1.0F, 1.25F, 1.5F, 1.75F, 2.0F, 2.5F, 3.0F, 4.0F, 5.0F, 6.0F, 8.0F, 10.0F
-                        Me(sngVerticalLocation) = ""
+                        strWarnings(sngVerticalLocation) = ""
                     Case Else
-                        Me(sngVerticalLocation) = "The Module is not a standard increment."
+                        strWarnings(sngVerticalLocation) = "The Module is not a standard increment."
                         Exit Select
                 End Select
             Else
-                Me(sngVerticalLocation) = ""
+                strWarnings(sngVerticalLocation) = ""
             End If
 
             ' For example, DP 12.7 gives module 2.

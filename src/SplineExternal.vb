@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Imports System.Math
 Imports GearTrax.OrderedPropertyGrid
 
 <Serializable(), TypeConverter(GetType(PropertySorter))>
@@ -72,6 +73,370 @@ Partial Public Class SplineExternal
 
 #Region "  i.  Standard "
 
+    Dim m_intDINTolerancePosition As Integer = 7
+    Dim m_intDINToleranceGrade As Integer = 8
+    Public Annotation As New AnnotationSplineExternal
+
+    ''' <summary>
+    ''' Starts at tolerance class 5 like the internal spline. Slot 0 of m_dblStream is the SAE
+    ''' nominal diameter, which starts at 1.
+    ''' </summary>
+    Public Sub New(ByVal Name As String)
+        strName = Name
+        m_intStream = New Integer(11) {}
+        m_dblStream = New Double(9) {}
+        m_dblStream(0) = 1
+        m_strClass = enumTolerance_Class.Class_5 : m_intClass = 5
+    End Sub
+
+    <Browsable(False)>
+    Public Property Recalculate() As Boolean
+        Get
+            Return m_intStream(7) <> 0
+        End Get
+        Set(ByVal Value As Boolean)
+            If Value Then m_intStream(7) = 1 Else m_intStream(7) = 0
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Conversion runs only when Value equals the current Units, that is after the Units setter has
+    ''' stored it. Standards with tolerance tables rebuild their limits, so only the face width and,
+    ''' for the others, the stored limits are scaled.
+    ''' </summary>
+    Public Sub SwitchUnits(ByVal Value As ciUnits)
+        If Value <> Units Then Exit Sub
+        Dim ConvFactor As Double = 25.4
+        If Inch = 1 Then ConvFactor = 1 / 25.4
+        dblFaceWidth *= ConvFactor
+        Select Case Standard
+            Case InternationalStandard.DIN_5480, InternationalStandard.JIS_B_1603, InternationalStandard.ANSI_Module_B92_2M_1980_R1989, InternationalStandard.SAE
+            Case Else
+                dblMaxActualToothThickness *= ConvFactor
+                dblMaxEffectiveToothThickness *= ConvFactor
+                dblMinActualToothThickness *= ConvFactor
+                dblMinEffectiveToothThickness *= ConvFactor
+                dblMinorDiameterMax *= ConvFactor
+                dblMinorDiameterMin *= ConvFactor
+                dblMajorDiameterMax *= ConvFactor
+                dblMajorDiameterMin *= ConvFactor
+                dblAddendum *= ConvFactor
+                dblDedendum *= ConvFactor
+        End Select
+    End Sub
+
+    <Category("a Standard"), OrderedPropertyGrid.PropertyOrder(500),
+    Description("Defines the international standard for the component.")>
+    Public Property Standard() As SplineInherit.InternationalStandard
+        Get
+            ' Each read writes warning 60: the replacement-only note for DIN 5482, else empty.
+            Dim intPropOrder As Short = 60
+            If m_strStandard = InternationalStandard.DIN_5482 Then
+                strWarnings(intPropOrder) = "Internal and external spline profiles according to DIN 5482 apply only to orders for replacements. For new designs, spline systems DIN 5480 should be used."
+            Else
+                strWarnings(intPropOrder) = ""
+            End If
+            Return m_strStandard
+        End Get
+        Set(ByVal Value As SplineInherit.InternationalStandard)
+            ' Same transitions as the internal spline. Entering DIN 5480 resets an invalid
+            ' module/teeth pair to module 2 with 16 teeth, and a shaft takes +0.45.
+            If m_strStandard <> InternationalStandard.DIN_5480 And Value = InternationalStandard.DIN_5480 Then
+                If Formulas.blnDINTeethCheck(dblModule, intNumberOfTeeth) = False Then
+                    dblDiametralPitch = 12.7
+                    intNumberOfTeeth = 16
+                End If
+                m_dblAddModCoef = 0.45
+            ElseIf m_strStandard <> InternationalStandard.SAE And Value = InternationalStandard.SAE Then
+                m_intFit = 11
+                m_strFit = RootAndFit.SAE_To_Slide_No_Load.ToString
+            Else
+                m_dblAddModCoef = 0
+            End If
+            m_strStandard = Value
+            If Value = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Or Value = InternationalStandard.ISO_4156_1_2021 Or Value = InternationalStandard.DIN_5480 Or Value = InternationalStandard.DIN_5482 Or Value = InternationalStandard.JIS_B_1603 Then
+                If Units = ciUnits.Inches Then Units = ciUnits.Metric
+            ElseIf Value = InternationalStandard.SAE Then
+                If Units = ciUnits.Metric Then Units = ciUnits.Inches
+            End If
+        End Set
+    End Property
+
+    <Category("a Standard"), OrderedPropertyGrid.PropertyOrder(501),
+    Description("Defines the root and fit for the component.")>
+    Public Property Root_and_Fit() As SplineInherit.RootAndFit
+        Get
+            ' The same corrections as the internal spline: DIN 5482 is always flat root side
+            ' fit, SAE only takes its own fits, and ISO 4156 has no major diameter fit.
+            If Standard = InternationalStandard.DIN_5480 Then
+                If m_intFit = 2 Then Return m_intFit
+                Return RootAndFit.Flat_Root_Side_Fit
+            ElseIf Standard = InternationalStandard.DIN_5482 Then
+                Return RootAndFit.Flat_Root_Side_Fit
+            ElseIf Standard = InternationalStandard.SAE Then
+                If m_intFit = 0 Or m_intFit = 2 Or m_intFit = 1 Then m_intFit = 11
+            ElseIf Standard = InternationalStandard.ISO_4156_1_2021 Then
+                If m_intFit = 2 Then
+                    m_intFit = 0
+                    m_strFit = 0
+                End If
+            Else
+                If m_intFit = 10 Or m_intFit = 11 Or m_intFit = 12 Then m_intFit = 1
+            End If
+            Return m_intFit
+        End Get
+        Set(ByVal Value As SplineInherit.RootAndFit)
+            m_strFit = Value
+            m_intFit = Value
+        End Set
+    End Property
+
+    <Category("a Standard"), OrderedPropertyGrid.PropertyOrder(502),
+    Description("Sets the manufacturing method for the component.")>
+    Public Property Manufacturing_Method_DIN() As ManufacturingMethod
+        Get
+            Return m_strManufacturingMethod
+        End Get
+        Set(ByVal Value As ManufacturingMethod)
+            If Not blnLocked Then m_strManufacturingMethod = Value
+        End Set
+    End Property
+
+    <Category("a Standard"), OrderedPropertyGrid.PropertyOrder(503), Description("")>
+    Public ReadOnly Property Designation() As String
+        Get
+            ' The shaft counterparts of the internal designations: W instead of N for DIN 5480,
+            ' profile B for DIN 5482 and EXT with the fit letter for ANSI.
+            Dim s As String
+            If Standard = InternationalStandard.DIN_5480 Then
+                s = "DIN 5480-W"
+                If Root_and_Fit = RootAndFit.Flat_Root_Major_Diameter_Fit Then s &= "A"
+                Return s & Format$(dblDINReferenceDiameter, "#.###") & "x" & Format$(dblModule, "#.###") & "x" & Format$(dblPressureAngle, "#.###") & "x" &
+                    intNumberOfTeeth.ToString & "x" & Tolerance_Grade.ToString & Deviation.ToString
+            ElseIf Standard = InternationalStandard.DIN_5482 Then
+                Return "B " & dblMajorDiameterMax.ToString & "x" & dblMinorDiameterMax.ToString & " DIN 5482"
+            ElseIf Standard = InternationalStandard.ANSI_Diametral_B92_1_1996 Then
+                s = "EXT " & intNumberOfTeeth.ToString & "Z x " & Format$(dblNormalPitch, "##.###") & "/" & Format$(dblStubPitch, "##.###") & " x " & Format$(dblPressureAngle, "##.###")
+                If Root_and_Fit = RootAndFit.Fillet_Root_Side_Fit Then s &= "R x " Else s &= "P x "
+                Return s & Right(Tolerance_Class.ToString, 1) & " ANSI B92.1-1996"
+            ElseIf Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
+                s = "EXT " & intNumberOfTeeth.ToString & "Z x " & Format$(dblModule, "##.###") & "m x " & Format$(dblPressureAngle, "##.###")
+                If Root_and_Fit = RootAndFit.Fillet_Root_Side_Fit Then s &= "R x " Else s &= "P x "
+                Return s & Right(Tolerance_Class.ToString, 1) & Right(Spline_Fit_Class.ToString, 1) & " ANSI B92.2M-1980"
+            End If
+            Return "N/A"
+        End Get
+    End Property
+
+    <Category("c Pitch"), OrderedPropertyGrid.PropertyOrder(510),
+    Description("Diametral Pitch is used in imperial system gears.")>
+    Public Property Pitch_Diametral() As String
+        Get
+            If Standard = InternationalStandard.SAE Then Return "n/a"
+            Return Format$(m_dblDiametralPitch, strDecimals & "00")
+        End Get
+        Set(ByVal Value As String)
+            If blnLocked Then Exit Property
+            Dim value2 As Double
+            Dim blnFound As Boolean
+            ExtractSimpleValue(Value, value2, 4, blnFound)
+            If blnFound Then
+                dblDiametralPitch = value2
+                SetAllMateDPs()
+            End If
+        End Set
+    End Property
+
+    <Category("c Pitch"), OrderedPropertyGrid.PropertyOrder(511),
+    Description("Stub Diametral Pitch is used with Old American Standard.  Always twice the diametral pitch for an external spline.")>
+    Public ReadOnly Property Pitch_Diametral_Stub() As String
+        Get
+            If Standard = InternationalStandard.SAE Then Return "n/a"
+            Return Format$(dblStubPitch, "0.0000")
+        End Get
+    End Property
+
+    <Category("c Pitch"), OrderedPropertyGrid.PropertyOrder(512),
+    Description("Module is used in metric system gears.  Module = 25.4 / diametral pitch.")>
+    Public Property Modular() As String
+        Get
+            If Standard = InternationalStandard.SAE Then Return "n/a"
+            Return Format$(dblModule, "0.00000")
+        End Get
+        Set(ByVal Value As String)
+            If blnLocked Then Exit Property
+            Dim value2 As Double
+            Dim blnFound As Boolean
+            ExtractSimpleValue(Value, value2, 5, blnFound)
+            If Not blnFound Then Exit Property
+            If Standard = InternationalStandard.DIN_5480 Then
+                ' A module outside the preferred series only warns. The shaft takes the
+                ' coefficient for its reference diameter with the formula's own sign.
+                Select Case Round(value2, 4)
+                    Case 0.5, 0.6, 0.75, 0.8, 1, 1.25, 1.5, 1.75, 2, 2.5, 3, 4, 5, 6, 8, 10
+                    Case Else
+                        MessageBox.Show("The value is not in the preferred series for DIN splines.", "GearTrax")
+                End Select
+                Dim intRefDia As Short = CShort(dblDINReferenceDiameter)
+                dblDiametralPitch = 25.4 / value2
+                dblAddModCoef = Formulas.dblDINShaftAddModCoef(value2, intRefDia, CShort(intNumberOfTeeth))
+            End If
+            dblDiametralPitch = 25.4 / value2
+        End Set
+    End Property
+
+    <Category("c Pitch"), OrderedPropertyGrid.PropertyOrder(513),
+    Description("Circular Pitch is the arc length of a single pitch at the pitch diameter.")>
+    Public Property Pitch_Circular As String
+        Get
+            If Standard = InternationalStandard.SAE Then Return "n/a"
+            Return Format(dblCirclePitch, strDecimals & LengthUnits)
+        End Get
+        Set(ByVal value As String)
+            If blnLocked Then Exit Property
+            Dim dblTemp As Double
+            Dim blnOK As Boolean
+            ExtractLinearValue(value, dblTemp, 4, LengthUnits, blnOK)
+            If blnOK Then dblCirclePitch = dblTemp
+        End Set
+    End Property
+
+    <Category("e Spline Geometry Data"), OrderedPropertyGrid.PropertyOrder(420),
+    Description("Defines the number of teeth for this component.")>
+    Public Property Number_of_teeth As Double
+        Get
+            Return intNumberOfTeeth
+        End Get
+        Set(ByVal value As Double)
+            If blnLocked Then Exit Property
+            If Standard = InternationalStandard.SAE Then
+                ' SAE takes only 4, 6, 10 or 16 teeth.
+                If value = 4 Or value = 6 Or value = 10 Or value = 16 Then
+                    m_intNumberofTeeth = CInt(value)
+                Else
+                    MessageBox.Show("The number of teeth for a SAE is limited to 4, 6, 10 or 16", "GearTrax", MessageBoxButtons.OK)
+                End If
+            ElseIf Standard = InternationalStandard.DIN_5480 Then
+                ' Set with the DIN series check by the spline screen.
+            Else
+                If value <= Default1.objOptions.intMaxNumTeeth And value > 0 Then intNumberOfTeeth = CInt(value)
+            End If
+        End Set
+    End Property
+
+    <Category("e Spline Geometry Data"), OrderedPropertyGrid.PropertyOrder(421),
+    Description("Pressure Angle is the angle of the tooth at the pitch diameter.")>
+    Public Property Pressure_Angle As String
+        Get
+            If Standard = InternationalStandard.SAE Then Return "n/a"
+            Return Format(dblPressureAngle, strDecimals & Angle_Units)
+        End Get
+        Set(value As String)
+            If blnLocked Then Exit Property
+            Dim dblTemp As Double
+            Dim blnOK As Boolean
+            ExtractDegreeValue(value, dblTemp, 4, blnOK)
+            If blnOK Then m_dblPressureAngle = dblTemp
+        End Set
+    End Property
+
+    <Category("e Spline Geometry Data"), OrderedPropertyGrid.PropertyOrder(523),
+    Description("Pitch Diameter is a theoretical diameter of the spline.")>
+    Public Property Diameter_Pitch As String
+        Get
+            If Standard = InternationalStandard.SAE Then Return "n/a"
+            Return Format(dblPitchDiameter, strDecimals & LengthUnits)
+        End Get
+        Set(ByVal value As String)
+            If blnLocked Then Exit Property
+            Dim dblTemp As Double
+            Dim blnOK As Boolean
+            ExtractLinearValue(value, dblTemp, 4, LengthUnits, blnOK)
+            If blnOK Then dblPitchDiameter = dblTemp
+        End Set
+    End Property
+
+    <Category("e Spline Geometry Data"), OrderedPropertyGrid.PropertyOrder(525),
+    Description("Defines the Maximum Major Diameter.  This is normally read only unless 'No Class' is specified.")>
+    Public Property Diameter_Major_Maximum As String
+        Get
+            Return Format(dblMajorDiameterMax, strDecimals & LengthUnits)
+        End Get
+        Set(ByVal value As String)
+            If blnLocked Then Exit Property
+            Dim dblTemp As Double
+            Dim blnOK As Boolean
+            If blnNoClass() Then
+                ExtractLinearValue(value, dblTemp, 4, LengthUnits, blnOK)
+                ' The addendum follows the maximum major diameter: (42.5 - 40) / 2 = 1.25.
+                If blnOK Then dblMajorDiameterMax = dblTemp : dblAddendum = (dblTemp - dblPitchDiameter) / 2
+            End If
+        End Set
+    End Property
+
+    <Category("e Spline Geometry Data"), OrderedPropertyGrid.PropertyOrder(526),
+    Description("Defines the Minimum Major Diameter.  This is normally read only unless 'No Class' is specified.")>
+    Public Property Diameter_Major_Minimum As String
+        Get
+            Return Format(dblMajorDiameterMin, strDecimals & LengthUnits)
+        End Get
+        Set(ByVal value As String)
+            If blnLocked Then Exit Property
+            Dim dblTemp As Double
+            Dim blnOK As Boolean
+            If blnNoClass() Then
+                ExtractLinearValue(value, dblTemp, 4, LengthUnits, blnOK)
+                If blnOK Then dblMajorDiameterMin = dblTemp
+            End If
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' True when the standard's class (the tolerance position for DIN 5480) is No_Class, so a
+    ''' derived diameter may be typed in. Otherwise it says why not and returns False.
+    ''' </summary>
+    Private Function blnNoClass() As Boolean
+        If Standard = InternationalStandard.DIN_5480 Then
+            If Deviation = enmTolerance_Position.No_Class Then Return True
+            MessageBox.Show("This is read only unless the Tolerance Position is set to 'No Class'.", "GearTrax")
+        ElseIf Standard = InternationalStandard.JIS_B_1603 Then
+            If Tolerance_Class_JIS = enumTolerance_ClassJIS.No_Class Then Return True
+            MessageBox.Show("This is normally read only unless 'No Class' is specified.", "GearTrax")
+        Else
+            If Tolerance_Class = enumTolerance_Class.No_Class Then Return True
+            MessageBox.Show("This is normally read only unless 'No Class' is specified.", "GearTrax")
+        End If
+        Return False
+    End Function
+
+    <Browsable(False)> Public Property dblDiameterNominalSAE As Double
+        Get
+            Return m_dblStream(0)
+        End Get
+        Set(ByVal value As Double)
+            m_dblStream(0) = value
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Private Property intDINTolerancePosition() As Short
+        Get
+            Return CType(m_intDINTolerancePosition, Short)
+        End Get
+        Set(ByVal Value As Short)
+            m_intDINTolerancePosition = Value
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public Property intDINToleranceGrade() As Short
+        Get
+            Return CType(m_intDINToleranceGrade, Short)
+        End Get
+        Set(ByVal Value As Short)
+            m_intDINToleranceGrade = Value
+        End Set
+    End Property
 #End Region
 
 #Region " ii.  Number of Teeth "

@@ -41,6 +41,16 @@ Public MustInherit Class SplineInherit
         SAE_To_Slide_Under_Load
     End Enum
 
+    ''' <summary>
+    ''' Fit names used by the ANSI tolerance tables, in the order of the first three RootAndFit
+    ''' values (fillet root side, flat root side, major diameter), so they compare with intFit.
+    ''' </summary>
+    Public Enum Fits
+        Minor
+        Major
+        Close_At_Major
+    End Enum
+
     Public Enum TeethToPattern
         All
         First_10

@@ -196,12 +196,12 @@ Partial Public Class SplineInternal
                 ' so floating noise such as 1.9999999 still matches 2.
                 Select Case Math.Round(25.4 / dblDiametralPitch, 4)
                     Case 0.5, 0.6, 0.75, 0.8, 1, 1.25, 1.5, 1.75, 2, 2.5, 3, 4, 5, 6, 8, 10
-                        Me.Item(intIndex) = ""
+                        Me(intIndex) = ""
                     Case Else
-                        Me.Item(intIndex) = "The Module is not a standard increment."
+                        Me(intIndex) = "The Module is not a standard increment."
                 End Select
             Else
-                Me.Item(intIndex) = ""
+                Me(intIndex) = ""
             End If
             Return 25.4 / dblDiametralPitch
         End Get
@@ -284,12 +284,12 @@ Partial Public Class SplineInternal
                 ' A coefficient of exactly 0 is treated as "no reference diameter given" and posts
                 ' the note at Item(6).
                 If dblAddModCoef = 0 Then
-                    Me.Item(intIndex) = "A DIN 5480 Reference diameter has not been specified."
+                    Me(intIndex) = "A DIN 5480 Reference diameter has not been specified."
                 Else
-                    Me.Item(intIndex) = ""
+                    Me(intIndex) = ""
                 End If
             Else
-                Me.Item(intIndex) = ""
+                Me(intIndex) = ""
             End If
             If Standard = InternationalStandard.DIN_5480 Or Standard = InternationalStandard.DIN_5482 Then
                 ' The reference diameter is shown with no decimals, to match the whole-number
@@ -507,13 +507,13 @@ Partial Public Class SplineInternal
     Public Property Diameter_Minor_Minimum As String
         Get
             Dim intIndex As Short = 45
-            Me.Item(intIndex) = ""
+            Me(intIndex) = ""
             ' For DIN 5482, reading this property also posts the k chamfer note at Item(45); for
             ' other standards it clears that note.
             If Standard = InternationalStandard.DIN_5482 Then
                 ' 15971 Wish List - 18. e	I want a warning added to the notes on the file that the k chamfer will need
                 ' to be manually added to the cad part file.
-                Me.Item(intIndex) = "The k chamfer will need to be manually added to the CAD part file."
+                Me(intIndex) = "The k chamfer will need to be manually added to the CAD part file."
             End If
             Return Format(dblMinorDiameterMin, strDecimals & LengthUnits)
         End Get

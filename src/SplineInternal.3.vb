@@ -438,12 +438,12 @@ Partial Public Class SplineInternal
             ElseIf Standard = InternationalStandard.ANSI_Diametral_B92_1_1996 _
                 Or Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                 If m_intClass > 7 Then
-                    Me.Item(intRow) = "A non-ANSI class is specified for an ANSI Spline."
+                    Me(intRow) = "A non-ANSI class is specified for an ANSI Spline."
                 Else
-                    Me.Item(intRow) = ""
+                    Me(intRow) = ""
                 End If
             Else
-                Me.Item(intRow) = ""
+                Me(intRow) = ""
             End If
             Return CType(intClassJIS, enumTolerance_ClassJIS)
         End Get
@@ -534,12 +534,12 @@ Partial Public Class SplineInternal
             ElseIf Standard = InternationalStandard.ANSI_Diametral_B92_1_1996 _
                 Or Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                 If m_intClass > 7 Then
-                    Me.Item(intRow) = "A non-ANSI class is specified for an ANSI Spline."
+                    Me(intRow) = "A non-ANSI class is specified for an ANSI Spline."
                 Else
-                    Me.Item(intRow) = ""
+                    Me(intRow) = ""
                 End If
             Else
-                Me.Item(intRow) = ""
+                Me(intRow) = ""
             End If
             Return CType(m_strClass, enumTolerance_Class)
         End Get

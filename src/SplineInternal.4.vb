@@ -1,3 +1,5 @@
+Imports System.Math
+
 Partial Public Class SplineInternal
     Inherits GearTrax.SplineInherit
 
@@ -35,7 +37,7 @@ Partial Public Class SplineInternal
     ''' <returns>Double</returns>
     ''' <remarks>Defines the Basic Variation</remarks>
     <ComponentModel.Browsable(False)>
-    Default Public ReadOnly Property dblEffectiveVariationIntModule(ByVal my_Class As Integer) As Double
+    Public ReadOnly Property dblEffectiveVariationIntModule(ByVal my_Class As Integer) As Double
         Get
             Dim dblP As Double = GetTotalIndexVariationModule(my_Class)
             Dim dblF As Double = GetTotalProfileVariationModule(my_Class)

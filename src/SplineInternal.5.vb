@@ -3,6 +3,8 @@ Imports System.ComponentModel
 Partial Class SplineInternal
     Inherits SplineInherit
 
+    Private Const Pii As Double = Math.PI
+
     <Category("h Inspection"), OrderedPropertyGrid.PropertyOrder(460), Description("Defines the GoNoGo Pin Diameter for measurement over pins.")>
     Public ReadOnly Property Pin_Diameter_GoNoGo() As String
         Get

@@ -1,4 +1,4 @@
-Imports GearTrax.CADModule.PartFeaturesALL
+Imports GearTrax.PartFeaturesALL
 
 Partial Public Class SplineInternal
     Inherits SplineInherit
@@ -228,7 +228,7 @@ Partial Public Class SplineInternal
             ln.Xe = -dblCZGages
             ln.Ye = dblBlankRadius
             ln.Restraint(0) = LineCI.Restraints.Vertical
-            ln.DimensionOrient(0) = LineCI.DimensionOrient.Horizontal
+            ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Horizontal
             ln.DimensionPartner(0) = 0
             ln.DimensionName(0) = "Side1"
             ' DimX and DimY only place the dimension text, here at twice the line's x position so
@@ -243,7 +243,7 @@ Partial Public Class SplineInternal
             ln.Xe = dblCZGages
             ln.Ye = dblBlankRadius
             ln.Restraint(0) = LineCI.Restraints.Horizontal
-            ln.DimensionOrient(0) = LineCI.DimensionOrient.Vertical
+            ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
             ln.DimensionPartner(0) = 0
             ln.DimensionPartner(0) = 0
             ln.DimensionName(0) = "BlankRadius"
@@ -257,7 +257,7 @@ Partial Public Class SplineInternal
             ln.Xe = dblCZGages
             ln.Ye = ptY
             ln.Restraint(0) = LineCI.Restraints.Vertical
-            ln.DimensionOrient(0) = LineCI.DimensionOrient.Horizontal
+            ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Horizontal
             ln.DimensionPartner(0) = 0
             ln.DimensionName(0) = "Side2"
             ln.DimX(0) = ln.Xe * 2
@@ -270,7 +270,7 @@ Partial Public Class SplineInternal
             ln.Xe = -dblCZGages
             ln.Ye = ptY
             ln.Restraint(0) = LineCI.Restraints.Horizontal
-            ln.DimensionOrient(0) = LineCI.DimensionOrient.Vertical
+            ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
             ln.DimensionPartner(0) = 0
             ln.DimensionPartner(0) = 0
             ln.DimensionName(0) = "MinorRadius"
@@ -406,13 +406,13 @@ Partial Public Class SplineInternal
             ln.Xe = XeNow
             ln.Ye = dblBoreRadius
             ln.Restraint(0) = LineCI.Restraints.Vertical
-            ln.DimensionOrient(0) = LineCI.DimensionOrient.Horizontal
+            ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Horizontal
             ln.DimensionPartner(0) = 0
             ln.DimensionName(0) = "BoreSide1"
 
             ln.DimX(0) = ln.Xe * 0.5
             ln.DimY(0) = ln.Ye * 0.5
-            ln.DimensionOrient(1) = LineCI.DimensionOrient.FreeLengthVertical
+            ln.DimensionOrient(1) = EntitiesCI.DimensionOrient.FreeLengthVertical
             ln.DimensionName(1) = "BoreSide2"
             ln.DimX(1) = ln.Xe * 2
             ln.DimY(1) = ln.Ye * 0.5
@@ -432,7 +432,7 @@ Partial Public Class SplineInternal
             ln.Xe = XsNow
             ln.Ye = ptY
             ln.Restraint(0) = LineCI.Restraints.Vertical
-            ln.DimensionOrient(0) = LineCI.DimensionOrient.Horizontal
+            ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Horizontal
             ln.DimensionPartner(0) = 0
             ln.DimensionName(0) = "BoreSide2"
 
@@ -552,11 +552,11 @@ Partial Public Class SplineInternal
                 arcLine.Yc = 0
                 arcLine.Direction = 1
 
-                arcLine.DimensionOrient(0) = LineCI.DimensionOrient.Diameter
+                arcLine.DimensionOrient(0) = EntitiesCI.DimensionOrient.Diameter
                 arcLine.DimX(0) = dblWidth * 0.5
                 arcLine.DimY(0) = dblWidth * 0.5
                 arcLine.DimensionName(0) = "NominalDiameter"
-                arcLine.DimensionOrient(1) = LineCI.DimensionOrient.Concentric
+                arcLine.DimensionOrient(1) = EntitiesCI.DimensionOrient.Concentric
                 arcLine.DimensionPartner(1) = 0
 
                 'Line2
@@ -568,7 +568,7 @@ Partial Public Class SplineInternal
                 ln.Xe = dblFilletRadius
                 ln.Ye = -dblTopWidth
                 ln.Restraint(0) = LineCI.Restraints.Horizontal
-                ln.DimensionOrient(0) = LineCI.DimensionOrient.Vertical
+                ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
                 ln.DimensionPartner(0) = 0
 
                 ln.DimX(0) = dblWidth * 1.1
@@ -584,7 +584,7 @@ Partial Public Class SplineInternal
                 ln.Xe = dblFilletRadius
                 ln.Ye = dblTopWidth
                 ln.Restraint(0) = LineCI.Restraints.Vertical
-                ln.DimensionOrient(0) = LineCI.DimensionOrient.Horizontal
+                ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Horizontal
                 ln.DimensionPartner(0) = 0
 
                 ln.DimX(0) = dblWidth * 0.5
@@ -601,7 +601,7 @@ Partial Public Class SplineInternal
                 ln.Xe = dblWidth
                 ln.Ye = dblTopWidth
                 ln.Restraint(0) = LineCI.Restraints.Horizontal
-                ln.DimensionOrient(0) = LineCI.DimensionOrient.Vertical
+                ln.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
                 ln.DimensionPartner(0) = 0
 
                 ln.DimX(0) = dblWidth * 1.1

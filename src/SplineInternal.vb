@@ -176,8 +176,8 @@ Partial Public Class SplineInternal
         p3.DashPattern = sc
         Dim p4 As New Pen(Color.FromArgb(objOptions.Style.Color_Base_Line_Intensity.GetHashCode, objOptions.Style.Color_Base_Line), 1 / G.DpiX)
         p4.DashPattern = sb
-        If SI.myDB Is Nothing Then RecalculateALL()
-        Dim pData() As Double = SI.myDB
+        If SI.myDB(True) Is Nothing Then RecalculateALL()
+        Dim pData() As Double = SI.myDB(True)
         Dim Pts(-1) As PointF
         Dim pc As Short
         pc += 1
@@ -188,7 +188,7 @@ Partial Public Class SplineInternal
         Dim sngPrevEndX, sngPrevEndY As Single
         ' myDB holds interleaved x,y pairs, so its length must be even. Pts must end with one
         ' point per pair for the indexing below.
-        For i As Integer = 0 To SI.myDB.Length - 1 Step 2
+        For i As Integer = 0 To SI.myDB(True).Length - 1 Step 2
             AddPoint(Pts, pData(i), pData(i + 1), ci)
         Next i
         Dim dblPitchAngle, dblHubLength, dblTranslateY As Double

@@ -470,9 +470,9 @@ Partial Public Class Sprocket : Inherits HubBore
             PartFeatures.HubRevolve1.SketchCI.SketchName = "HubSketchSide1"
             PartFeatures.HubRevolve1.Name = "HubRevolve1"
             PartFeatures.HubRevolve1.Degrees = dblSC_Degrees
-            ' A positive Item(1) makes the hub add material, while zero or negative makes its
-            ' revolve a cut; Item(2) works the same way for side 2.
-            If Me.Item(1) > 0.0# Then
+            ' A positive hub projection on side 1 makes the hub add material, while zero or negative
+            ' makes its revolve a cut; side 2 works the same way.
+            If Me.dblHubProjectionSide(1) > 0.0# Then
                 PartFeatures.HubRevolve1.IsCut = False
             Else
                 PartFeatures.HubRevolve1.IsCut = True
@@ -483,7 +483,7 @@ Partial Public Class Sprocket : Inherits HubBore
             PartFeatures.HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
             PartFeatures.HubRevolve2.Name = "HubRevolve2"
             PartFeatures.HubRevolve2.Degrees = dblSC_Degrees
-            If Me.Item(2) > 0.0# Then
+            If Me.dblHubProjectionSide(2) > 0.0# Then
                 PartFeatures.HubRevolve2.IsCut = False
             Else
                 PartFeatures.HubRevolve2.IsCut = True
@@ -540,7 +540,7 @@ Partial Public Class Sprocket : Inherits HubBore
                 'Add the entities to the collection
                 colANSIRevolveEntities = New Collection
                 For i = 0 To intNumberOfStrands - 1
-                    sngOffset = .Item(intSeries) * i
+                    sngOffset = .K(intSeries) * i
 
                     ' First Segment
                     If i = 0 Then
@@ -696,7 +696,7 @@ Partial Public Class Sprocket : Inherits HubBore
                         'assign the new points
                         myLine.Xs = -e + dblSprocketWidth + sngOffset
                         myLine.Ys = MHD / 2.0
-                        myLine.Xe = -e + .Item(intSeries) + sngOffset
+                        myLine.Xe = -e + .K(intSeries) + sngOffset
                         myLine.Ye = MHD / 2.0
                         'assign the new constraint
                         myLine.Restraint(0) = EntitiesCI.Restraints.Horizontal

@@ -52,10 +52,10 @@ Partial Public Class Sprocket
                 Case ChainNumber.ANSI_2122_C2122_Double_Pitch_Chain : m_dblRollerDiameter = 1.75 * Inch
                 Case ChainNumber.Special_geometry_ASA '' unknown roller diameter
 
-                ' Any chain value at or below W_G50__ASME_B29_1M_16A that was not matched above
+                ' Any chain value up to the last ASME silent chain that was not matched above
                 ' returns 0. The DIN, ASME and non-standard cases below are only reached for
                 ' values above it, so they must stay after this line.
-                Case Is <= ChainNumber.W_G50__ASME_B29_1M_16A : m_dblRollerDiameter = 0
+                Case Is <= ChainNumber.ASME_B29_2M_2007_Silent_Chain_50_80mm_Pitch : m_dblRollerDiameter = 0
                 ' The DIN diameters are millimetre sizes divided by 25.4. For example, 3.2 mm /
                 ' 25.4 = 0.12598 in.
                 Case ChainNumber.DIN_03_8187_1 : m_dblRollerDiameter = 0.12598425196850396 * Inch

@@ -18,15 +18,15 @@ Inherits HubBore
                 ' depends on where it sits in the enum's declared order, and the first matching
                 ' Case wins.
                 Select Case Chain_Number
-                    Case ChainNumber.ANSI_60__ISO_06B_Chain To ChainNumber.ANSI_7022_Chain
+                    Case ChainNumber.DIN_03_8187_1 To ChainNumber.DIN_72B_1_8187_1
                         ' For example, a pitch diameter of 100, pitch 19.05 and roller 11.91 give
                         ' 100 + 23.8125 - 11.91 = 111.90.
                         Return dblPitchDiameter + 1.25 * dblChainPitch - dblRollerDiameter
 
-                    Case ChainNumber.ANSI_B29_1M_40__08A_Chain To ChainNumber.ANSI_B29_1M_160__32A_Chain
+                    Case ChainNumber.ASME_B29_2M_2007_Silent_Chain_0_1875_Pitch To ChainNumber.ASME_B29_2M_2007_Silent_Chain_50_80mm_Pitch
                         Return MHD
 
-                    Case ChainNumber.SAE_J1483_0_6540_Pitch_Silent_Chain_16_6mm_Pitch To ChainNumber.SAE_J1483_4_0000_Pitch_Silent_Chain_101_6mm_Pitch
+                    Case ChainNumber.ASME_B29_10M_1997_No_2010 To ChainNumber.ASME_B29_10M_1997_No_5628
                         Dim pnt1, pnt2, pnt3, pnt4, pnt5, pnt6, pnt7 As PointF
                         Dim sngRadius As Single
                         GetASME_B29_10_15_Points(pnt1, pnt2, pnt3, pnt4, pnt5, pnt6, pnt7, sngRadius, True)
@@ -40,7 +40,7 @@ Inherits HubBore
                         m_OD = 2 * (Math.Sqrt(pnt6.X ^ 2 + pnt6.Y ^ 2) * Math.Cos(sngAngle) + sngHeight)
                         Return m_OD
 
-                    Case ChainNumber.ASME_B29_10_15_S_0_315_In__Pitch To ChainNumber.ASME_B29_10_15_S_1_00_In__Pitch
+                    Case ChainNumber.ASME_B29_15M_1997_No_2915_10 To ChainNumber.ASME_B29_15M_1997_No_2915_90
                         Dim pnt1, pnt2, pnt3, pnt4, pnt5, pnt6, pnt7 As PointF
                         Dim sngRadius As Single
                         GetASME_B29_10_15_Points(pnt1, pnt2, pnt3, pnt4, pnt5, pnt6, pnt7, sngRadius, True)
@@ -114,11 +114,11 @@ Inherits HubBore
 
                     ' The higher threshold must stay first, since values at or above it would also
                     ' match the second Case.
-                    Case Is >= ChainNumber.ANSI_60__ISO_06B_Chain
+                    Case Is >= ChainNumber.DIN_03_8187_1
                         ' The last factor is 1/25.4, so the hub clears the plate depth, twice r4
                         ' and one further 1/25.4 of Inch.
-                        Return Me.dblChainPitch * Formulas.Cotan(360 / intNumberofTeeth / 2 * ToRadians) - 1.05 * dblPlateDepthG - (2 * r4) - (Inch * 0.03937007874015748)
-                    Case Is >= ChainNumber.ANSI_B29_1M_40__08A_Chain
+                        Return Me.dblChainPitch * Formulas.Cotan(360 / intNumberofTeeth / 2 * inRad) - 1.05 * dblPlateDepthG - (2 * r4) - (Inch * 0.03937007874015748)
+                    Case Is >= ChainNumber.ASME_B29_2M_2007_Silent_Chain_0_1875_Pitch
                         Select Case Chain_Number
                             Case ChainNumber.ASME_B29_2M_2007_Silent_Chain_0_1875_Pitch, ChainNumber.ASME_B29_2M_2007_Silent_Chain_4_76mm_Pitch
                                 Return dblSC_E(Me) + dblSC_TipRadius(Me) * 2

@@ -237,11 +237,11 @@ Partial Public Class Sprocket
         ' -myAP.dblY directly, which is the same value.
         dblNS = -myAP.dblY
 
-        ' Each strand is offset by Series(intSeries) from the one before. A total width of 30 and
+        ' Each strand is offset by K(intSeries) from the one before. A total width of 30 and
         ' a series of 20 give dblZ = 15, so strand 0 starts at -15 and strand 1 at 5.
         For i = 0 To s.Number_of_Strands - 1
             'Calulate ExtractionDistance from Origin
-            dblExtractionDistance = s.Series(s.intSeries) * i 'Chain feed direction
+            dblExtractionDistance = s(s.intSeries) * i 'Chain feed direction
 
             'Outside attachment point Diameter
             dblBore = 0!
@@ -285,9 +285,9 @@ Partial Public Class Sprocket
             If i <> s.intNumberOfStrands - 1 Then
                 DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
 
-                DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s.Series(s.intSeries) + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
-                DrawCylinderEdges(G, myPen2, "Z", s.MHD, (s.Series(s.intSeries) - s.dblSprocketWidth) / 2, s.MHD, -(s.Series(s.intSeries) - s.dblSprocketWidth) / 2,
-                               myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + (s.Series(s.intSeries) - s.dblSprocketWidth) / 2 + dblExtractionDistance, 0, sngEW, sngNS, Scale / sngInch)
+                DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s(s.intSeries) + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
+                DrawCylinderEdges(G, myPen2, "Z", s.MHD, (s(s.intSeries) - s.dblSprocketWidth) / 2, s.MHD, -(s(s.intSeries) - s.dblSprocketWidth) / 2,
+                               myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + (s(s.intSeries) - s.dblSprocketWidth) / 2 + dblExtractionDistance, 0, sngEW, sngNS, Scale / sngInch)
             End If
 
 #If LOD = False Then
@@ -298,7 +298,7 @@ Partial Public Class Sprocket
 
         Next i
 
-        If s.intNumberOfStrands > 1 Then dblTemp = s.Series(s.intSeries) * (s.intNumberOfStrands - 1) Else dblTemp = 0
+        If s.intNumberOfStrands > 1 Then dblTemp = s(s.intSeries) * (s.intNumberOfStrands - 1) Else dblTemp = 0
 
         'Draw Pitch Lines
         DrawLine3dRev2(G, myCutPen, 0, 0, -dblZ / 0.8, 0, 0, dblZ / 0.8, 0.0!, 0.0!, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0.0!, Scale / sngInch, 1)
@@ -428,8 +428,8 @@ Partial Public Class Sprocket
 
         For i = 0 To s.intNumberOfStrands - 1
             'Calulate ExtractionDistance from Origin
-            dblX2 = -(dblExtractionDistance + s.Series(s.intSeries))
-            dblExtractionDistance = s.Series(s.intSeries) * i 'Chain feed direction
+            dblX2 = -(dblExtractionDistance + s(s.intSeries))
+            dblExtractionDistance = s(s.intSeries) * i 'Chain feed direction
 
             'Outside attachment point Diameter
             dblBore = 0.0#
@@ -466,9 +466,9 @@ Partial Public Class Sprocket
             If i <> s.intNumberOfStrands - 1 Then
                 DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
 
-                DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s.Series(s.intSeries) + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
-                DrawCylinderEdges(G, myPen2, "Z", s.MHD, (s.Series(s.intSeries) - s.dblSprocketWidth) / 2, s.MHD, -(s.Series(s.intSeries) - s.dblSprocketWidth) / 2,
-                               myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + (s.Series(s.intSeries) - s.dblSprocketWidth) / 2 + dblExtractionDistance, 0, sngEW, sngNS, Scale / sngInch)
+                DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s(s.intSeries) + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
+                DrawCylinderEdges(G, myPen2, "Z", s.MHD, (s(s.intSeries) - s.dblSprocketWidth) / 2, s.MHD, -(s(s.intSeries) - s.dblSprocketWidth) / 2,
+                               myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + (s(s.intSeries) - s.dblSprocketWidth) / 2 + dblExtractionDistance, 0, sngEW, sngNS, Scale / sngInch)
             End If
 
 
@@ -486,7 +486,7 @@ Partial Public Class Sprocket
         s.dblCutDepth = s.dblSprocketThickness
 
 #If LOD = False Then
-        If s.intNumberOfStrands > 1 Then dblTemp = s.Series(s.intSeries) * (s.intNumberOfStrands - 1) Else dblTemp = 0
+        If s.intNumberOfStrands > 1 Then dblTemp = s(s.intSeries) * (s.intNumberOfStrands - 1) Else dblTemp = 0
 
         'Draw Pitch Lines
         DrawLine3dRev2(G, myCutPen, 0, 0, -dblZ / 0.8, 0, 0, dblZ / 0.8, 0.0!, 0.0!, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0.0!, Scale / sngInch, 1)
@@ -530,8 +530,8 @@ Partial Public Class Sprocket
 
         For i = 0 To s.intNumberOfStrands - 1
             'Calulate ExtractionDistance from Origin
-            dblX2 = -(dblExtractionDistance + s.Series(s.intSeries))
-            dblExtractionDistance = s.Series(s.intSeries) * i 'Chain feed direction
+            dblX2 = -(dblExtractionDistance + s(s.intSeries))
+            dblExtractionDistance = s(s.intSeries) * i 'Chain feed direction
 
             'Outside attachment point Diameter
             dblBore = 0.0#
@@ -569,9 +569,9 @@ Partial Public Class Sprocket
             If i <> s.intNumberOfStrands - 1 Then
                 DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
 
-                DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s.Series(s.intSeries) + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
-                DrawCylinderEdges(G, myPen2, "Z", s.MHD, (s.Series(s.intSeries) - s.dblSprocketWidth) / 2, s.MHD, -(s.Series(s.intSeries) - s.dblSprocketWidth) / 2,
-                               myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + (s.Series(s.intSeries) - s.dblSprocketWidth) / 2 + dblExtractionDistance, 0, sngEW, sngNS, Scale / sngInch)
+                DrawCircle3d(G, myPen2, s.MHD, myAP.dblX, dblNS, myAP.dblZ - dblZ + s(s.intSeries) + dblExtractionDistance, 0.0#, sngEW, sngNS, 60, Scale / sngInch, 0.25!, False, 0)
+                DrawCylinderEdges(G, myPen2, "Z", s.MHD, (s(s.intSeries) - s.dblSprocketWidth) / 2, s.MHD, -(s(s.intSeries) - s.dblSprocketWidth) / 2,
+                               myAP.dblX, dblNS, myAP.dblZ - dblZ + s.dblSprocketWidth + (s(s.intSeries) - s.dblSprocketWidth) / 2 + dblExtractionDistance, 0, sngEW, sngNS, Scale / sngInch)
             End If
 
 #Else
@@ -594,7 +594,7 @@ Partial Public Class Sprocket
         s.dblCutDepth = s.dblSprocketThickness
 
 #If LOD = False Then
-        If s.intNumberOfStrands > 1 Then dblTemp = s.Series(s.intSeries) * (s.intNumberOfStrands - 1) Else dblTemp = 0
+        If s.intNumberOfStrands > 1 Then dblTemp = s(s.intSeries) * (s.intNumberOfStrands - 1) Else dblTemp = 0
 
         'Draw Pitch Lines
         DrawLine3dRev2(G, myCutPen, 0, 0, -dblZ / 0.8, 0, 0, dblZ / 0.8, 0.0!, 0.0!, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0.0!, Scale, 1)

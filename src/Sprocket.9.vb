@@ -82,7 +82,7 @@ Partial Class Sprocket
                                   myAP.dblX, Y0, myAP.dblZ - w + s.dblSprocketWidth + (s(s.intSeries) - s.dblSprocketWidth) / 2 + offset1, 0, sngEW, sngNS, Scale / myLoc1)
             End If
 
-            If s.Chain_Number <= ChainNumber.No_80 Then
+            If s.Chain_Number <= ChainNumber.ASME_B29_10M_1997_No_5628 Then
                 s.DrawToothCutASME_B29_10M_1997(G, s, myAP, myInstance, myPen, sngEW, sngNS, CSng(myAP.dblX), CSng(Y0), CSng(myAP.dblZ - w + s.dblSprocketWidth / 2 + offset1), Rotation, Scale / myLoc1)
             Else
                 s.DrawToothCutASME_B29_10M_1997(G, s, myAP, myInstance, myPen, sngEW, sngNS, CSng(myAP.dblX), CSng(Y0), CSng(myAP.dblZ - w + s.dblSprocketWidth / 2 + offset1), Rotation, Scale / myLoc1)
@@ -171,7 +171,7 @@ Partial Class Sprocket
 
         If Not blnForDXF Then
             Dim ang3 As Single
-            If Chain_Number <= ChainNumber.No_80 Then
+            If Chain_Number <= ChainNumber.ASME_B29_10M_1997_No_5628 Then
                 ' ang3 is in radians and falls linearly with tooth count. 6 teeth give 1.5, and 36
                 ' teeth give 0.85 here and 0.55 in the other branch.
                 ang3 = CSng(1.5 - (Me.intNumberofTeeth - 6) / 30 * 0.65)
@@ -200,8 +200,8 @@ Partial Class Sprocket
         'this sub draws the cutout teeth on ASME B29.10 and 15 chains using c,s,and e
 
         If intNumberofTeeth > 36 Then Exit Sub
-        ' Tooth counts outside 7 to 36, or 6 to 36 above No_80, return without drawing anything.
-        If Chain_Number <= ChainNumber.No_80 Then
+        ' Tooth counts outside 7 to 36, or 6 to 36 for the B29.15M chains, return without drawing anything.
+        If Chain_Number <= ChainNumber.ASME_B29_10M_1997_No_5628 Then
             If intNumberofTeeth < 7 Then Exit Sub
         Else
             If intNumberofTeeth < 6 Then Exit Sub

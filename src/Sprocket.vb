@@ -100,7 +100,7 @@ Imports GearTrax.OrderedPropertyGrid
 			If Not blnLocked Then
 				m_strSeries = value
 				' For an Integer-based enum GetHashCode returns the underlying value, so
-				' m_intSeries is the series number. Number_of_Strands uses it as an Item index.
+				' m_intSeries is the series number. Number_of_Strands uses it as the K index.
 				m_intSeries = value.GetHashCode()
 			End If
 		End Set
@@ -168,12 +168,12 @@ Imports GearTrax.OrderedPropertyGrid
 			' pitches as zero.
 			If Chain_Number = ChainNumber.Special_geometry_ASA Then
 				If Math.Round(dblChainPitch, 5) = 0.0R Then
-					Item(lngTBD) = "Special geometry ASA is specified but the chain pitch is set to 0.0000."
+					strWarnings(lngTBD) = "Special geometry ASA is specified but the chain pitch is set to 0.0000."
 				Else
-					Item(lngTBD) = ""
+					strWarnings(lngTBD) = ""
 				End If
 			Else
-				Item(lngTBD) = ""
+				strWarnings(lngTBD) = ""
 			End If
 			Return Format(dblChainPitch, strDecimals & LengthUnits)
 		End Get
@@ -209,12 +209,12 @@ Imports GearTrax.OrderedPropertyGrid
             ' Reading the roller diameter also refreshes warning slot 48 the same way.
             If Chain_Number = ChainNumber.Special_geometry_ASA Then
                 If Math.Round(dblRollerDiameter, 5) = 0.0R Then
-                    Item(lngTBD) = "Special geometry ASA is specified but the roller diameter is set to 0.0000."
+                    strWarnings(lngTBD) = "Special geometry ASA is specified but the roller diameter is set to 0.0000."
                 Else
-                    Item(lngTBD) = ""
+                    strWarnings(lngTBD) = ""
                 End If
             Else
-                Item(lngTBD) = ""
+                strWarnings(lngTBD) = ""
             End If
             Return Format(dblRollerDiameter, strDecimals & LengthUnits)
         End Get
@@ -231,16 +231,16 @@ Imports GearTrax.OrderedPropertyGrid
 		Get
 			Const lngTBD As Int16 = 49
 			If intNumberOfStrands > 1 Then
-				' Item indexed by the series value holds 0 when this chain number has no
+				' K indexed by the series value holds 0 when this chain number has no
 				' multi-strand heavy duty. Slot 49 then carries the warning, and it is cleared in
 				' every other case.
-				If Item(m_intSeries) = 0.0R Then
-					Item(lngTBD) = "Heavy duty series with multi-strand is not available with this chain number."
+				If K(m_intSeries) = 0.0R Then
+					strWarnings(lngTBD) = "Heavy duty series with multi-strand is not available with this chain number."
 				Else
-					Item(lngTBD) = ""
+					strWarnings(lngTBD) = ""
 				End If
 			Else
-				Item(lngTBD) = ""
+				strWarnings(lngTBD) = ""
 			End If
 			Return m_intNumberOfStrands
 		End Get
@@ -376,10 +376,10 @@ Imports GearTrax.OrderedPropertyGrid
 
 			dblHubDiameterSide(1) *= sngConversion
 			dblHubFilletSide(1) *= sngConversion
-			Me(1) *= sngConversion
+			dblHubProjectionSide(1) *= sngConversion
 			dblHubDiameterSide(2) *= sngConversion
 			dblHubFilletSide(2) *= sngConversion
-			Me(2) *= sngConversion
+			dblHubProjectionSide(2) *= sngConversion
 
 		End If
 

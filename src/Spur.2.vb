@@ -156,7 +156,7 @@ Partial Public Class Spur
                     sngZ / C.Inch, 0, myAP.dblSpurCrossShaftAngle, sngEW, sngNS, 60, Scale, 0.25F, myPoints_Revised)
 
                 'draw planet circles
-                If objAssemblyGearTeq.PlanetMode <> PlanetMode.None Then
+                If objAssemblyGearTeq.PlanetMode <> Options.PlanetMode.None Then
                     ' Planet circles need a planet mode other than None and at least two planets.
                     If objAssemblyGearTeq.intPlanets > 1 Then
 
@@ -165,9 +165,9 @@ Partial Public Class Spur
 
                         'Figure 5 Mode
                         Select Case objAssemblyGearTeq.PlanetMode
-                            Case (PlanetMode.Figure_30)
+                            Case (Options.PlanetMode.Figure_30)
                                 'do nothing because Planet Gear only exists on Sun Gear (Figure 1)
-                            Case (PlanetMode.Figure_5)
+                            Case (Options.PlanetMode.Figure_5)
                                 apPlanet2 = objAPSpurGear2
                                 apPlanet3 = objAPSpurGear3
                         End Select
@@ -364,7 +364,7 @@ Partial Public Class Spur
             End If 'Overpin test for Spur
 
             'draw line of action
-            If objAssemblyGearTeq.PlanetMode = PlanetMode.Figure_30 Then
+            If objAssemblyGearTeq.PlanetMode = Options.PlanetMode.Figure_30 Then
                 DrawLineOfAction(G, myAP, sngEW, sngNS, Scale, True, sngLineX1, sngLineY1, sngLineX2, sngLineY2)
             Else
                 ' Outside Figure_30 the line of action depends on objSpurGear1 being visible, not

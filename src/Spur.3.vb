@@ -84,13 +84,13 @@ Partial Public Class Spur
     Property External_Internal_Rack() As Spur.ExternalInternalRack
         Get
             'initialize row 46 note
-            Dim intRow As Short = 46 : Me.Note(intRow) = ""
+            Dim intRow As Short = 46 : Me.strWarnings(intRow) = ""
             ' Reading this property refreshes note 46. The note is cleared on every read and set
             ' again only for a rack with a standard numbered 9 to 12.
             If Me.m_intInternalGear = ExternalInternalRack.Rack Then
                 Select Case CInt(Me.Gear_Standard)
                     Case 9 To 12 '9 through 12 are tooth hob formed racks, the others are conventionally formed
-                        Me.Note(intRow) = "The rack will not created with the basic PGT rack radius ('sled runner' effect) added to the outer half of the addendum."
+                        Me.strWarnings(intRow) = "The rack will not created with the basic PGT rack radius ('sled runner' effect) added to the outer half of the addendum."
                 End Select
             End If
             Return Me.m_intInternalGear
@@ -236,10 +236,10 @@ Partial Public Class Spur
             Me.dblBoreChamfer = Me.dblBoreChamfer * sngLengthConst
             Me.dblHubDiameterSide(1) = Me.dblHubDiameterSide(1) * sngLengthConst
             Me.dblHubFilletSide(1) = Me.dblHubFilletSide(1) * sngLengthConst
-            Me(1) = Me(1) * sngLengthConst
+            Me.dblHubProjectionSide(1) = Me.dblHubProjectionSide(1) * sngLengthConst
             Me.dblHubDiameterSide(2) = Me.dblHubDiameterSide(2) * sngLengthConst
             Me.dblHubFilletSide(2) = Me.dblHubFilletSide(2) * sngLengthConst
-            Me(2) = Me(2) * sngLengthConst
+            Me.dblHubProjectionSide(2) = Me.dblHubProjectionSide(2) * sngLengthConst
 
         End If
     End Sub
@@ -561,9 +561,9 @@ Partial Public Class Spur
             Dim intRow As Short = 33 'set a constant to the row number of this property
             Dim dblTipDia As Double
             If Me.External_Internal_Rack = ExternalInternalRack.Internal Then
-                Me.Note(intRow) = ""
+                Me.strWarnings(intRow) = ""
             ElseIf Me.External_Internal_Rack = ExternalInternalRack.Face Then
-                Me.Note(intRow) = ""
+                Me.strWarnings(intRow) = ""
             Else 'External Gear
                 dblTipDia = Formulas.GetInvoluteTipDiameter(Me)
                 ' Note 33 is set when the stored major diameter exceeds the involute tip diameter.
@@ -571,10 +571,10 @@ Partial Public Class Spur
                 If Me.dblMajorDiameter > dblTipDia Then
                     If Me.Gear_Standard = Standards.Free_Form Then
                     Else
-                        Me.Note(intRow) = "The actual outside diameter is less than the specified diameter because of tooth shortening."
+                        Me.strWarnings(intRow) = "The actual outside diameter is less than the specified diameter because of tooth shortening."
                     End If
                 Else
-                    Me.Note(intRow) = ""
+                    Me.strWarnings(intRow) = ""
                 End If
             End If
             If Me.External_Internal_Rack = ExternalInternalRack.Face Then
@@ -642,30 +642,30 @@ Partial Public Class Spur
                 ' Note 19 applies only to internal gears whose minor diameter is below the base
                 ' diameter. Every other case clears it.
                 If Me.dblMinorDiameter < Me.dblBaseDiameter Then
-                    Me.Note(intRow) = "The base diameter of the internal gear is larger than " & _
+                    Me.strWarnings(intRow) = "The base diameter of the internal gear is larger than " & _
                     "the minor diameter."
                 Else
                     'get rid of the note if it is there
-                    Me.Note(intRow) = ""
+                    Me.strWarnings(intRow) = ""
                 End If
             Else
-                Me.Note(intRow) = ""
+                Me.strWarnings(intRow) = ""
             End If
             intRow = 43 'set the cosntant to row 43
-            Me.Note(intRow) = ""
+            Me.strWarnings(intRow) = ""
             ' Note 43 is only set for an external gear whose bore exceeds the minor diameter.
             ' Every other case clears it.
             If Me.External_Internal_Rack = ExternalInternalRack.External Then
                 If Me.dblMinorDiameter < dblBore(Me) Then
-                    Me.Note(intRow) = "The bore is larger than the minor diameter."
+                    Me.strWarnings(intRow) = "The bore is larger than the minor diameter."
                 Else
                     'get rid of the note if it is there
-                    Me.Note(intRow) = ""
+                    Me.strWarnings(intRow) = ""
                 End If
             ElseIf Me.External_Internal_Rack = ExternalInternalRack.Face Then
-                Me.Note(intRow) = ""
+                Me.strWarnings(intRow) = ""
             Else
-                Me.Note(intRow) = ""
+                Me.strWarnings(intRow) = ""
             End If
             ' A face gear shows its pitch diameter in place of a minor diameter.
             If Me.External_Internal_Rack = ExternalInternalRack.Face Then
@@ -745,12 +745,12 @@ Partial Public Class Spur
                 ' Note 20 flags a rack whose pitch depth does not exceed the dedendum. Non-rack
                 ' gears always clear it.
                 If Me.dblPitchDepthRack <= dblDedendum Then
-                    Me.Note(intRow) = "Pitch depth of rack is less than or equal to the dedendum."
+                    Me.strWarnings(intRow) = "Pitch depth of rack is less than or equal to the dedendum."
                 Else
-                    Me.Note(intRow) = ""
+                    Me.strWarnings(intRow) = ""
                 End If
             Else
-                Me.Note(intRow) = "" 'for nonrack gear clear the note
+                Me.strWarnings(intRow) = "" 'for nonrack gear clear the note
             End If
             'only display this value for a rack or internal gear
             If Me.External_Internal_Rack = ExternalInternalRack.Internal Or _

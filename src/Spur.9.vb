@@ -198,9 +198,9 @@ Partial Public Class Spur
             ' text only changes when the value is read.
             If External_Internal_Rack = ExternalInternalRack.Internal Then
                 If dblAddModCoef > -0.1 Then
-                    Warning(23) = "The internal gear has little or no negative addendum modification.  This may cause tip interference with the mating gear."
+                    strWarnings(23) = "The internal gear has little or no negative addendum modification.  This may cause tip interference with the mating gear."
                 Else
-                    Warning(23) = ""
+                    strWarnings(23) = ""
                 End If
             End If
             If External_Internal_Rack = ExternalInternalRack.External Then
@@ -213,12 +213,12 @@ Partial Public Class Spur
                     If intNumberOfTeeth < 16 Then
 
                         If dblAddModCoef <= 0 Then
-                            Warning(12) = "The gear has no addendum modification.  This may cause undercutting and/or tip interference with the mating gear."
+                            strWarnings(12) = "The gear has no addendum modification.  This may cause undercutting and/or tip interference with the mating gear."
                         Else
-                            Warning(12) = ""
+                            strWarnings(12) = ""
                         End If
                     Else
-                        Warning(12) = ""
+                        strWarnings(12) = ""
                     End If
                 End If
             End If
@@ -560,23 +560,23 @@ Partial Public Class Spur
             If m_dblNormalPitch > 20 Then
                 If Me.Gear_Standard = Standards.Coarse_Pitch_Involute_20deg Or
                     Me.Gear_Standard = Standards.Coarse_Pitch_Involute_25deg Then
-                    Warning(29) = "A coarse pitch standard is selected but a diametral pitch of " & _
+                    strWarnings(29) = "A coarse pitch standard is selected but a diametral pitch of " & _
                             Format(m_dblNormalPitch, "#.00") & " is specified. "
                 Else
-                    Warning(29) = ""
+                    strWarnings(29) = ""
                 End If
 
             ElseIf m_dblNormalPitch < 20 Then
                 If Me.Gear_Standard = Standards.Fine_Pitch_Involute_14deg Or
                     Me.Gear_Standard = Standards.Fine_Pitch_Involute_20deg Or
                     Me.Gear_Standard = Standards.Fine_Pitch_Involute_25deg Then
-                    Warning(29) = "A fine pitch standard is selected but a diametral pitch of " & _
+                    strWarnings(29) = "A fine pitch standard is selected but a diametral pitch of " & _
                             Format(m_dblNormalPitch, "#.00") & " is specified. "
                 Else
-                    Warning(29) = ""
+                    strWarnings(29) = ""
                 End If
             Else
-                Warning(29) = ""
+                strWarnings(29) = ""
             End If
             'Calculate Diametral Pitch
 

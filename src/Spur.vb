@@ -7,33 +7,33 @@ Partial Public Class Spur
     Inherits Materials
 
 
-    Private m_sngX() As Single
-    Private m_sngY() As Single
-    Private m_sngZ() As Single
+    Private m_sngX(0) As Single
+    Private m_sngY(0) As Single
+    Private m_sngZ(0) As Single
 
-    Private m_intRackTeethOffset() As Int16
+    Private m_intRackTeethOffset(0) As Int16
 
-    Private m_blnFlipBackLash() As Boolean
-    Private m_enmToothModification() As ToothProfileModification
-    Private m_dblToothModification() As Double
-    Private m_dblToothLength() As Double
+    Private m_blnFlipBackLash(0) As Boolean
+    Private m_enmToothModification(1) As ToothProfileModification
+    Private m_dblToothModification(1) As Double
+    Private m_dblToothLength(1) As Double
     Private m_dblPitchDepthRack As Double
 
-    Private m_dblFaceWidth As Double
+    Private m_dblFaceWidth As Double = 0.5 * Inch
     Private m_dblPinDiameter As Double
     Private m_dblToppingAdjustment As Double
 
     Private m_dblBacklash As Double
-    Private m_dblCenterDistanceExtension() As Double
+    Private m_dblCenterDistanceExtension(0) As Double
     Private m_strAGMA_Class As AGMA
 
 
-    Private m_dblAddendumCoef As Double
-    Private m_dblClearanceCoef As Double
+    Private m_dblAddendumCoef As Double = 1
+    Private m_dblClearanceCoef As Double = 0.25
     Private m_dblClearanceAdditional As Double
-    Private m_dblFilletCoef As Double
+    Private m_dblFilletCoef As Double = 0.3
     '=====================================================================================
-    Private m_intNumberOfTeeth As Int32
+    Private m_intNumberOfTeeth As Int32 = 20
     '=====================================================================================
     Private Shared m_intPlanets As Int16
     ''' <summary>
@@ -48,12 +48,12 @@ Partial Public Class Spur
     Private Shared m_intRingPlus As Int16
     Private m_intInternalGear As ExternalInternalRack
 
-    Private m_dblNormalPitch As Double
-    Private m_dblNormalPressureAngle As Double
+    Private m_dblNormalPitch As Double = 10
+    Private m_dblNormalPressureAngle As Double = 20
 
-    Private m_dblRPM() As Double
+    Private m_dblRPM(0) As Double
 
-    Private m_dblInvoluteTrochoidRadius() As Double
+    Private m_dblInvoluteTrochoidRadius(1) As Double
 
     Private m_dblHelicalAngle As Double
     Private m_strHandOfHelix As String
@@ -73,7 +73,7 @@ Partial Public Class Spur
 
     'Void variables needed for serialization prior to 2023.26.0.521
     Private m_TeethToPattern As TeethToPattern
-    Public Bushing As Bushing
+    Public Bushing As New Bushing
     Public Annotation As AnnotationSpur
 
 
@@ -109,8 +109,8 @@ Partial Public Class Spur
     Private m_dblHPatu As Double
 
     ' Vars used to transfer data to and from the datagrid
-    Private m_intStream() As Int32
-    Private m_dblStream() As Double
+    Private m_intStream(23) As Int32
+    Private m_dblStream(15) As Double
     Private m_strStream0 As String
     Private m_strStream1 As String
     Private m_strStream2 As String
@@ -130,7 +130,7 @@ Partial Public Class Spur
     ' gears, as they are not serialized with the gear, but it allows a one variable
     ' update of their value in the other gears
 
-    <System.NonSerialized> Private m_dblCenterDistance() As Double
+    <System.NonSerialized> Private m_dblCenterDistance(0) As Double
     <System.NonSerialized> Private m_dblhF As Double
     '=====================================================================================
     <System.NonSerialized> Private m_dblY As Double
@@ -170,6 +170,214 @@ Partial Public Class Spur
     <System.NonSerialized> Private m_colKeyway As Collection '=====================================================
     '=====================================================================================
     <System.NonSerialized> Private m_blnLockCenterDistance As Boolean
+
+    Private Const Radians As Double = Math.PI / 180
+    Private Const deg2rad As Double = Radians
+
+    ''' <summary>
+    ''' ExtractSimpleValue's Places argument: the number of decimals the entry is shown with.
+    ''' </summary>
+    Public Enum objStringType As Short
+        _6_Decimal = 6
+    End Enum
+
+    ''' <summary>
+    ''' The arrays and coefficients get their start values where they are declared, so a new gear is
+    ''' a 20-tooth, 10 pitch, 20 degree coarse-pitch spur until the caller sets it up.
+    ''' </summary>
+    Public Sub New(ByVal Name As String)
+        MyBase.New()
+        m_strName = Name
+    End Sub
+
+    <Browsable(False)>
+    Public Property dblHelicalAngle As Double
+        Get
+            Return m_dblHelicalAngle
+        End Get
+        Set(ByVal Value As Double)
+            If blnLocked Then Exit Property
+            If m_dblHelicalAngle <> Value Then IsDirty = True
+            m_dblHelicalAngle = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Cosine of the helix angle: a normal-plane value is the transverse value times this factor,
+    ''' so it is 1 for a spur gear.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property dblHelicalFactor As Double
+        Get
+            Return Math.Cos(dblHelicalAngle * Radians)
+        End Get
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property isHelical As Boolean
+        Get
+            Return dblHelicalAngle > 0
+        End Get
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property IsPinion As Boolean
+        Get
+            ' True only when this object is the one held as DefaultGTX.objSpurGear1.
+            Return Equals(DefaultGTX.objSpurGear1)
+        End Get
+    End Property
+
+    <Browsable(False)>
+    Public Property blnVisible As Boolean
+        Get
+            ' Slot 6 is stored inverted so the default 0 reads as visible.
+            If m_intStream.Length < 24 Then ReDim Preserve m_intStream(23)
+            Return m_intStream(6) = 0
+        End Get
+        Set(ByVal Value As Boolean)
+            If Value Then m_intStream(6) = 0 Else m_intStream(6) = 1
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public Property blnUseAutoPin As Boolean
+        Get
+            ' Slot 4 is stored inverted, so a zeroed slot sizes the pin automatically.
+            If m_intStream.Length < 24 Then ReDim Preserve m_intStream(23)
+            Return m_intStream(4) = 0
+        End Get
+        Set(ByVal Value As Boolean)
+            If Value Then m_intStream(4) = 0 Else m_intStream(4) = 1
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public Property blnLockCenterDistanceActual As Boolean
+        Get
+            Return m_blnLockCenterDistance
+        End Get
+        Set(ByVal Value As Boolean)
+            m_blnLockCenterDistance = Value
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public Property intNumberOfTeethtoGageOver As Integer
+        Get
+            ' A stored 0 means no count was set, so the span count is worked out from the gear.
+            If m_intStream.Length < 24 Then ReDim Preserve m_intStream(23)
+            If m_intStream(10) = 0 Then Return Formulas.GetSpanNumberOfTeethDIN(Me)
+            Return m_intStream(10)
+        End Get
+        Set(ByVal Value As Integer)
+            If m_intStream.Length < 24 Then ReDim Preserve m_intStream(23)
+            m_intStream(10) = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Span over intNumberOfTeethtoGageOver teeth (over spaces for an internal gear), recomputed
+    ''' on every read. Helical gears give 0. The setter only keeps the value in
+    ''' m_dblChordalMeasurement.
+    ''' </summary>
+    <Browsable(False)>
+    Public Property dblSpanMeasurement As Double
+        Get
+            Return dblSpanOver(dblToothThickness)
+        End Get
+        Set(ByVal Value As Double)
+            m_dblChordalMeasurement = Value
+        End Set
+    End Property
+
+    <Browsable(False)>
+    Public ReadOnly Property dblSpanMeasurementMinimum As Double
+        Get
+            Return dblSpanOver(dblToothThicknessMinimumTransverse)
+        End Get
+    End Property
+
+    Private Function dblSpanOver(ByVal dblThickness As Double) As Double
+        Dim blnExternal As Boolean = External_Internal_Rack <> ExternalInternalRack.Internal
+        If Not blnExternal Then dblThickness = dblCirclePitch - dblThickness
+        Return Formulas.GetSpanMeasurements(dblPitchDiameter, dblMajorDiameter, dblAddendum, dblBaseDiameter, dblPressureAngle, dblNormalPitch, intNumberOfTeeth, dblHelicalAngle, dblThickness, dblFaceWidth, intNumberOfTeethtoGageOver, blnExternal)
+    End Function
+
+    ''' <summary>
+    ''' Measurement over (or, for an internal gear, between) two pins. blnMinimum uses the minimum
+    ''' tooth thickness; blnHobbed adds the grinding stock a protuberance hob leaves on both flanks.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property dblOverUnderPins(ByVal blnMinimum As Boolean, ByVal blnHobbed As Boolean) As Double
+        Get
+            Dim dblThickness As Double = dblToothThickness
+            If blnMinimum Then dblThickness = dblToothThicknessMinimumTransverse
+            If blnHobbed Then dblThickness += dblHobProtuberance * 2 / Math.Cos(dblNormalPressureAngle * Radians) / dblHelicalFactor
+            m_dblOverUnderPins = Tolerance.GetOverPinMeasurement(dblPressureAngle, intNumberOfTeeth, dblPitchDiameter, dblPinDiameter, dblThickness, dblNormalPitch,
+                dblNormalPressureAngle, dblHelicalAngle, dblCirclePitch, External_Internal_Rack = ExternalInternalRack.Internal, False, dblPitchDepthRack)
+            Return m_dblOverUnderPins
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The pitch the Van Keuren pin constants (1.728, 1.92, 1.44) are divided by, rounded to two
+    ''' decimals.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property dblVanKeurenRounedPitch(ByVal dblPitch As Double) As Double
+        Get
+            Return Math.Round(dblPitch, 2)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' One tooth outline as flat x,y pairs from Formulas.CreateToothArray, kept per material
+    ''' condition. It is rebuilt when Recalculate is set (the minimum condition also on
+    ''' RecalculateMTT), when the kept array is missing or short, and always while a model is being
+    ''' created. Recalculate is cleared after a rebuild.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property myDB(ByVal myMaterialCondition As MaterialCondition, ByVal blnPrecise As Boolean, ByVal blnForDisplayOrDXF As Boolean) As Double()
+        Get
+            Dim dblDB() As Double = m_dblDB_Max
+            If myMaterialCondition = MaterialCondition.Minimum_Material_Condition Then dblDB = m_dblDB_Min
+            If myMaterialCondition = MaterialCondition.Average_Material_Condition Then dblDB = m_dblDB_Avg
+            If Recalculate OrElse dblDB Is Nothing OrElse dblDB.Length < 10 OrElse frmGearTrax.blnCreatingModel OrElse
+                (RecalculateMTT AndAlso myMaterialCondition = MaterialCondition.Minimum_Material_Condition) Then
+                Formulas.CreateToothArray(Me, dblDB, blnPrecise, 0, 0, myMaterialCondition, False, blnForDisplayOrDXF)
+                Select Case myMaterialCondition
+                    Case MaterialCondition.Minimum_Material_Condition : m_dblDB_Min = dblDB : RecalculateMTT = False
+                    Case MaterialCondition.Average_Material_Condition : m_dblDB_Avg = dblDB
+                    Case Else : m_dblDB_Max = dblDB
+                End Select
+                Recalculate = False
+            End If
+            Return dblDB
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Copies the helix angle to every other spur in the assembly, so meshing gears share it.
+    ''' Locked gears keep theirs.
+    ''' </summary>
+    Public Sub SetAllMateHelixAngles(ByVal Value As Double)
+        For Each objAP As AssyPosition In objAssemblyGearTeq.colAssyPositions
+            Dim objS2 As Spur = TryCast(objAP.objComponent, Spur)
+            If objS2 IsNot Nothing AndAlso objS2 IsNot Me Then objS2.dblHelicalAngle = Value
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Copies the normal diametral pitch of S to every other spur in the assembly. The field is
+    ''' written directly, because the pitch setters call back here. Locked gears keep theirs.
+    ''' </summary>
+    Public Sub SetAllMateDPs(ByVal S As Spur)
+        For Each objAP As AssyPosition In objAssemblyGearTeq.colAssyPositions
+            Dim objS2 As Spur = TryCast(objAP.objComponent, Spur)
+            If objS2 IsNot Nothing AndAlso objS2 IsNot S AndAlso Not objS2.blnLocked Then objS2.m_dblNormalPitch = S.m_dblNormalPitch
+        Next
+    End Sub
 
     <Browsable(False)>
     Public ReadOnly Property dblISORefDiameter() As Double
@@ -543,7 +751,7 @@ Partial Public Class Spur
     End Property
 
     <Browsable(False)>
-    Default Public ReadOnly Property dblISO_Rounding(ByVal dblIN As Double) As Double
+    Public ReadOnly Property dblISO_Rounding(ByVal dblIN As Double) As Double
         Get
             ' Above 10 µm the value is rounded to whole micrometres, from 5 to 10 to the nearest
             ' 0.5, and below 5 to the nearest 0.1. For example, 7.3 → 14.6 → 15 → 7.5. Math.Round

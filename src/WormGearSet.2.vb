@@ -51,17 +51,17 @@ Partial Public Class WormGearSet : Inherits Materials
             Dim intIndex As Short = 24
             Select Case Enveloping_System
                 Case Enveloping.Double_Enveloping
-                    strPropertyHelp(intIndex) = "Wheel models should not be used for manufacturing."
+                    strWarnings(intIndex) = "Wheel models should not be used for manufacturing."
                 Case Enveloping.Duplex_Worm_Helical
-                    strPropertyHelp(intIndex) = ""
+                    strWarnings(intIndex) = ""
                 Case Enveloping.Non_Enveloping
-                    strPropertyHelp(intIndex) = ""
+                    strWarnings(intIndex) = ""
                 Case Enveloping.Single_Enveloping
                     ' A drop below 0.0005 in, scaled to the current unit, counts as not specified.
                     If dblCrowningDrop < 0.0005 * Inch Then
-                        strPropertyHelp(intIndex) = "A crowning drop has not been specified. Models should not be used for manufacturing."
+                        strWarnings(intIndex) = "A crowning drop has not been specified. Models should not be used for manufacturing."
                     Else
-                        strPropertyHelp(intIndex) = "Models should not be used for manufacturing unless the cavity cut method is used."
+                        strWarnings(intIndex) = "Models should not be used for manufacturing unless the cavity cut method is used."
                     End If
             End Select
             Return Format(dblCrowningDrop, strDecimals & LengthUnits)
@@ -376,8 +376,8 @@ Partial Public Class WormGearSet : Inherits Materials
             ' Help slot 39 is cleared and then set again only when a manual pin diameter is in
             ' use.
             Dim intIndex As Short = 39
-            strPropertyHelp(intIndex) = ""
-            If Not blnUseAutoPin Then strPropertyHelp(intIndex) = "The pin diameter Is Using a manually specified value."
+            strWarnings(intIndex) = ""
+            If Not blnUseAutoPin Then strWarnings(intIndex) = "The pin diameter Is Using a manually specified value."
             Return Format(dblPinDiameter, "0.00000" & LengthUnits)
         End Get
         Set(ByVal Value As String)
@@ -775,6 +775,438 @@ Partial Public Class WormGearSet : Inherits Materials
             Return dblPitchDiameter + 2 * dblAddendum
         End Get
     End Property
+
+#Region " Gear Data"
+
+    <Browsable(False)>
+    Public Property dblDiametralPitch As Double
+        Get
+            ' The axial pitch of the worm, equal to the transverse pitch of the wheel, in teeth
+            ' per inch whatever the units.
+            Return m_dblDiametralPitch
+        End Get
+        Set(value As Double)
+            If blnLocked Or value <= 0 Then Exit Property
+            m_dblDiametralPitch = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblModule As Double
+        Get
+            Return 25.4 / dblDiametralPitch
+        End Get
+        Set(value As Double)
+            If value > 0 Then dblDiametralPitch = 25.4 / value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblDiametralPitchNormal As Double
+        Get
+            ' The inverse of the Diametral_Pitch_Normal setter: 9.397 transverse at 20 deg gives
+            ' 10 normal.
+            Return dblDiametralPitch / Cos(dblWormHelixAngle * DegreesToRadians)
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblModuleNormal As Double
+        Get
+            Return dblModule * Cos(dblWormHelixAngle * DegreesToRadians)
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblCirclePitch As Double
+        Get
+            ' Axial pitch of the worm and circular pitch of the wheel: DP 10 gives 0.31416 inch.
+            Return PI / dblDiametralPitch * Inch
+        End Get
+    End Property
+    <Browsable(False)>
+    Public Property intThreads As Integer
+        Get
+            Return m_intThreads
+        End Get
+        Set(value As Integer)
+            If Not blnLocked And value > 0 Then m_intThreads = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property intNumberOfTeeth As Single
+        Get
+            Return m_intNumberOfTeeth
+        End Get
+        Set(value As Single)
+            If blnLocked Or value <= 0 Then Exit Property
+            ' Fractions are kept only when non-integer tooth counts are allowed.
+            If Not Allow_non_interger_number_of_teeth Then value = CSng(Round(value))
+            m_intNumberOfTeeth = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblWormLength As Double
+        Get
+            Return m_dblWormLength
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblWormLength = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblGearFaceWidth As Double
+        Get
+            Return m_dblGearFaceWidth
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblGearFaceWidth = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblFaceWidth As Double
+        Get
+            Return dblGearFaceWidth
+        End Get
+        Set(value As Double)
+            dblGearFaceWidth = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblMidPlane As Double
+        Get
+            Return dblGearFaceWidth / 2
+        End Get
+    End Property
+    <Browsable(False)>
+    Public Property dblWormBore As Double
+        Get
+            Return m_dblWormBore
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblWormBore = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property blnCCW As Boolean
+        Get
+            ' True for a right hand set. The preview helices are drawn with this flag.
+            Return Direction_Gear = Direction.Right_Hand
+        End Get
+    End Property
+    <Browsable(False)>
+    Public Property Recalculate As Boolean
+        Get
+            Return m_blnRecalculate
+        End Get
+        Set(value As Boolean)
+            m_blnRecalculate = value
+        End Set
+    End Property
+
+#End Region
+
+#Region " Tooth Form"
+
+    <Browsable(False)>
+    Public ReadOnly Property dblNormalPressureAngle As Double
+        Get
+            ' The involute standards fix the angle. The others use the angle entered through
+            ' Pressure_Angle or Pressure_Angle_Normal, kept in stream slot 1.
+            Select Case m_strGearStandard
+                Case Standards.Stub_Involute_20deg, Standards.Coarse_Pitch_Involute_20deg, Standards.Fine_Pitch_Involute_20deg
+                    Return 20
+                Case Standards.Coarse_Pitch_Involute_25deg, Standards.Fine_Pitch_Involute_25deg
+                    Return 25
+                Case Standards.Fine_Pitch_Involute_14deg
+                    Return 14.5
+            End Select
+            Return m_dblStream(1)
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblPressureAngle As Double
+        Get
+            ' Axial pressure angle, the inverse of the Pressure_Angle setter: tan(axial) =
+            ' tan(normal) / cos(lead angle). 20 deg normal at a 10 deg lead gives 20.28 deg.
+            Return Atan(Tan(dblNormalPressureAngle * DegreesToRadians) / Cos(dblWormHelixAngle * DegreesToRadians)) / DegreesToRadians
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblBaseDiameter As Double
+        Get
+            Return dblPitchDiameter * Cos(dblPressureAngle * DegreesToRadians)
+        End Get
+    End Property
+    <Browsable(False)>
+    Public Property dblAddendumCoef As Double
+        Get
+            ' Custom_Coefficients reads the stored value, stub teeth are 0.8 and all others 1.
+            Select Case m_strGearStandard
+                Case Standards.Custom_Coefficients
+                    Return m_dblAddendumCoef
+                Case Standards.Stub_Involute_20deg
+                    Return 0.8
+            End Select
+            Return 1
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblAddendumCoef = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblClearanceCoef As Double
+        Get
+            ' Coarse pitch ASA worms are 0.6866 axial pitch deep (0.157 clearance), the coarse
+            ' involute and DIN forms take 0.25 and the fine ones 0.2.
+            Select Case m_strGearStandard
+                Case Standards.Custom_Coefficients
+                    Return m_dblClearanceCoef
+                Case Standards.Coarse_Pitch_ASA_B6_9_1956
+                    Return 0.157
+                Case Standards.Coarse_Pitch_Involute_20deg, Standards.Coarse_Pitch_Involute_25deg, Standards.DIN_867
+                    Return 0.25
+            End Select
+            Return 0.2
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblClearanceCoef = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblFilletCoef As Double
+        Get
+            Select Case m_strGearStandard
+                Case Standards.Custom_Coefficients
+                    Return m_dblFilletCoef
+                Case Standards.DIN_867
+                    Return 0.38
+            End Select
+            Return 0.3
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblFilletCoef = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblAddModCoef_Wheel As Double
+        Get
+            Return m_dblAddModCoef
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblAddModCoef = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblAddModCoef_Worm As Double
+        Get
+            Return m_dblAddModCoefWorm
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblAddModCoefWorm = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblBacklashGear As Double
+        Get
+            Return m_dblBacklash
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblBacklash = value
+        End Set
+    End Property
+    <Browsable(False)>
+    Public Property dblBacklashWorm As Double
+        Get
+            Return m_dblBacklashWorm
+        End Get
+        Set(value As Double)
+            If Not blnLocked Then m_dblBacklashWorm = value
+        End Set
+    End Property
+    <Browsable(False)>
+    ReadOnly Property dblNormalDedendum As Double
+        Get
+            ' Same pitch as dblNormalAddendum, addendum plus clearance coefficient. The fine pitch
+            ' involute standards add the 0.002in shown with their clearance coefficient.
+            Dim dblPitch As Double = dblDiametralPitchNormal
+            If Gear_System = GearSystem.Axial_System Then dblPitch = dblDiametralPitch
+            Dim dblValue As Double = (dblAddendumCoef + dblClearanceCoef) / dblPitch * Inch
+            Select Case m_strGearStandard
+                Case Standards.Fine_Pitch_Involute_14deg, Standards.Fine_Pitch_Involute_20deg, Standards.Fine_Pitch_Involute_25deg
+                    dblValue += 0.002 * Inch
+            End Select
+            Return dblValue
+        End Get
+    End Property
+    ''' <summary>
+    ''' Each addendum modification lengthens the addendum of its member and shortens its dedendum
+    ''' by the same amount, so the whole depth stays the same.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property dblAddendumGear As Double
+        Get
+            Return dblNormalAddendum + dblAddendumModificationWheel
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblDedendumGear As Double
+        Get
+            Return dblNormalDedendum - dblAddendumModificationWheel
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblAddendumWorm As Double
+        Get
+            Return dblNormalAddendum + dblAddendumModificationWorm
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblDedendumWorm As Double
+        Get
+            Return dblNormalDedendum - dblAddendumModificationWorm
+        End Get
+    End Property
+    ''' <summary>
+    ''' Without a suffix the addendum and dedendum are the wheel's.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property dblAddendum As Double
+        Get
+            Return dblAddendumGear
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblDedendum As Double
+        Get
+            Return dblDedendumGear
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblWholeDepth As Double
+        Get
+            Return dblAddendum + dblDedendum
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblFilletRadius As Double
+        Get
+            Dim dblPitch As Double = dblDiametralPitchNormal
+            If Gear_System = GearSystem.Axial_System Then dblPitch = dblDiametralPitch
+            Return dblFilletCoef / dblPitch * Inch
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblToothThicknessGear As Double
+        Get
+            ' Half the circular pitch, thickened by the addendum modification on both flanks and
+            ' thinned by the backlash. DP 10 with no modification or backlash gives 0.15708.
+            Return dblCirclePitch / 2 + 2 * dblAddendumModificationWheel * Tan(dblPressureAngle * DegreesToRadians) - dblBacklashGear
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblToothThicknessWorm As Double
+        Get
+            Return dblCirclePitch / 2 + 2 * dblAddendumModificationWorm * Tan(dblPressureAngle * DegreesToRadians) - dblBacklashWorm
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblToothThickness As Double
+        Get
+            Return dblToothThicknessGear
+        End Get
+    End Property
+
+#End Region
+
+#Region " Blank Dimensions"
+
+    <Browsable(False)>
+    Public ReadOnly Property dblGearOD As Double
+        Get
+            ' Helical wheels (non-enveloping and duplex) are turned to the throat diameter.
+            ' Enveloping wheels add 0.4775 axial pitch for one or two threads and 0.3183 for more.
+            Select Case Enveloping_System
+                Case Enveloping.Non_Enveloping, Enveloping.Duplex_Worm_Helical
+                    Return dblGearThroatDiameter
+            End Select
+            If intThreads <= 2 Then Return dblGearThroatDiameter + 0.4775 * dblCirclePitch
+            Return dblGearThroatDiameter + 0.3183 * dblCirclePitch
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblAddendumRadius As Double
+        Get
+            ' Radius of the throat arc, centred on the worm axis, that passes through the throat
+            ' diameter at the mid plane.
+            Return dblCenterDistance - dblGearThroatDiameter / 2
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblStartOfReliefRadius As Double
+        Get
+            ' Axial distance from the mid plane where the throat arc reaches the outside
+            ' diameter, at most the face edge less its chamfer. It is 0 when the OD is the throat.
+            Dim dblRise As Double = dblCenterDistance - dblGearOD / 2
+            Return Min(Sqrt(dblAddendumRadius ^ 2 - dblRise ^ 2), dblGearFaceWidth / 2 - dblChamfer)
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblChamfer As Double
+        Get
+            ' 45 deg chamfer of half the basic addendum on the worm ends and the wheel faces.
+            Return dblNormalAddendum * 0.5
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property dblWormChamferDoubleEnveloping As Double
+        Get
+            Return dblChamfer
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property colAuxiliarySketchGear As Collection
+        Get
+            Return colPitchCircle(dblPitchDiameter)
+        End Get
+    End Property
+    <Browsable(False)>
+    Public ReadOnly Property colAuxiliarySketchWorm As Collection
+        Get
+            Return colPitchCircle(dblWormPitchDiameter)
+        End Get
+    End Property
+    ''' <summary>
+    ''' A construction pitch circle at the sketch origin, dimensioned as PitchDiameter.
+    ''' </summary>
+    Private Function colPitchCircle(ByVal dblDiameter As Double) As Collection
+        Dim Circle As New CircleCI
+        Dim Collect As New Collection
+        Collect.Add(Circle)
+        Circle.Diameter = dblDiameter
+        Circle.Construction = True
+        Circle(0) = EntitiesCI.DimensionOrient.Diameter
+        Circle.DimensionName(0) = "PitchDiameter"
+        Circle.DimX(0) = dblDiameter
+        Circle.DimY(0) = dblDiameter
+        Return Collect
+    End Function
+    <Browsable(False)>
+    Public ReadOnly Property myDB As Double()
+        Get
+            ' The wheel tooth is the transverse profile of a spur gear with the wheel's pitch,
+            ' teeth, coefficients, modification and backlash, as X, Y pairs.
+            Dim mySpurGear As New Spur("Wheel")
+            mySpurGear.Units = Units
+            mySpurGear.Gear_Standard = Spur.Standards.Custom_Coefficients
+            mySpurGear.dblPressureAngle = dblPressureAngle
+            mySpurGear.dblAddendumCoef = dblAddendumCoef
+            mySpurGear.dblClearanceCoef = dblClearanceCoef
+            mySpurGear.dblDiametralPitch = dblDiametralPitch
+            mySpurGear.intNumberOfTeeth = CInt(intNumberOfTeeth)
+            mySpurGear.dblAddModCoef = dblAddModCoef_Wheel
+            mySpurGear.dblBacklash = dblBacklashGear
+            Return mySpurGear.myDB(MaterialCondition.Maximum_Material_Condition, False, False)
+        End Get
+    End Property
+
+#End Region
 
 #Region " Options"
 #End Region

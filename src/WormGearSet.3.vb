@@ -201,7 +201,7 @@ Partial Public Class WormGearSet
             partCAD.HubRevolve1.Degrees = dblDegrees
             ' A hub side with positive depth adds material. A depth of zero or less turns the
             ' revolve into a cut.
-            If Me.DepthX(1) > 0 Then
+            If Me.dblHubProjectionSide(1) > 0 Then
                 partCAD.HubRevolve1.IsCut = False
             Else
                 partCAD.HubRevolve1.IsCut = True
@@ -212,7 +212,7 @@ Partial Public Class WormGearSet
             partCAD.HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
             partCAD.HubRevolve2.Name = "HubRevolve2"
             partCAD.HubRevolve2.Degrees = dblDegrees
-            If Me.DepthX(2) > 0 Then
+            If Me.dblHubProjectionSide(2) > 0 Then
                 partCAD.HubRevolve2.IsCut = False
             Else
                 partCAD.HubRevolve2.IsCut = True
@@ -397,7 +397,7 @@ Partial Public Class WormGearSet
             partCAD.HubRevolve1.SketchCI.SketchName = "HubSketchSide1"
             partCAD.HubRevolve1.Name = "HubRevolve1"
             partCAD.HubRevolve1.Degrees = dblDegrees
-            If Me.DepthX(1) > 0 Then
+            If Me.dblHubProjectionSide(1) > 0 Then
                 partCAD.HubRevolve1.IsCut = False
             Else
                 partCAD.HubRevolve1.IsCut = True
@@ -409,7 +409,7 @@ Partial Public Class WormGearSet
             partCAD.HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
             partCAD.HubRevolve2.Name = "HubRevolve2"
             partCAD.HubRevolve2.Degrees = dblDegrees
-            If Me.DepthX(2) > 0 Then
+            If Me.dblHubProjectionSide(2) > 0 Then
                 partCAD.HubRevolve2.IsCut = False
             Else
                 partCAD.HubRevolve2.IsCut = True

@@ -8,6 +8,16 @@ Imports System.ComponentModel
 Partial Public Class WormGearSet
     Inherits GearTrax.Materials
 
+    ''' <summary>
+    ''' Hub side index: 1 and 2 are the wheel's sides, and Side2 in a bore or keyway call means the
+    ''' worm.
+    ''' </summary>
+    Enum GearSide
+        Center
+        Side1
+        Side2
+    End Enum
+
 #Region "....... Level 2 Level 2 Level 2 Level 2 Level  Others Level 2 Level 2 Level 2 Level 2 Level 2 Level 2 "
 
 

@@ -1,5 +1,4 @@
 Imports System.Math
-Imports System.Enum
 Imports System.IO
 Imports System.Environment
 
@@ -15,6 +14,10 @@ Partial Public Class WormGearSet
 #End Region
 #Region "Doubles"
     Private m_dblAddModCoef As Double
+    ' Custom coefficients, read only under Custom_Coefficients; worm counterparts of m_dblAddModCoef and m_dblBacklash.
+    Private m_dblAddendumCoef As Double = 1, m_dblClearanceCoef As Double = 0.25, m_dblFilletCoef As Double = 0.3
+    Private m_dblAddModCoefWorm As Double, m_dblBacklashWorm As Double
+    Private Const DegreesToRadians As Double = PI / 180, radPerDeg As Double = PI / 180
 #End Region
 #Region "Strings"
 #End Region
@@ -27,8 +30,8 @@ Partial Public Class WormGearSet
     Private m_blnFlipBackLash() As Boolean
 #End Region
 #Region "Classes"
-    Public Annotation As AnnotationWorm
-    Public Bushing As Bushing
+    Public Annotation As New AnnotationWorm
+    Public Bushing As New Bushing
 #End Region
 #Region "Arrays"
     Private m_sngX() As Single
@@ -69,9 +72,50 @@ Partial Public Class WormGearSet
     ''' Comes back as the enum default after deserialization.
     ''' </summary>
     <NonSerialized> Dim Planet_Mode As Options.PlanetMode
+    <NonSerialized> Private m_blnRecalculate As Boolean = True
 #End Region
 
 #End Region
+
+    ''' <summary>
+    ''' A new set starts as a single-enveloping 20 deg set: DP 10 (module 2 when metric), 40 teeth
+    ''' and one thread, lengths in the component's units.
+    ''' </summary>
+    Public Sub New(ByVal Name As String)
+        strName = Name
+        m_intStream = New Integer(15) {}
+        m_dblStream = New Double(12) {}
+        m_dblStream(1) = 20
+        If Units = ciUnits.Metric Then m_dblDiametralPitch = 12.7 Else m_dblDiametralPitch = 10
+        m_intNumberOfTeeth = 40 : m_intThreads = 1
+        m_dblWormPitchDiameter = 1.25 * Inch : m_dblWormLength = 2.5 * Inch
+        m_dblGearFaceWidth = 0.75 * Inch : m_dblWormBore = 0.5 * Inch
+    End Sub
+
+    ''' <summary>
+    ''' Stores the new units and scales every stored length; pitches, angles and coefficients carry
+    ''' no unit. Nothing happens when the units do not change.
+    ''' </summary>
+    Public Sub SwitchUnits(ByVal Value As ciUnits)
+        If Value = Units Then Exit Sub
+        m_intUnits = Value
+        ' Inch is read after m_intUnits changes, so 1 means the new units are inches.
+        Dim Factor As Double = 25.4
+        If Inch = 1 Then Factor = 1 / 25.4
+        m_dblWormPitchDiameter *= Factor : m_dblWormLength *= Factor : m_dblGearFaceWidth *= Factor
+        m_dblWormBore *= Factor : m_dblWormBoreChamfer *= Factor
+        m_dblBacklash *= Factor : m_dblBacklashWorm *= Factor
+        m_dblStream(4) *= Factor : m_dblStream(6) *= Factor
+        dblKeyWidthDworm *= Factor : dblKeyDepthEworm *= Factor
+        dblBore(Me) = dblBore(Me) * Factor
+        dblBoreChamfer = dblBoreChamfer * Factor
+        For intSide As Short = 1 To 2
+            dblHubDiameterSide(intSide) = dblHubDiameterSide(intSide) * Factor
+            dblHubFilletSide(intSide) = dblHubFilletSide(intSide) * Factor
+            dblHubProjectionSide(intSide) = dblHubProjectionSide(intSide) * Factor
+        Next
+        Recalculate = True
+    End Sub
 
 #Region "Properties"
 

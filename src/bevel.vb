@@ -369,12 +369,12 @@ Public Class Bevel
 
             ' Warning slot 38 is cleared on every read and refilled only in Non_standard. A spiral
             ' angle under 0.01 expects 1.0; otherwise 0.85 is expected.
-            Me.strModifyFiler(UseCode) = ""
+            Me.strWarnings(UseCode) = ""
             If Manufacturing_Method = ManuFacturingMethod.Non_standard Then
                 If Me.dblSpiralAngle < 0.01 Then
-                    If Me.dblAddendumCoef <> 1.0 Then Me.strModifyFiler(UseCode) = "The Coefficient_Addendum for a straight bevel gear is normally 1.0"
+                    If Me.dblAddendumCoef <> 1.0 Then Me.strWarnings(UseCode) = "The Coefficient_Addendum for a straight bevel gear is normally 1.0"
                 Else
-                    If Me.dblAddendumCoef <> 0.85 Then Me.strModifyFiler(UseCode) = "The Coefficient_Addendum for a spiral bevel gear is normally 0.85"
+                    If Me.dblAddendumCoef <> 0.85 Then Me.strWarnings(UseCode) = "The Coefficient_Addendum for a spiral bevel gear is normally 0.85"
                 End If
             ElseIf Manufacturing_Method = ManuFacturingMethod.Free_Form Then
                 ' In Free_Form the warning has already been cleared before this text is returned.
@@ -563,17 +563,17 @@ Public Class Bevel
             ' Warning slot 13 fires for spiral gears whose angle, rounded to 4 places, is not 35.
             ' Slot 22 fires for every non-straight type.
             If Me.Bevel_Type = BevelType.Spiral And Round(Me.dblSpiralAngle, 4) <> 35.0 Then
-                Me.strModifyFiler(UseCode) = "The spiral angle of the bevel gear does not equal 0 or 35 degrees."
+                Me.strWarnings(UseCode) = "The spiral angle of the bevel gear does not equal 0 or 35 degrees."
             Else
-                Me.strModifyFiler(UseCode) = ""
+                Me.strWarnings(UseCode) = ""
             End If
 
             UseCode = 22
 
             If Me.Bevel_Type <> BevelType.Straight Then
-                Me.strModifyFiler(UseCode) = "Spiral bevel CAD models may be suitable for manufacturing.  Please inspect them carefully using clearance and interference checks at different rotations."
+                Me.strWarnings(UseCode) = "Spiral bevel CAD models may be suitable for manufacturing.  Please inspect them carefully using clearance and interference checks at different rotations."
             Else
-                Me.strModifyFiler(UseCode) = ""
+                Me.strWarnings(UseCode) = ""
             End If
             Return Format(Me.dblSpiralAngle, "0.0000" & Angle_Units)
         End Get
@@ -713,9 +713,9 @@ Public Class Bevel
             Dim UseCode As Int16 = 27
 
             If Me.dblHubDiameterSide(1) > 0 And Me.dblHubProjectionSide(1) = 0 Then
-                Me.strModifyFiler(UseCode) = "There is a hub diameter on side 1 but no projection."
+                Me.strWarnings(UseCode) = "There is a hub diameter on side 1 but no projection."
             Else
-                Me.strModifyFiler(UseCode) = ""
+                Me.strWarnings(UseCode) = ""
             End If
 
             Return Format(Me.m_dblStream(1), strDecimals & LengthUnits)
@@ -743,9 +743,9 @@ Public Class Bevel
 
             ' Uses the same warning slot 27 and the same side 1 test as Hub_1st_Side_Diameter.
             If Me.dblHubDiameterSide(1) > 0 And Me.dblHubProjectionSide(1) = 0 Then
-                Me.strModifyFiler(UseCode) = "There is a hub diameter on side 1 but no projection."
+                Me.strWarnings(UseCode) = "There is a hub diameter on side 1 but no projection."
             Else
-                Me.strModifyFiler(UseCode) = ""
+                Me.strWarnings(UseCode) = ""
             End If
 
             Return Format(0, strDecimals & LengthUnits)
@@ -843,7 +843,7 @@ Public Class Bevel
         End Get
     End Property
 
-    <Browsable(False)> Default Public Property dblInvoluteTrochoidRadius(ByVal index As Integer) As Double
+    <Browsable(False)> Public Property dblInvoluteTrochoidRadius(ByVal index As Integer) As Double
         Get
             Return m_dblInvoluteTrochoidRadius(index)
         End Get
@@ -2287,9 +2287,9 @@ Public Class Bevel
             Dim UseCode As Int16 = 14
             ' Warning slot 14 fires when the root diameter, D − 2 × dedendum, is below the bore.
             If Me.dblPitchDiameter - Me.dblDedendum * 2 < Me.dblBore(Me) Then
-                Me.strModifyFiler(UseCode) = "The bore diameter may be too large for this gear."
+                Me.strWarnings(UseCode) = "The bore diameter may be too large for this gear."
             Else
-                Me.strModifyFiler(UseCode) = ""
+                Me.strWarnings(UseCode) = ""
             End If
             Return Format(Me.dblPitchDiameter, strDecimals & LengthUnits)
         End Get
@@ -2441,13 +2441,13 @@ Public Class Bevel
         Get
             Dim UseCode As Int16 = 35
             If m_dblWeb = 0 Then
-                Me.strModifyFiler(UseCode) = ""
+                Me.strWarnings(UseCode) = ""
             Else
                 ' Warning slot 35 marks a web below 0 or beyond face-to-back.
                 If m_dblWeb < 0 Or m_dblWeb > dblApextoBack - dblApexToFace Then
-                    Me.strModifyFiler(UseCode) = "The web thickness is outside of the acceptable range: 0.000 to " & Format(dblApextoBack - dblApexToFace, strDecimals)
+                    Me.strWarnings(UseCode) = "The web thickness is outside of the acceptable range: 0.000 to " & Format(dblApextoBack - dblApexToFace, strDecimals)
                 Else
-                    Me.strModifyFiler(UseCode) = ""
+                    Me.strWarnings(UseCode) = ""
                 End If
             End If
             Return Format(Me.dblWeb, strDecimals & LengthUnits)

@@ -224,7 +224,7 @@ Partial Public Class frmCadEditModelsGTX
             DeleteSketchEntities(objCadEditPart, mySketch, True) 'get rid of the base sketch entity - which is now wrong
             Dim myreturn As Object
             With bev.PartCAD(myAP, False)
-                myreturn = CadRoutines.DrawSketch(objCadEditPart, .SketchRevolveBase.SketchCI.Entities, 9, mySketch, Nothing, .SketchRevolveBase.Name, .SketchRevolveBase.Axis, dblMetricConversion, 0, False)
+                myreturn = CadRoutines.DrawSketch(objCadEditPart, .SketchRevolveBase.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch, mySketch, Nothing, .SketchRevolveBase.Name, .SketchRevolveBase.Axis, dblMetricConversion, 0, False)
             End With
         End If
 
@@ -342,11 +342,62 @@ Partial Public Class frmCadEditModelsGTX
         Dim myreturn As Object
 
         ' The new tooth profile is drawn into the sketch still open for editing.
-        myreturn = CadRoutines.DrawSketch(objCadEditPart, myPartCAD.Sweep.SketchesCI(intIndex - 1).Entities, 5, myreturn, Nothing, "", Nothing, dblMetricConversion, 0, False)
+        myreturn = CadRoutines.DrawSketch(objCadEditPart, myPartCAD.Sweep.SketchesCI(intIndex - 1).Entities, PartFeaturesALL.PlanesCI.ActiveSketch, myreturn, Nothing, "", Nothing, dblMetricConversion, 0, False)
 
         Return ""
 
 
     End Function 'UpdateBevelToothSketch
+
+    ''' <summary>
+    ''' Revises the tooth pattern "Pattern" &amp; myName to the recomputed tooth spacing (D1, radians)
+    ''' and number of teeth to pattern (D2), as PatternCircularCI made them.
+    ''' </summary>
+    Function UpdatePatternALL(ByVal objPartCI As Object, ByVal myName As String) As String
+        Dim myPattern As Object = objPartCI.PartCAD(myAP, False).Pattern
+        Try
+            objCadEditPart.Parameter("D1@Pattern" & myName).SystemValue = myPattern.RepeatIncrement
+            objCadEditPart.Parameter("D2@Pattern" & myName).SystemValue = myPattern.TeethToPattern
+        Catch ex As Exception
+            Return "Could not update the tooth pattern"
+        End Try
+        objCadEditPart.EditRebuild3()
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Redraws the bore sketch strSketchName from the recomputed bore profile (TaperBoreRevolve),
+    ''' the way UpdateBevelBase redraws a base it cannot dimension. intIndex is not needed for that.
+    ''' </summary>
+    Function UpdateAllBore(ByVal objCadEditPart As Object, ByVal objPartCI As Object, ByVal strSketchName As String, ByVal intIndex As Short) As String
+        objCadEditPart.ClearSelection2(True)
+        objCadEditPart.Extension.SelectByID2(strSketchName, "SKETCH", 0, 0, 0, False, 0, Nothing, 0)
+        objCadEditPart.SketchManager.InsertSketch(False)
+        Dim mySketch As Object = objCadEditPart.GetActiveSketch2()
+        ' A part made without a bore has no bore sketch, and nothing is changed.
+        If mySketch Is Nothing Then Return ""
+        DeleteSketchEntities(objCadEditPart, mySketch, True)
+        With CType(objPartCI.PartCAD(myAP, False), PartFeaturesALL).TaperBoreRevolve
+            CadRoutines.DrawSketch(objCadEditPart, .SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch, mySketch, Nothing, strSketchName, .Axis, 0.0254 / objPartCI.Inch, 0, False)
+        End With
+        objCadEditPart.SketchManager.InsertSketch(True)
+        objCadEditPart.EditRebuild3()
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Deletes the segments of the open sketch; construction geometry too when blnConstruction is
+    ''' True.
+    ''' </summary>
+    Public Sub DeleteSketchEntities(ByVal objCadEditPart As Object, ByVal mySketch As Object, ByVal blnConstruction As Boolean)
+        If mySketch Is Nothing Then Exit Sub
+        Dim vSketchSegments As Object = mySketch.GetSketchSegments()
+        If vSketchSegments Is Nothing Then Exit Sub
+        objCadEditPart.ClearSelection2(True)
+        For Each SketchSeg As Object In vSketchSegments
+            If blnConstruction Or Not SketchSeg.ConstructionGeometry Then SketchSeg.Select(True)
+        Next
+        objCadEditPart.EditDelete()
+    End Sub
 
 End Class 'frmCadEditModelsGTX

@@ -156,7 +156,7 @@ Partial Public Class frmCadEditModelsGTX
             If strReturn = "" Then
                 ' Legacy models keep the tooth sketch's name in the document parameter
                 ' "ToothSketchName".
-                Dim strSketchNameWithTooth As String = objCadEditPart.Parameters("ToothSketchName")
+                Dim strSketchNameWithTooth As String = objCadEditPart.CustomInfo("ToothSketchName")
                 strReturn = Me.UpdateSplineToothSketch(mySplineEXT, strSketchNameWithTooth, True)
             End If
 
@@ -189,7 +189,7 @@ Partial Public Class frmCadEditModelsGTX
                 ' Diameter is twice |Ys|. With Ys = 1.0 and inch = 1, it is 0.0508.
                 myDiameter.SystemValue = (Math.Abs(cltProfileLines.Item(1).Ys * dblMetersToInches) * 2)
 
-                Dim strBaseFeatureName As String = objCadEditPart.Parameters("BaseFeatureName")
+                Dim strBaseFeatureName As String = objCadEditPart.CustomInfo("BaseFeatureName")
 
                 Dim dblFaceWidth As Double = objPartCI.dblFaceWidth
                 Dim strFaceWidth As String
@@ -207,9 +207,9 @@ Partial Public Class frmCadEditModelsGTX
                 ' first would lose the feature.
                 objCadEditPart.Extension.SelectByID2(strBaseFeatureName, "BODYFEATURE", 0, 0, 0, True, 0, Nothing, 1)
                 blnBool = objCadEditPart.SelectedFeatureProperties(0, 0, 0, 0, 0, 0, 0, True, False, strFaceWidth)
-                objCadEditPart.Parameters("BaseFeatureName") = strFaceWidth
+                objCadEditPart.CustomInfo("BaseFeatureName") = strFaceWidth
 
-                objCadEditPart.Parameters("External Spline Length") = mySplineEXT.Face_Width
+                objCadEditPart.CustomInfo("External Spline Length") = mySplineEXT.Face_Width
             End If
         Catch ex As Exception
             Return False
@@ -319,7 +319,7 @@ Partial Public Class frmCadEditModelsGTX
 
             End Try
         Else
-            Dim strExtrudeName As String = objCadEditPart.Parameters("ToothExtrusionName")
+            Dim strExtrudeName As String = objCadEditPart.CustomInfo("ToothExtrusionName")
             Try
                 objCadEditPart.Parameter("D1" & "@" & strExtrudeName).SystemValue = (dblFaceWidth * dblMetersToInches) * 2
             Catch ex As Exception
@@ -330,7 +330,7 @@ Partial Public Class frmCadEditModelsGTX
             objCadEditPart.Extension.SelectByID2(strExtrudeName, "BODYFEATURE", 0, 0, 0, True, 0, Nothing, 1)
             Dim strExtrude As String = "Tooth-" & "Cut" & ", " & "D.P.=" & objPartCI.Pitch_Diametral.ToString & ", " & "P.A.= " & objPartCI.Pressure_Angle.ToString
             blnBool = objCadEditPart.SelectedFeatureProperties(0, 0, 0, 0, 0, 0, 0, True, False, strExtrude)
-            objCadEditPart.Parameters("ToothExtrusionName") = strExtrude
+            objCadEditPart.CustomInfo("ToothExtrusionName") = strExtrude
         End If
         Return ""
     End Function
@@ -481,6 +481,69 @@ Partial Public Class frmCadEditModelsGTX
     Private Sub txtSplineEXTModuleRevised_LostFocus(sender As Object, e As EventArgs) Handles txtSplineEXTModuleRevised.LostFocus
         ' Assigned on every Enter and every loss of focus, with no change check.
         mySplineEXT.Modular = sender.text
+        UpdateTextBoxesRevised()
+    End Sub
+    Private Sub txtSplineRevised_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtSplineEXTLengthRevised.KeyPress, txtSplineEXTPressureAngleRevised.KeyPress, txtSplineINTBlankDiameterRevised.KeyPress, txtSplineINTDiametralPitchRevised.KeyPress, txtSplineINTLengthRevised.KeyPress, txtSplineINTModuleRevised.KeyPress, txtSplineINTPressureAngleRevised.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then
+            txtSplineRevised_LostFocus(sender, e)
+        End If
+    End Sub
+    Private Sub txtSplineRevised_LostFocus(sender As Object, e As EventArgs) Handles txtSplineEXTLengthRevised.LostFocus, txtSplineEXTPressureAngleRevised.LostFocus, txtSplineINTBlankDiameterRevised.LostFocus, txtSplineINTDiametralPitchRevised.LostFocus, txtSplineINTLengthRevised.LostFocus, txtSplineINTModuleRevised.LostFocus, txtSplineINTPressureAngleRevised.LostFocus
+        ' Assigned on every Enter and every loss of focus, with no change check.
+        If sender Is txtSplineEXTLengthRevised Then
+            mySplineEXT.Face_Width = sender.text
+        ElseIf sender Is txtSplineEXTPressureAngleRevised Then
+            mySplineEXT.Pressure_Angle = sender.text
+        ElseIf sender Is txtSplineINTBlankDiameterRevised Then
+            mySplineINT.Blank_Diameter = sender.text
+        ElseIf sender Is txtSplineINTDiametralPitchRevised Then
+            mySplineINT.Pitch_Diametral = sender.text
+        ElseIf sender Is txtSplineINTLengthRevised Then
+            mySplineINT.Face_Width = sender.text
+        ElseIf sender Is txtSplineINTModuleRevised Then
+            mySplineINT.Modular = sender.text
+        ElseIf sender Is txtSplineINTPressureAngleRevised Then
+            mySplineINT.Pressure_Angle = sender.text
+        End If
+        UpdateTextBoxesRevised()
+    End Sub
+    Private Sub nudSplineINTNumberofTeethRevised_ValueChanged(sender As Object, e As EventArgs) Handles nudSplineINTNumberofTeethRevised.ValueChanged
+        mySplineINT.intNumberOfTeeth = sender.value
+        UpdateTextBoxesRevised()
+    End Sub
+    Private Sub cboSplineINTRootAndFitRevised_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboSplineINTRootAndFitRevised.SelectedIndexChanged
+        Dim param As SplineInherit.RootAndFit = CType([Enum].Parse(GetType(SplineInherit.RootAndFit), sender.Text), SplineInherit.RootAndFit)
+        mySplineINT.Root_and_Fit = param
+        UpdateTextBoxesRevised()
+    End Sub
+    Private Sub cboSplineINTManufacturingMethodDINRevised_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboSplineINTManufacturingMethodDINRevised.SelectedIndexChanged
+        Dim param As SplineInternal.ManufacturingMethod = CType([Enum].Parse(GetType(SplineInternal.ManufacturingMethod), sender.Text), SplineInternal.ManufacturingMethod)
+        mySplineINT.Manufacturing_Method_DIN = param
+        UpdateTextBoxesRevised()
+    End Sub
+    ''' <summary>
+    ''' The tolerance lists hold what LoadSpline*ComboBoxesVariable put there for the standard: the
+    ''' ANSI or JIS class enums, DIN grades 4 to 12 (index = grade - 4) and the DIN deviations. The
+    ''' fixed "H", "n_a" and "n/a" entries set nothing, and neither does a list being emptied.
+    ''' </summary>
+    Private Sub cboSplineTolRevised_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboSplineEXTTolClassOrGradeRevised.SelectedIndexChanged, cboSplineEXTTolFitOrDeviationRevised.SelectedIndexChanged, cboSplineINTTolClassOrGradeRevised.SelectedIndexChanged, cboSplineINTTolFitOrDeviationRevised.SelectedIndexChanged
+        If sender.SelectedIndex < 0 Then Exit Sub
+        Dim item As Object = sender.SelectedItem
+        If sender Is cboSplineEXTTolClassOrGradeRevised Then
+            If TypeOf item Is SplineExternal.enumTolerance_Class Then mySplineEXT.Tolerance_Class = item
+            If TypeOf item Is SplineExternal.enumTolerance_ClassJIS Then mySplineEXT.intClassToleranceJIS = item
+            If TypeOf item Is Short Then mySplineEXT.intDINToleranceGrade = sender.SelectedIndex + 4
+        ElseIf sender Is cboSplineEXTTolFitOrDeviationRevised Then
+            If TypeOf item Is SplineExternal.enmSplineFitClass Then mySplineEXT.intClassFitANSI = item
+            If TypeOf item Is SplineExternal.enmSplineFitClassJIS Then mySplineEXT.intClassFitJIS = item
+            If TypeOf item Is SplineExternal.enmTolerance_Position Then mySplineEXT.Deviation = item
+        ElseIf sender Is cboSplineINTTolClassOrGradeRevised Then
+            If TypeOf item Is SplineInternal.enumTolerance_Class Then mySplineINT.Tolerance_Class = item
+            If TypeOf item Is SplineInternal.enumTolerance_ClassJIS Then mySplineINT.Tolerance_Class_JIS = item
+            If TypeOf item Is Short Then mySplineINT.intDINToleranceGrade = sender.SelectedIndex + 4
+        ElseIf TypeOf item Is SplineInternal.enmTolerance_Position Then
+            mySplineINT.Deviation = item
+        End If
         UpdateTextBoxesRevised()
     End Sub
 End Class

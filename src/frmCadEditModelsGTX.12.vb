@@ -93,6 +93,82 @@ Partial Public Class frmCadEditModelsGTX
 
     End Sub
 
+    ''' <summary>
+    ''' The bevel on show: myBevelEdit01 for the pinion, else myBevelEdit02, as Crown_To_Back is
+    ''' routed.
+    ''' </summary>
+    Private ReadOnly Property myBevelRevising As Bevel
+        Get
+            Return If(blnBevelPinionActive, myBevelEdit01, myBevelEdit02)
+        End Get
+    End Property
+
+    Private Sub txtBevelRevised_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBevelBacklashRevised.KeyPress, txtBevelDiametralPitchRevised.KeyPress, txtBevelFaceWidthRevised.KeyPress, txtBevelModuleRevised.KeyPress, txtBevelPressureAngleRevised.KeyPress, txtBevelSpiralAngleRevised.KeyPress
+        If e.KeyChar = ChrW(Keys.Return) Then
+            Call txtBevelRevised_LostFocus(sender, e)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The text goes to the property of the box's name; the setter keeps its value when the text
+    ''' is not a number. The revised boxes are then refreshed.
+    ''' </summary>
+    Private Sub txtBevelRevised_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtBevelBacklashRevised.LostFocus, txtBevelDiametralPitchRevised.LostFocus, txtBevelFaceWidthRevised.LostFocus, txtBevelModuleRevised.LostFocus, txtBevelPressureAngleRevised.LostFocus, txtBevelSpiralAngleRevised.LostFocus
+        If sender Is txtBevelBacklashRevised Then
+            myBevelRevising.Backlash = sender.text
+        ElseIf sender Is txtBevelDiametralPitchRevised Then
+            myBevelRevising.Diametral_Pitch = sender.text
+        ElseIf sender Is txtBevelFaceWidthRevised Then
+            myBevelRevising.Face_Width = sender.text
+        ElseIf sender Is txtBevelModuleRevised Then
+            myBevelRevising.Modular = sender.text
+        ElseIf sender Is txtBevelPressureAngleRevised Then
+            myBevelRevising.Pressure_Angle = sender.text
+        ElseIf sender Is txtBevelSpiralAngleRevised Then
+            myBevelRevising.Spiral_Angle = sender.text
+        End If
+        Call UpdateTextBoxesRevised()
+    End Sub
+
+    ''' <summary>
+    ''' Typing alone changes no model, as in the other revised boxes.
+    ''' </summary>
+    Private Sub txtRevised_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBevelDiametralPitchRevised.TextChanged, txtBevelFaceWidthRevised.TextChanged, txtBevelModuleRevised.TextChanged, txtBevelPressureAngleRevised.TextChanged, txtBevelSpiralAngleRevised.TextChanged, txtSplineEXTLengthRevised.TextChanged, txtSplineEXTModuleRevised.TextChanged, txtSplineEXTPressureAngleRevised.TextChanged, txtSplineINTBlankDiameterRevised.TextChanged, txtSplineINTDiametralPitchRevised.TextChanged, txtSplineINTLengthRevised.TextChanged, txtSplineINTModuleRevised.TextChanged, txtSplineINTPressureAngleRevised.TextChanged, txtSplineINTToothThicknessRevised.TextChanged
+
+    End Sub
+
+    ''' <summary>
+    ''' The combo text is a member name of the property's enum. A combo emptied while its list is
+    ''' reloaded has no selection and sets nothing.
+    ''' </summary>
+    Private Sub cboBevelRevised_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboBevelAGMAClassRevised.SelectedIndexChanged, cboBevelHandofSpiralRevised.SelectedIndexChanged, cboBevelManufacturingMethodRevised.SelectedIndexChanged, cboBevelTypeRevised.SelectedIndexChanged
+        If sender.SelectedIndex < 0 Then Exit Sub
+        If sender Is cboBevelAGMAClassRevised Then
+            myBevelRevising.AGMA_Class = [Enum].Parse(GetType(Bevel.AGMA), sender.text)
+        ElseIf sender Is cboBevelHandofSpiralRevised Then
+            myBevelRevising.Spiral_Direction = [Enum].Parse(GetType(Bevel.SpiralDirection), sender.text)
+        ElseIf sender Is cboBevelManufacturingMethodRevised Then
+            myBevelRevising.Manufacturing_Method = [Enum].Parse(GetType(Bevel.ManuFacturingMethod), sender.text)
+        Else
+            myBevelRevising.Bevel_Type = [Enum].Parse(GetType(Bevel.BevelType), sender.text)
+        End If
+        Call UpdateTextBoxesRevised()
+    End Sub
+
+    ''' <summary>
+    ''' "Me" is the bevel on show and "Mate" the other one of the pair.
+    ''' </summary>
+    Private Sub nudBevelTeethRevised_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudBevelTeethMeRevised.ValueChanged, nudBevelTeethMateRevised.ValueChanged
+        If sender Is nudBevelTeethMeRevised Then
+            myBevelRevising.intNumberOfTeeth = sender.value
+        ElseIf blnBevelPinionActive Then
+            myBevelEdit02.intNumberOfTeeth = sender.value
+        Else
+            myBevelEdit01.intNumberOfTeeth = sender.value
+        End If
+        Call UpdateTextBoxesRevised()
+    End Sub
+
 #End Region
 
 #Region " Spur Specific Update Boxes"

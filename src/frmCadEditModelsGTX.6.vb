@@ -285,7 +285,7 @@ Partial Public Class frmCadEditModelsGTX
 
                 'Internal Spline Length
                 Dim Dim1string As String
-                Dim1string = objCadEditPart("BaseFeatureName")
+                Dim1string = objCadEditPart.CustomInfo("BaseFeatureName")
                 ' The length is taken from the D1 dimension of the feature whose name is returned
                 ' above. If that dimension is not found, the Internal Spline Length property is
                 ' used instead.

@@ -268,7 +268,7 @@ Partial Public Class frmCadEditModelsGTX
                 End If
             End If
 
-            Dim strModelName As String = objCadEditPart("BaseFeatureName")
+            Dim strModelName As String = objCadEditPart.CustomInfo("BaseFeatureName")
             Dim strNameSelect As String = "D1@" & strModelName
             vResult = objCadEditPart.Parameter(strNameSelect)
             ' Parameter returns Nothing when the base feature has no "D1" dimension. The face
@@ -295,7 +295,7 @@ Partial Public Class frmCadEditModelsGTX
                 Me.chkSpurUpdateToothSketch.Checked = False
             End If
 
-            strModelName = objCadEditPart("ToothExtrusionName")
+            strModelName = objCadEditPart.CustomInfo("ToothExtrusionName")
             ' Any failure while looking up the extrusion disables its option instead of stopping
             ' the read.
             Try

@@ -233,7 +233,7 @@ Partial Public Class frmCadEditModelsGTX
         Dim strName As String = ""
         Dim mySketchCI As CircleCI
         Dim myHubProtrudeCI As ExtrudeCI
-        myHubProtrudeCI = objPartCI.PartCAD.AuxiliarySketch
+        myHubProtrudeCI = objPartCI.PartCAD(myAP, False).AuxiliarySketch
         If TypeOf objPartCI Is Spur Then
             Dim mySpur As Spur = CType(objPartCI, Spur)
             ' A rack has no auxiliary circles to revise, so it returns "" without rebuilding.
@@ -328,7 +328,7 @@ Partial Public Class frmCadEditModelsGTX
         If objPartCI.dblHelicalAngle > 0.001 Then
             Dim dblConst As Double = 0.0254 / objPartCI.inch
             Dim mySpur As Spur = CType(objPartCI, Spur)
-            Dim dblHelicalOffset As Double = mySpur.PartCAD(myAP).HelicalGearTooth.dblPlaneOffset
+            Dim dblHelicalOffset As Double = mySpur.PartCAD(myAP, False).HelicalGearTooth.dblPlaneOffset
             Dim dblLeadRadius As Double = (Math.PI * mySpur.dblPitchDiameter)
 
             'Another variable that needs updating is the pitch of the CutHelix.  
@@ -359,9 +359,9 @@ Partial Public Class frmCadEditModelsGTX
             ' Only Pitch is a length, so only Pitch is converted to meters.
             objSDef.Pitch = dblCutHelixPitch * 0.0254 / mySpur.Inch
             If Not blnLegacy Then
-                objSDef.Clockwise = mySpur.PartCAD(myAP).HelicalGearTooth.Clockwise
+                objSDef.Clockwise = mySpur.PartCAD(myAP, False).HelicalGearTooth.Clockwise
             Else
-                If mySpur.PartCAD(myAP).HelicalGearTooth.Clockwise Then
+                If mySpur.PartCAD(myAP, False).HelicalGearTooth.Clockwise Then
                     objSDef.Clockwise = False
                 Else
                     objSDef.Clockwise = True
@@ -412,7 +412,7 @@ Partial Public Class frmCadEditModelsGTX
             'Next, the Tooth
             If UpdateSplineInternal = "" Then
                 'Modify Values of Sketch for Circle Entities
-                Dim strTSN As String = objCadEditPart.Item("ToothSketchName")
+                Dim strTSN As String = objCadEditPart.CustomInfo("ToothSketchName")
                 ' Legacy parts take the tooth sketch name from the ToothSketchName property, and
                 ' the last argument marks the legacy path.
                 UpdateSplineInternal = UpdateSplineToothSketch(mySplineINT, strTSN, True)

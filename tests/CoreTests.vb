@@ -1,0 +1,132 @@
+Imports System.ComponentModel
+Imports System.Runtime.Serialization.Formatters.Soap
+Imports GearTrax
+
+Public Class CoreTests
+
+    <Fact>
+    Public Sub PropertySorter_ListsPropertiesInPropertyOrder()
+        Dim objSorter As New GearTrax.OrderedPropertyGrid.PropertySorter
+        Dim names = objSorter.GetProperties(Nothing, New AnnotationCycloidal, Nothing).Cast(Of PropertyDescriptor).Select(Function(p) p.Name).ToArray
+        Assert.Equal({"Tangency", "Number_of_Lobes", "Ratio", "Eccentric_Radius", "r1", "Pin_Diameter", "Pitch_Diameter", "r2", "Thickness"}, names)
+    End Sub
+
+    <Fact>
+    Public Sub CompanyStandards_ExportedToXml_ImportBackWithTheSameCoefficients()
+        Dim objCS As New CompanyStandard
+        objCS.Coefficient_Addendum = "0.8"
+        objCS.Coefficient_Clearance = "0.35"
+        objCS.Coefficient_Fillet = "0.25"
+        objCS.Pressure_Angle_Normal = "25"
+        Dim objExport As New CompanyStandards
+        objExport.Items.Add(New CompanyStandard)
+        objExport.Items.Add(objCS)
+        ' The same formatter and context the export and import buttons use (Form1.13.vb).
+        Dim objSoap As New SoapFormatter(Nothing, New Runtime.Serialization.StreamingContext(Runtime.Serialization.StreamingContextStates.File))
+        Dim ms As New MemoryStream
+        objSoap.Serialize(ms, objExport)
+        ms.Position = 0
+        Dim objImport As CompanyStandards = CType(objSoap.Deserialize(ms), CompanyStandards)
+
+        Dim objBack As CompanyStandard = CType(objImport.Items(2), CompanyStandard)
+        Assert.Equal(0.8, objBack.dblAddendumCoefficient, 6)
+        Assert.Equal(0.35, objBack.dblClearanceCoefficient, 6)
+        Assert.Equal(0.25, objBack.dblFilletCoefficient, 6)
+        Assert.Equal(25, objBack.dblPressureAngle, 6)
+        Assert.Equal(objCS.Coefficient_Addendum, objBack.Coefficient_Addendum)
+    End Sub
+
+    <Fact>
+    Public Sub CompanyStandard_ReadCoefficients_TakesTheStoredStandardOfItsIndex()
+        Default1.objOptions.objCS2.Coefficient_Addendum = "1.25"
+        Dim objGearStandard As New CompanyStandard With {.intIndex = 2}
+        objGearStandard.ReadCoefficients()
+        Assert.Equal(1.25, objGearStandard.dblAddendumCoefficient, 6)
+    End Sub
+
+    <Fact>
+    Public Sub AnnotationGearBelt_ListsTheSelectedValuesAsCustomProperties()
+        Dim objAnnotation As New AnnotationGearBelt With {.Flanged = False}
+        Dim strNote As String = objAnnotation.CreateAnnotationString("$PRP:")
+        Assert.Contains("$PRP:""Belt Pitch""", strNote)
+        Assert.Contains("$PRP:""Number of Teeth""", strNote)
+        Assert.DoesNotContain("Flanged", strNote)
+        Assert.Equal(4, strNote.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Length)
+    End Sub
+
+    <Fact>
+    Public Sub CycloidalSet_LobePointLiesOnePinRadiusInsideTheEpitrochoid()
+        Dim objSet As New CycloidalSet("TestCycloid")
+        objSet.Units = ciUnits.Inches
+        objSet.intLobes = 10
+        objSet.intPointsPerLobes = 40
+        objSet.Pitch_Diameter = "4.0000in"
+        objSet.Pin_Diameter = "0.2500in"
+        objSet.Eccentric_Radius = "0.1000in"
+        Dim db() As Double = objSet.myDB
+        ' Base circle r1 and rolling circle r2 of the cycloid: r1 + r2 = 2, (r1 + r2) / r2 = 11 pins.
+        Dim r1 As Double = objSet.dblR1, r2 As Double = objSet.dblR2, E As Double = 0.1
+        Assert.Equal(2.0, r1 + r2, 9)
+        Assert.Equal(11.0, (r1 + r2) / r2, 9)
+        ' Point 13 of 400 (t = 2 pi * 13 / 400) against the epitrochoid traced at E by r2 rolling on r1.
+        Dim t As Double = 2 * Math.PI * 13 / 400
+        Dim xc As Double = (r1 + r2) * Math.Cos(t) - E * Math.Cos((r1 + r2) / r2 * t)
+        Dim yc As Double = (r1 + r2) * Math.Sin(t) - E * Math.Sin((r1 + r2) / r2 * t)
+        Assert.Equal(0.125, Math.Sqrt((db(26) - xc) ^ 2 + (db(27) - yc) ^ 2), 9)
+        ' The valley on +X touches the pin there: R - E - pin radius.
+        Assert.Equal(2 - 0.1 - 0.125, db(0), 9)
+        Assert.Equal(0.0, db(1), 9)
+    End Sub
+
+    <Fact>
+    Public Sub CycloidalSet_DualSet_ExternalMemberTouchesTheInternalMember()
+        Dim objSet As New CycloidalSet("TestDual")
+        objSet.Units = ciUnits.Inches
+        objSet.Type_of_Set = CycloidalSet.TypeOfSet.Dual_Cycloidal
+        objSet.intLobes = 8
+        objSet.Eccentric_Radius = "0.2500in"
+        ' E = R / (intLobes + 1) for a dual set.
+        Assert.Equal(4.5, objSet.dblPitchDiameter, 9)
+        Dim ext() As Double = objSet.myDB, int() As Double = objSet.myDB2
+        ' Both start with an epicycloid arc at their pitch point on +X (pitch radii 8E and 9E); with
+        ' the EXT center moved by E the two pitch points meet.
+        Assert.Equal(9 * 0.25, int(0), 9)
+        Assert.Equal(int(0), ext(0) + 0.25, 9)
+        Assert.Equal(objSet.intLobes * 2 * (objSet.intPointsPerLobes \ 2) + 1, ext.Length \ 2)
+        Assert.Equal((objSet.intLobes + 1) * 2 * (objSet.intPointsPerLobes \ 2) + 1, int.Length \ 2)
+    End Sub
+
+    <Fact>
+    Public Sub AssemblyGTX_Figure1_CarrierDrivesTheSunAtOnePlusSunOverPlanet()
+        ' Figure 1: ring fixed, the planet carrier drives, the sun follows at 1 + Ns/Np.
+        Dim objSun As New Spur("TestSun") With {.intNumberOfTeeth = 20}
+        Dim objPlanet As New Spur("TestPlanet") With {.intNumberOfTeeth = 40}
+        Dim objCarrier As New PlanetCarrier("TestCarrier")
+        Dim apSun As New AssyPosition("apTestSun") With {.strComponentName = "TestSun", .GearType = Spur.GearType.Sun_Follower}
+        Dim apPlanet As New AssyPosition("apTestPlanet") With {.strComponentName = "TestPlanet", .GearType = Spur.GearType.Planet_Revolving_Follower}
+        Dim apArm As New AssyPosition("apTestArm") With {.strComponentName = "TestCarrier", .GearType = Spur.GearType.Planet_Carrier_Driver}
+        Dim objAssy As New AssemblyGTX
+        For Each ap In {apSun, apPlanet, apArm}
+            objAssy.colAssyPositions.Add(ap)
+        Next
+        Dim objSaved As AssemblyGTX = Default1.objAssemblyGearTeq
+        For Each c In New Object() {objSun, objPlanet, objCarrier}
+            Default1.colGears.Add(c)
+        Next
+        Try
+            Default1.objAssemblyGearTeq = objAssy
+            objAssy.PlanetMode = Options.PlanetMode.Figure_1
+            Assert.Equal("1.5000:1", objAssy.Gear_Ratio)
+            ' Turning the carrier by 0.2 rad turns the planet by -0.2 * 1.5 (plus half a tooth, 40 is even).
+            apArm.sngMateCompensateAngle = 0.2
+            objAssy.SetPlanetaryAPs()
+            Assert.Equal(-0.2 * 1.5 + Math.PI / 40, apPlanet.sngMateCompensateAngle, 5)
+        Finally
+            Default1.objAssemblyGearTeq = objSaved
+            For i As Integer = 1 To 3
+                Default1.colGears.Remove(Default1.colGears.Count)
+            Next
+        End Try
+    End Sub
+
+End Class

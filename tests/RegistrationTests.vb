@@ -1,0 +1,48 @@
+Imports System.Runtime.Serialization
+Imports System.Runtime.Serialization.Formatters.Soap
+Imports GearTrax
+
+Public Class RegistrationTests
+
+    <Fact>
+    Public Sub OkToRunRefusesWithoutImageAndWithMadeUpCode()
+        Dim f As New frmRegistration
+        f.txt10DaySerialNumber.Text = "1234 5678 9012 3456"
+        f.txt10DayCode.Text = "ABCD EFGH IJKL MNOP"
+        Assert.False(f.OK_to_Run())
+        Assert.False(Default1.objRegistration.Killed)
+    End Sub
+
+    <Fact>
+    Public Sub HiddenDateSurvivesSavingAndStaysAheadOfToday()
+        Dim r As New Registration
+        r.SetHiddenDate(Date.Now.AddDays(3))
+        Dim sf As New SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
+        Dim ms As New MemoryStream
+        sf.Serialize(ms, r)
+        ms.Position = 0
+        Dim back As Registration = CType(sf.Deserialize(ms), Registration)
+        Dim later As Date = Date.Now.AddDays(3)
+        Assert.Equal(later.Year * 1000 + later.DayOfYear, back.GetHiddendate())
+        Assert.True(back.GetHiddendate() > Date.Now.Year * 1000 + Date.Now.DayOfYear)
+    End Sub
+
+    <Fact>
+    Public Sub ExpirationDateNeedsNineteenCharacterCodeAndSerial()
+        Dim f As New frmRegistration
+        Assert.Equal("", f.ExtractExpirationDate("SHORT", "1234 5678 9012 3456"))
+        Assert.Equal("", f.ExtractExpirationDate("ABCD EFGH IJKL MNOP", "1234"))
+    End Sub
+
+    <Fact>
+    Public Sub HaspSerialNumbersAnswerNotFound()
+        Dim fp As New Fingerprint
+        Default1.objRegistration.Licensing = Registration.SerialNumberType.Use_a_SneakerNetHASP
+        Assert.Equal("SneakerNet not found (login).", fp.SerialNumber())
+        Default1.objRegistration.Licensing = Registration.SerialNumberType.Use_a_NetHASP
+        Assert.EndsWith("not found - HaspNotFound", fp.SerialNumber())
+        Assert.False(Default1.objRegistration.blnNetLogin)
+        Default1.objRegistration.Licensing = Registration.SerialNumberType.Please_Select
+    End Sub
+
+End Class

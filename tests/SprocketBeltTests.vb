@@ -1,0 +1,142 @@
+Imports System.Drawing
+
+''' <summary>Sprocket, synchronous-belt pulley and V-belt pulley: values, rules and drawing (issue 7, issue 3 slips).</summary>
+Public Class SprocketBeltTests
+
+    ' Draws through the program's own routine onto a bitmap set up like picScreen_Paint (inches,
+    ' origin in the middle) and returns the number of pixels that were drawn on.
+    Private Shared Function DrawnPixels(draw As Action(Of Graphics, Pen, AssyPosition)) As Integer
+        Using bmp As New Bitmap(600, 600), g As Graphics = Graphics.FromImage(bmp), p As New Pen(Color.Black, 1 / 96.0F)
+            g.Clear(Color.White)
+            g.PageUnit = GraphicsUnit.Inch
+            g.TranslateTransform(300 / g.DpiX, 300 / g.DpiY)
+            draw(g, p, New AssyPosition("Test"))
+            Dim n As Integer = 0
+            For x As Integer = 0 To 599 Step 2
+                For y As Integer = 0 To 599 Step 2
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then n += 1
+                Next
+            Next
+            Return n
+        End Using
+    End Function
+
+    Private Shared Function NewSprocket() As Sprocket
+        Dim s As New Sprocket("Sprocket01")
+        s.Units = ciUnits.Inches
+        s.Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain
+        s.Number_of_Teeth = 20
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub Sprocket_ANSI40_ToothForm_AndDraws()
+        Dim s = NewSprocket()
+        Assert.Equal(0.5, s.dblChainPitch, 6)
+        Assert.Equal(0.312, s.dblRollerDiameter, 6)
+        Assert.Equal(0.5 / Math.Sin(Math.PI / 20), s.dblPitchDiameter, 6)          ' 3.1962
+        Assert.Equal((0.312 * 1.005 + 0.003) / 2, s.dblSeatRadius, 6)              ' 0.15828
+        Assert.Equal(0.8 * 0.312 * Math.Cos(38 * Math.PI / 180), s.M, 5)          ' 0.19669 (inRad)
+        Assert.Equal(0.5 * (0.6 + 1 / Math.Tan(Math.PI / 20)), s.OD, 6)           ' 3.4569
+        Assert.True(DrawnPixels(Sub(g, p, ap) s.DrawSprocket(g, s, ap, 999, p, 0, 0, 0, 1)) > 50)
+    End Sub
+
+    <Fact>
+    Public Sub Sprocket_DefaultsToOneStrand_AndStrandsAddTransversePitch()
+        Dim s = NewSprocket()
+        Assert.Equal(1, s.intNumberOfStrands)
+        Assert.Equal(s.dblSprocketWidth, s.dblSprocketWidthTotal, 6)
+        s.Number_of_Strands = 3
+        Assert.Equal(2 * 0.566 + s.dblSprocketWidth, s.dblSprocketWidthTotal, 5)
+    End Sub
+
+    <Fact>
+    Public Sub Sprocket_RejectsElevenStrands()
+        Dim s = NewSprocket()
+        s.Number_of_Strands = 11
+        Assert.Equal(1, s.intNumberOfStrands)
+    End Sub
+
+    <Fact>
+    Public Sub Sprocket_HeavySeriesMultiStrandWarningLandsInWarnings()
+        Dim s = NewSprocket()                                   ' ANSI 40 has no heavy series spacing
+        s.Chain_Series = Sprocket.Series.Heavy_Series
+        s.Number_of_Strands = 2
+        Assert.Equal(2, s.Number_of_Strands)
+        Assert.Equal("Heavy duty series with multi-strand is not available with this chain number.", s.strWarnings(49))
+        s.Chain_Number = Sprocket.ChainNumber.ANSI_60__ISO_12A_Chain
+        Dim n = s.Number_of_Strands
+        Assert.Equal("", s.strWarnings(49))
+    End Sub
+
+    <Fact>
+    Public Sub Sprocket_DIN_UsesIsoTipDiameter_AndDrawsStrands()
+        Dim s = NewSprocket()
+        s.Chain_Number = Sprocket.ChainNumber.DIN_08B_1_8187_1
+        s.Number_of_Strands = 2
+        Assert.Equal(s.dblPitchDiameter + 1.25 * s.dblChainPitch - s.dblRollerDiameter, s.OD, 6)
+        Assert.True(DrawnPixels(Sub(g, p, ap) s.DrawSprocket(g, s, ap, 999, p, 0, 0, 0, 1)) > 50)
+    End Sub
+
+    <Fact>
+    Public Sub Sprocket_UnitSwitchScalesHubProjection()
+        Dim s = NewSprocket()
+        s.dblHubProjectionSide(1) = 1.0
+        s.Units = ciUnits.Metric
+        Assert.Equal(25.4, s.dblHubProjectionSide(1), 4)
+    End Sub
+
+    <Fact>
+    Public Sub HubProjectionWithoutDiameter_WarnsInsteadOfThrowing()
+        Dim s = NewSprocket()
+        s.dblHubProjectionSide(1) = 0.5
+        s.dblHubDiameterSide(1) = 0
+        Dim txt = s.Hub_1st_Side_Projection
+        Assert.Equal("These is a hub projection on side 1 but no diameter.", s.strWarnings(25))
+    End Sub
+
+    <Fact>
+    Public Sub GearBelt_HTD5_PitchAndBlank_AndDraws()
+        Dim b As New GearBelt("GearBelt01")
+        b.Units = ciUnits.Inches
+        b.Belt_Pitch = BeltPitch.HTD_5mm
+        b.Number_of_Teeth = 20
+        Assert.Equal(20 * 0.0626594, b.dblPitchDiameter, 6)
+        Assert.Equal(20 * 0.0626594 - 0.045, b.dblBlankOD, 6)
+        Dim pd = b.Diameter_Pitch
+        Assert.StartsWith("Starting with 2018 release", b.strWarnings(44))
+        Assert.True(b.myDB(False, True).Length > 10)
+        Assert.True(DrawnPixels(Sub(g, p, ap) GearBelt.DrawGearBelt(b, ap, g, p, 0, 0, 0, 1)) > 50)
+    End Sub
+
+    <Fact>
+    Public Sub GearBelt_UnitSwitchScalesHubProjectionPerSide()
+        Dim b As New GearBelt("GearBelt01")
+        b.Units = ciUnits.Inches
+        b.dblHubProjectionSide(GearBelt.Percent.Gear_Side) = 1.0
+        b.dblHubProjectionSide(GearBelt.Percent.Splined_Side) = 0.5
+        b.Units = ciUnits.Metric
+        Assert.Equal(25.4, b.dblHubProjectionSide(1), 4)
+        Assert.Equal(12.7, b.dblHubProjectionSide(2), 4)
+    End Sub
+
+    <Fact>
+    Public Sub GearBelt_UnsetKeywayReadsBoreOnly()
+        Dim b As New GearBelt("GearBelt01")
+        Assert.Equal(HubBore.BoreKeyway.Bore_only, b.Keyway)
+    End Sub
+
+    <Fact>
+    Public Sub VBeltPulley_ASection_GrooveAndOD_AndDraws()
+        Dim v As New BeltPulley("Pulley01")
+        v.Units = ciUnits.Inches
+        v.Belt_Section = BeltPulley.BeltType.A_Pulley
+        v.dblPitchDiameter = 5.0
+        v.Number_Of_Grooves = 2
+        Assert.Equal(34.0, v.sGrooveAngle, 6)
+        Assert.Equal(0.494, v.Wpulley, 6)
+        Assert.Equal(5.0 + 2 * v.Xpulley, v.dblPulleyOD, 6)
+        Assert.True(DrawnPixels(Sub(g, p, ap) BeltPulley.DrawPulley(v, ap, g, p, 0, 0, 0, 1)) > 50)
+    End Sub
+
+End Class
