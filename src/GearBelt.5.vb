@@ -65,7 +65,7 @@ Partial Public Class GearBelt
     End Sub
 
     <System.ComponentModel.Browsable(False)>
-    Default Public ReadOnly Property myDB(ByVal blnMinSpurTT As Boolean, ByVal blnForDisplay As Boolean) As Double()
+    Default Public Shadows ReadOnly Property myDB(ByVal blnMinSpurTT As Boolean, ByVal blnForDisplay As Boolean) As Double()
         Get
 
             ' The cached profile is returned until Recalculate is set again, so anyone changing a

@@ -20,7 +20,7 @@ Partial Public Class Sprocket
     ''' directly, as in s(0) or s(1).
     ''' </summary>
     <Browsable(False)>
-    Default Public ReadOnly Property K(ByVal Index As Integer) As Double
+    Default Public Shadows ReadOnly Property K(ByVal Index As Integer) As Double
         Get
             ' Tabulated values are in inches and multiplied by Inch to reach the current
             ' length unit. For example, if Inch is 25.4, then 0.566 becomes 14.3764.

@@ -7,13 +7,13 @@ Partial Public Class Spur
     Inherits Materials
 
 
-    Private m_sngX(0) As Single
-    Private m_sngY(0) As Single
-    Private m_sngZ(0) As Single
+    Private m_sngX() As Single
+    Private m_sngY() As Single
+    Private m_sngZ() As Single
 
-    Private m_intRackTeethOffset(0) As Int16
+    Private m_intRackTeethOffset() As Int16
 
-    Private m_blnFlipBackLash(0) As Boolean
+    Private m_blnFlipBackLash() As Boolean
     Private m_enmToothModification(1) As ToothProfileModification
     Private m_dblToothModification(1) As Double
     Private m_dblToothLength(1) As Double
@@ -51,7 +51,7 @@ Partial Public Class Spur
     Private m_dblNormalPitch As Double = 10
     Private m_dblNormalPressureAngle As Double = 20
 
-    Private m_dblRPM(0) As Double
+    Private m_dblRPM() As Double
 
     Private m_dblInvoluteTrochoidRadius(1) As Double
 
@@ -130,7 +130,7 @@ Partial Public Class Spur
     ' gears, as they are not serialized with the gear, but it allows a one variable
     ' update of their value in the other gears
 
-    <System.NonSerialized> Private m_dblCenterDistance(0) As Double
+    <System.NonSerialized> Private m_dblCenterDistance() As Double
     <System.NonSerialized> Private m_dblhF As Double
     '=====================================================================================
     <System.NonSerialized> Private m_dblY As Double

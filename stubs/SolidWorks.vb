@@ -374,6 +374,8 @@ Namespace SldWorks
         End Sub
         Public Sub ViewZoomtoselection()
         End Sub
+        Public Sub BlankRefGeom()
+        End Sub
 
         ' ---- sketches ----
         Public Sub InsertSketch2(UpdateEditRebuild As Boolean)

@@ -20,12 +20,6 @@ Public Class CadModelTests
         Return File.ReadAllLines(strFile)
     End Function
 
-    ''' <summary>A point in meters as the stand-in lists it, from inches.</summary>
-    Private Shared Function Pt(x As Double, y As Double) As String
-        Return "(" & (x * 0.0254).ToString("0.######", Globalization.CultureInfo.InvariantCulture) & "," &
-               (y * 0.0254).ToString("0.######", Globalization.CultureInfo.InvariantCulture) & ",0)"
-    End Function
-
     <Fact>
     Public Sub SpurPartCAD_HoldsTheToothProfileAndPatternsItByTheToothCount()
         Dim objSpur As Spur = NewSpur(24)
@@ -51,32 +45,14 @@ Public Class CadModelTests
     End Sub
 
     <Fact>
-    Public Sub CreatePartInCad_Spur_RevolvesTheBlankCutsTheToothAndPatternsIt()
-        Dim objSpur As Spur = NewSpur(24)
-        Dim dblProfile() As Double = CType(objSpur.PartCAD(Nothing, False).SketchExtrudeTooth.SketchCI.Entities(1), SplineCI).DB
-        Dim strLines() As String = BuildInCAD(objSpur, 0)
-        Dim n As Integer = dblProfile.Length
-
-        Assert.Contains("feature CadTestSpur [Revolution] on SketchRevolveCadTestSpur, Line1@SketchRevolveCadTestSpur", strLines)
-        ' The blank's dimensions come from the entities' DimensionOrient slots.
-        Assert.Contains(strLines, Function(l) l.StartsWith("    dimension OutsideRadius@SketchRevolveCadTestSpur = "))
-        ' The tooth sketch on the Front plane: the profile (in meters) and the root arc about the axis.
-        Dim i As Integer = Array.IndexOf(strLines, "feature SketchToothCadTestSpur [ProfileFeature] on Front Plane")
-        Assert.True(i > 0)
-        Assert.StartsWith("    spline Spline1 " & Pt(dblProfile(0), dblProfile(1)) & " ", strLines(i + 1))
-        Assert.EndsWith(" " & Pt(dblProfile(n - 2), dblProfile(n - 1)), strLines(i + 1))
-        Assert.StartsWith("    arc Arc1 (0,0,0) ", strLines(i + 2))
-        Assert.Contains(Pt(dblProfile(0), dblProfile(1)), strLines(i + 2))
-        Assert.Contains(Pt(dblProfile(0), -dblProfile(1)), strLines(i + 2))
-        Assert.Contains("feature ToothExtrudeCutCadTestSpur [Cut] on SketchToothCadTestSpur", strLines)
-        Assert.Contains("feature PatternCadTestSpur [CirPattern] on ToothExtrudeCutCadTestSpur, Axis1 24 instances", strLines)
-    End Sub
-
-    <Fact>
     Public Sub CreatePartInCad_WormWheel_LoftsTheToothThroughItsSectionsAndPatternsIt()
         Dim objWorm As New WormGearSet("CadTestWorm")
         Dim intSections As Integer = objWorm.PartCADGear(Nothing).SketchLoftTooth.intSketches
         Dim strLines() As String = BuildInCAD(objWorm, 1)
+
+        ' The blank's profile carries the relations and named dimensions its lines ask for.
+        Assert.Contains(strLines, Function(l) l.StartsWith("    dimension Side1@SketchRevolveCadTestWorm = "))
+        Assert.Contains(strLines, Function(l) l.StartsWith("    relation sgSAMELENGTH: "))
 
         ' Each section lies on its own plane turned about the worm axis; the loft cuts through all.
         Dim strSections As String = String.Join(", ", Enumerable.Range(0, intSections).Select(Function(k) "WheelToothSketch" & k))

@@ -15,7 +15,8 @@ Public Class GraphicsExportTests
     ''' Starts the program as frmGearTrax.Main does: both windows open, the default sets are built
     ''' and drawn, and the registration dialog that opens without a licence is closed unanswered, so
     ''' the gate stays shut. Sets that another test built before are taken out, so the start builds
-    ''' each one once.
+    ''' each one once. Under the test host StartupPath has no Documents folder, so Form1_Load stops
+    ''' at the languages; that error is written out instead of ending the program.
     ''' </summary>
     Private Shared Function StartProgram() As frmGearTrax
         Dim f As frmGearTrax = Global.GearTrax.My.MyProject.Forms.frmGearTrax
@@ -26,6 +27,7 @@ Public Class GraphicsExportTests
             a.colAssyComponents.Clear()
         Next
         Default1.colGears.Clear()
+        AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception.ToString())
         Using New GfxModal(Nothing)
             f.Show()
             Application.DoEvents()
@@ -96,8 +98,8 @@ Public Class GraphicsExportTests
         Assert.Equal(db.Length \ 2, rows.Length)
         For i As Integer = 0 To rows.Length - 1
             Dim xy() As String = rows(i).Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
-            Assert.Equal(db(i * 2), CDbl(Single.Parse(xy(0))), 5)
-            Assert.Equal(db(i * 2 + 1), CDbl(Single.Parse(xy(1))), 5)
+            Assert.Equal(CSng(db(i * 2)).ToString, xy(0))
+            Assert.Equal(CSng(db(i * 2 + 1)).ToString, xy(1))
         Next
         ' The profile lies between the root and the outside circle of the pinion.
         Dim dblR As Double = Math.Sqrt(db(0) ^ 2 + db(1) ^ 2)

@@ -34,8 +34,10 @@ Public Class SpurTests
 
     <Fact>
     Public Sub ToothPoints_FollowTheInvoluteFromTipToBaseAndEndAtTheRoot()
-        UseDefaultSpurPair()
-        Dim s As Spur = DefaultGTX.objSpurGear1
+        frmGearTrax.blnCreatingModel = False ' the screen profile; a model's tips run 2.5 % longer
+        Dim s As New Spur("SpurTestTooth")
+        s.Units = ciUnits.Inches
+        s.intNumberOfTeeth = 18
         s.Recalculate = True
         Dim db() As Double = s.myDB(s.Material_Condition, False, True)
         ' Pairs of (radial, across) values, centred on the tooth space: half the space angle at
