@@ -26,7 +26,7 @@ Partial Module DrawRoutines
 
             If TypeOf objCom Is WormGearSet Then
                 Dim objWorm As WormGearSet = CType(objCom, WormGearSet)
-                DrawHubRevolveRev2(g, penSL, objCom, myAP, 0, objWorm.dblCenterDistance, objWorm.dblMidPlane, 0, 0, -Z, Y, myAP.dblX, objWorm.dblHubDiameterSide(1), objWorm(1), objWorm.dblHubFilletSide(1), True, myAP.sngMateAngle, sngEW, sngNS, sngScale)
+                DrawHubRevolveRev2(g, penSL, objCom, myAP, 0, objWorm.dblCenterDistance, objWorm.dblMidPlane, 0, 0, -Z, Y, myAP.dblX, objWorm.dblHubDiameterSide(1), objWorm.dblHubProjectionSide(1), objWorm.dblHubFilletSide(1), True, myAP.sngMateAngle, sngEW, sngNS, sngScale)
 
             ElseIf TypeOf objCom Is Bevel Then
                 With CType(objCom, Bevel)
@@ -44,7 +44,7 @@ Partial Module DrawRoutines
 
             If TypeOf objCom Is WormGearSet Then
                 Dim objWorm As WormGearSet = CType(objCom, WormGearSet)
-                DrawHubRevolveRev2(g, penSL, objCom, myAP, 0, objWorm.dblCenterDistance, objWorm.dblMidPlane, 0, 0, -Z, Y, myAP.dblX, objWorm.dblHubDiameterSide(2), objWorm(2), objWorm.dblHubFilletSide(2), False, myAP.sngMateAngle, sngEW, sngNS, sngScale)
+                DrawHubRevolveRev2(g, penSL, objCom, myAP, 0, objWorm.dblCenterDistance, objWorm.dblMidPlane, 0, 0, -Z, Y, myAP.dblX, objWorm.dblHubDiameterSide(2), objWorm.dblHubProjectionSide(2), objWorm.dblHubFilletSide(2), False, myAP.sngMateAngle, sngEW, sngNS, sngScale)
             ElseIf TypeOf objCom Is Bevel Then
                 'not all bevels have 3 segments
             Else

@@ -352,9 +352,10 @@ Partial Public Class Form1
             colRows.Add(strRow)
         Next
 
-        Dim strShortName As String = Replace(Replace(objAssemblyGearTeq.strSimpleAssyName, ".gtx", ""), "\", "")
+        ' An assembly that was never saved has no folder (strAssyPath is empty).
+        Dim strShortName As String = objAssemblyGearTeq.strSimpleAssyName
         Dim strFile As String
-        If objAssemblyGearTeq.strAssyPath = "File Not Saved" Then
+        If objAssemblyGearTeq.strAssyPath = "" Then
             strFile = Application.StartupPath & "\" & strShortName
         Else
             strFile = objAssemblyGearTeq.strAssyPath & strShortName

@@ -149,8 +149,8 @@ Partial Public Class GearBelt
             objPart.HubRevolve1.SketchCI.SketchName = "HubSketchSide1"
             objPart.HubRevolve1.Name = "HubRevolve1"
             objPart.HubRevolve1.Degrees = sngDegrees
-            ' A side-1 hub projection of zero or less turns this hub revolve into a cut instead of added
-            ' material.
+            ' A side-1 hub projection of zero or less turns this hub revolve into a cut instead of
+            ' added material.
             If Me.dblHubProjectionSide(1) > 0 Then
                 objPart.HubRevolve1.IsCut = False
             Else

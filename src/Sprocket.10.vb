@@ -470,8 +470,8 @@ Partial Public Class Sprocket : Inherits HubBore
             PartFeatures.HubRevolve1.SketchCI.SketchName = "HubSketchSide1"
             PartFeatures.HubRevolve1.Name = "HubRevolve1"
             PartFeatures.HubRevolve1.Degrees = dblSC_Degrees
-            ' A positive hub projection on side 1 makes the hub add material, while zero or negative
-            ' makes its revolve a cut; side 2 works the same way.
+            ' A positive hub projection on side 1 makes the hub add material, while zero or
+            ' negative makes its revolve a cut; side 2 works the same way.
             If Me.dblHubProjectionSide(1) > 0.0# Then
                 PartFeatures.HubRevolve1.IsCut = False
             Else

@@ -200,7 +200,8 @@ Partial Class Sprocket
         'this sub draws the cutout teeth on ASME B29.10 and 15 chains using c,s,and e
 
         If intNumberofTeeth > 36 Then Exit Sub
-        ' Tooth counts outside 7 to 36, or 6 to 36 for the B29.15M chains, return without drawing anything.
+        ' Tooth counts outside 7 to 36, or 6 to 36 for the B29.15M chains, return without drawing
+        ' anything.
         If Chain_Number <= ChainNumber.ASME_B29_10M_1997_No_5628 Then
             If intNumberofTeeth < 7 Then Exit Sub
         Else

@@ -369,13 +369,15 @@ Partial Public Class frmGearTrax
             rectClip = New Rectangle(5, 26, Me.Width - 10, Me.Height - 34)
         End If
 
-        g.SetClip(rectClip, CombineMode.Intersect)
         sngX = g.DpiX
         sngY = g.DpiY
         g.SmoothingMode = objOptions.Image_Quality
         ' From here on drawing units are inches. The pixel origin is divided by the DPI, e.g. 400
         ' px at 96 dpi gives 4.1667 in.
         g.PageUnit = GraphicsUnit.Inch
+        ' The clip is given in inches once the unit is set: libgdiplus (Mono) keeps a clip in the
+        ' units it was set in, so a pixel clip would be read as inches after the change.
+        g.SetClip(New RectangleF(rectClip.X / sngX, rectClip.Y / sngY, rectClip.Width / sngX, rectClip.Height / sngY), CombineMode.Intersect)
         g.TranslateTransform(sngZeroX(intTab) / g.DpiX, sngZeroY(intTab) / g.DpiX)
 
         ' The line weight enum value is taken as pixels and turned into inches, e.g. 2 at 96 dpi

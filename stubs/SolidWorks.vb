@@ -8,12 +8,15 @@ Imports System.Runtime.InteropServices
 
 Namespace SldWorks
 
+    ''' <summary>
+    ''' SOLIDWORKS runs once: every object CreateObject makes works on the same open documents.
+    ''' </summary>
     <ProgId("SldWorks.Application"), ComVisible(True)>
     Public Class SldWorks
-        Friend ReadOnly Docs As New List(Of ModelDoc2)
-        Private m_Active As ModelDoc2
-        Private ReadOnly m_Toggles As New Dictionary(Of Integer, Boolean)
-        Private ReadOnly m_Counts As New Dictionary(Of String, Integer)
+        Friend Shared ReadOnly Docs As New List(Of ModelDoc2)
+        Private Shared m_Active As ModelDoc2
+        Private Shared ReadOnly m_Toggles As New Dictionary(Of Integer, Boolean)
+        Private Shared ReadOnly m_Counts As New Dictionary(Of String, Integer)
         Public Property Visible As Boolean
         Public Property CommandInProgress As Boolean
 
@@ -120,6 +123,12 @@ Namespace SldWorks
         End Function
     End Class
 
+    ''' <summary>The version-specific ProgId of SOLIDWORKS 2024, which the stand-in reports being.</summary>
+    <ProgId("SldWorks.Application.32"), ComVisible(True)>
+    Public Class SldWorks2024
+        Inherits SldWorks
+    End Class
+
     Public Class DocumentSpecification
         Public Property FileName As String
         Public Property DocumentType As Integer
@@ -194,7 +203,7 @@ Namespace SldWorks
             End Get
         End Property
         Friend Sub CloseSketch()
-            If Sketch IsNot Nothing Then Sketch = Nothing
+            Sketch = Nothing
         End Sub
         ''' <summary>A feature, sketch entity, component or component feature by the name SOLIDWORKS shows.</summary>
         Friend Function FindByName(strName As String) As Object
@@ -225,9 +234,6 @@ Namespace SldWorks
                 (PathName <> "" AndAlso (String.Equals(strName, PathName, StringComparison.OrdinalIgnoreCase) OrElse
                 String.Equals(Path.GetFileName(SldWorks.LocalPath(strName)), strFile, StringComparison.OrdinalIgnoreCase) OrElse
                 String.Equals(strName, Path.GetFileNameWithoutExtension(strFile), StringComparison.OrdinalIgnoreCase)))
-        End Function
-        Friend Function Doc2() As ModelDoc2
-            Return CType(Me, ModelDoc2)
         End Function
 
         ' ---- properties, parameters, configurations ----
@@ -264,9 +270,6 @@ Namespace SldWorks
         End Function
         Public Function GetPathName() As String
             Return PathName
-        End Function
-        Public Shadows Function [GetType]() As Integer
-            Return If(TypeOf Me Is AssemblyDoc, 2, If(TypeOf Me Is DrawingDoc, 3, 1))
         End Function
 
         ' ---- managers ----
@@ -510,6 +513,7 @@ Namespace SldWorks
             Dim Feat As Feature = AddFeature(New Feature, NextName("Curve"), "CurveInFile")
             Feat.Points = m_Curve
             m_Curve = Nothing
+            SelectObject(Feat, False)           ' left selected, so it can be renamed
             Return True
         End Function
         ''' <summary>A helix on the open (or selected) sketch's circle; the new helix is left selected.</summary>
@@ -624,9 +628,9 @@ Namespace SldWorks
         ''' <summary>The readable text a saved document holds.</summary>
         Friend Function Listing() As String
             Dim sb As New Text.StringBuilder
-            sb.AppendLine("SOLIDWORKS stand-in " & Choose(Doc2.GetType(), "part", "assembly", "drawing") & ": " & Title)
+            sb.AppendLine("SOLIDWORKS stand-in " & If(TypeOf Me Is AssemblyDoc, "assembly", If(TypeOf Me Is DrawingDoc, "drawing", "part")) & ": " & Title)
             For Each kv As KeyValuePair(Of Integer, Integer) In Preferences
-                sb.AppendLine("preference " & kv.Key & " = " & kv.Value)
+                sb.AppendLine("preference " & CType(kv.Key, SwConst.swUserPreferenceIntegerValue_e).ToString & " = " & If(kv.Key = SwConst.swUserPreferenceIntegerValue_e.swUnitSystem, CType(kv.Value, SwConst.swUnitSystem_e).ToString, kv.Value.ToString))
             Next
             For Each kv As KeyValuePair(Of String, String) In Info
                 sb.AppendLine("property " & kv.Key & " = " & kv.Value)
@@ -648,18 +652,25 @@ Namespace SldWorks
             Next
             Return sb.ToString
         End Function
-        ''' <summary>Reads back the dimensions and properties of a listing written by SaveAs2.</summary>
+        ''' <summary>Reads back the configurations, properties and dimensions of a listing written by SaveAs2.</summary>
         Friend Shared Function Load(App As SldWorks, FileName As String) As ModelDoc2
             Dim strFile As String = SldWorks.LocalPath(FileName)
             If Not File.Exists(strFile) Then Return Nothing
             Dim Lines() As String = File.ReadAllLines(strFile)
             Dim Doc As ModelDoc2 = If(Lines.Length > 0 AndAlso Lines(0).Contains(" assembly: "), New AssemblyDoc, If(Lines.Length > 0 AndAlso Lines(0).Contains(" drawing: "), CType(New DrawingDoc, ModelDoc2), New PartDoc))
             Doc.App = App : Doc.PathName = FileName : Doc.Title = Path.GetFileName(strFile)
+            Dim Config As Configuration = Nothing
             For Each strLine As String In Lines
                 Dim s As String = strLine.Trim()
+                If strLine.StartsWith("configuration ") Then
+                    Dim strName As String = s.Substring(14).Split({" ("}, StringSplitOptions.None)(0)
+                    Config = If(CType(Doc.GetConfigurationByName(strName), Configuration), Doc.m_ConfigMgr.AddConfiguration(strName, "", "", 0, "", ""))
+                End If
                 Dim i As Integer = s.IndexOf(" = ")
                 If i < 0 Then Continue For
-                If s.StartsWith("property ") Then
+                If strLine.StartsWith("  property ") Then
+                    Config.CustomPropertyManager.Values(s.Substring(9, i - 9)) = s.Substring(i + 3)
+                ElseIf s.StartsWith("property ") Then
                     Doc.Info(s.Substring(9, i - 9)) = s.Substring(i + 3)
                 ElseIf s.StartsWith("dimension ") Then
                     Dim strName() As String = s.Substring(10, i - 10).Split("@"c)
@@ -842,9 +853,17 @@ Namespace SldWorks
             Doc.SelectObject(Me, Append)
             Return True
         End Function
-        ''' <summary>What the feature was made on: a sketch's plane, an extrusion's sketch...</summary>
+        ''' <summary>
+        ''' What the feature was made on: a sketch's plane, an extrusion's sketch...; for a sketch also
+        ''' the sketches (as the Origin) its relations and dimensions reach out to.
+        ''' </summary>
         Public Function GetParents() As Object
-            Return If(Uses.Count = 0, Nothing, Uses.ToArray())
+            Dim Parents As New List(Of Object)(Uses)
+            If TypeOf Me Is Sketch Then
+                Dim Items = CType(Me, Sketch).Relations.SelectMany(Function(r) r.Item2).Concat(Doc.Dimensions.Where(Function(d) d.Owner Is Me AndAlso d.Items IsNot Nothing).SelectMany(Function(d) d.Items))
+                Parents.AddRange(Items.Select(Function(o) If(TypeOf o Is SketchPoint, CType(o, SketchPoint).Sketch, TryCast(o, SketchSegment)?.Sketch)).Where(Function(s) s IsNot Nothing AndAlso s IsNot Me).Distinct())
+            End If
+            Return If(Parents.Count = 0, Nothing, Parents.ToArray())
         End Function
         Friend Overridable Sub List(sb As Text.StringBuilder)
             sb.Append("feature " & Name & " [" & TypeName & "]")
@@ -930,15 +949,35 @@ Namespace SldWorks
             Return Doc.NewFeature("Plane", "RefPlane", FirstConstraintAngleOrDistance)
         End Function
         Public Function CreateDefinition(Type As Integer) As Object
-            Return New SweepFeatureData
+            Return New SweepFeatureData With {.IsCut = (Type = SwConst.swFeatureNameID_e.swFmSweepCut)}
         End Function
+        ''' <summary>A sweep (or cut sweep) of the selections; the new feature is left selected, so it can be renamed.</summary>
         Public Function CreateFeature(FeatureData As Object) As Feature
-            Return Doc.NewFeature("Sweep", "Sweep")
+            Dim Feat As Feature = If(CType(FeatureData, SweepFeatureData).IsCut, Doc.NewFeature("Cut-Sweep", "SweepCut"), Doc.NewFeature("Sweep", "Sweep"))
+            Doc.SelectObject(Feat, False)
+            Return Feat
         End Function
         Public Sub UpdateFeatureTree()
         End Sub
     End Class
+    ''' <summary>The sweep options the program sets; the stand-in keeps them and uses only IsCut.</summary>
     Public Class SweepFeatureData
+        Friend IsCut As Boolean
+        Public Property AdvancedSmoothing As Boolean
+        Public Property AlignWithEndFaces As Integer
+        Public Property AutoSelect As Boolean
+        Public Property D1ReverseTwistDir As Boolean
+        Public Property Direction As Integer
+        Public Property EndTangencyType As Integer
+        Public Property FeatureScope As Boolean
+        Public Property MaintainTangency As Boolean
+        Public Property Merge As Boolean
+        Public Property MergeSmoothFaces As Boolean
+        Public Property PathAlignmentType As Integer
+        Public Property StartTangencyType As Integer
+        Public Property ThinFeature As Boolean
+        Public Property ThinWallType As Integer
+        Public Property TwistControlType As Integer
     End Class
 
     ''' <summary>A sketch is a feature (ProfileFeature) holding entities, points and relations.</summary>

@@ -42,6 +42,8 @@ Public Class CadModelTests
         Assert.Equal(EntitiesCI.PatternType.Circular, objPart.Pattern.PatternType)
         Assert.Equal(24, objPart.Pattern.TeethToPattern)
         Assert.Equal(2 * Math.PI / 24, objPart.Pattern.RepeatIncrement, 12)
+        ' Cleared as CreatePartInCad does once the part is built.
+        Global.GearTrax.My.MyProject.Forms.frmGearTrax.blnCreatingModel = False
     End Sub
 
     <Fact>
@@ -54,12 +56,42 @@ Public Class CadModelTests
         Assert.Contains(strLines, Function(l) l.StartsWith("    dimension Side1@SketchRevolveCadTestWorm = "))
         Assert.Contains(strLines, Function(l) l.StartsWith("    relation sgSAMELENGTH: "))
 
-        ' Each section lies on its own plane turned about the worm axis; the loft cuts through all.
+        ' Each section lies on its own plane turned about the worm axis; the loft cuts through all,
+        ' guided by the curve through the sections.
         Dim strSections As String = String.Join(", ", Enumerable.Range(0, intSections).Select(Function(k) "WheelToothSketch" & k))
         Assert.True(intSections > 2)
         Assert.Equal(intSections, strLines.Count(Function(l) l Like "feature WheelToothSketch* on Plane*"))
-        Assert.Contains("feature WheelToothCutCadTestWorm [BlendCut] on " & strSections, strLines)
+        Assert.Contains("feature WheelToothCutCadTestWorm [BlendCut] on " & strSections & ", GuideCurve", strLines)
         Assert.Contains("feature PatternCadTestWorm [CirPattern] on WheelToothCutCadTestWorm, Axis1 " & objWorm.intNumberOfTeeth & " instances", strLines)
+    End Sub
+
+    <Fact>
+    Public Sub WormSetAssembly_StandsTheWheelAcrossTheWormAtTheCenterDistanceGearedTeethToThreads()
+        ' The steps CreateAll takes for a worm set: both parts, the assembly, the worm on the
+        ' assembly axis, then the worm mates.
+        Dim strDir As String = Path.GetTempPath()
+        Dim objWorm As New WormGearSet("CadTestMates")
+        Assert.True(CadRoutines.CreatePartInCad(objWorm, Nothing, Path.Combine(strDir, "CadTestMates_wheel.SLDPRT"), 1))
+        Assert.True(CadRoutines.CreatePartInCad(objWorm, Nothing, Path.Combine(strDir, "CadTestMates_worm.SLDPRT"), 2))
+        Dim swApp As Object = CadRoutines.GetCAD()
+        Dim objAssy As Object = CadRoutines.StartNewAssembly(swApp, "IN")
+        CadRoutines.SaveCadAssembly(objAssy, Path.Combine(strDir, "CadTestMatesAssy"))
+        For Each strPart As String In {"_wheel", "_worm"}
+            CadRoutines.AddComponentToAssembly(swApp, objAssy, Path.Combine(strDir, "CadTestMates" & strPart & ".SLDPRT"), "CadTestMates", 0, 0, 0, 0, "Z"c)
+        Next
+        CadRoutines.AddCadNoneMate(objAssy, 0, "CadTestMates", "_worm-1@CadTestMatesAssy")
+        CadRoutines.AddCadWormsMates(objAssy, CInt(objWorm.intNumberOfTeeth), objWorm.intThreads, objWorm.Direction_Gear, objWorm.dblCenterDistance * 0.0254,
+                                     0.3, 0.2, "CadTestMates_wheel-1@CadTestMatesAssy", "CadTestMates_worm-1@CadTestMatesAssy")
+        Assert.True(CadRoutines.SaveCadAssembly(objAssy, Path.Combine(strDir, "CadTestMatesAssy")))
+
+        Dim strLines() As String = File.ReadAllLines(Path.Combine(strDir, "CadTestMatesAssy.SLDASM"))
+        Dim fmt As IFormatProvider = Globalization.CultureInfo.InvariantCulture
+        ' The wheel's axis lies across the worm's (its front plane on the right plane) at the center distance.
+        Assert.Contains(strLines, Function(l) l Like "feature Coincident* on Front Plane@CadTestMates_wheel-1, Right Plane *")
+        Assert.Contains(strLines, Function(l) l Like "feature Distance* on Axis1@CadTestMates_wheel-1, Top Plane *distance " & (objWorm.dblCenterDistance * 0.0254).ToString(fmt) & ",*")
+        ' One wheel turn per teeth / threads worm turns.
+        Assert.Contains(strLines, Function(l) l Like "feature Gear* on Axis1@CadTestMates_wheel-1, Axis1@CadTestMates_worm-1 * ratio " &
+                        (objWorm.intNumberOfTeeth / 1000).ToString(fmt) & ":" & (objWorm.intThreads / 1000).ToString(fmt))
     End Sub
 
 End Class

@@ -3,8 +3,9 @@ Imports System.Windows.Forms
 Imports GearTrax
 
 ''' <summary>
-''' Create in CAD (the SOLIDWORKS stand-in of stubs/) and the Edit CAD Models dialog, run behind
-''' the licence gate: the routines CreateModelsGTX.CreateAll calls after its OK_to_Run check.
+''' Create in CAD through the SOLIDWORKS stand-in of stubs/ (issue 10) and the Edit CAD Models
+''' dialog (issue 13), behind the licence gate: the routines CreateModelsGTX.CreateAll runs after
+''' its OK_to_Run check.
 ''' </summary>
 Public Class CadTests
 
@@ -15,7 +16,9 @@ Public Class CadTests
     ''' dialog that opens without a licence is closed unanswered, so the licence gate stays closed.
     ''' </summary>
     Shared Sub New()
-        Directory.CreateDirectory(strDir.Replace("\", Path.DirectorySeparatorChar))
+        Directory.CreateDirectory(LocalFile(strDir))
+        ' An error while the windows load is reported rather than ending the message loop.
+        AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception)
         Using New GfxModal(Nothing)
             Global.GearTrax.My.MyProject.Forms.frmGearTrax.Show()
             Application.DoEvents()
@@ -23,8 +26,29 @@ Public Class CadTests
         If DefaultGTX.objSpurAssy.colAssyPositions.Count = 0 Then DefaultGTX.CreateAssemblies()
     End Sub
 
-    Private Shared Function Listing(strFile As String) As String
-        Return File.ReadAllText(strFile.Replace("\", Path.DirectorySeparatorChar))
+    Private Shared Function LocalFile(strFile As String) As String
+        Return strFile.Replace("\", Path.DirectorySeparatorChar)
+    End Function
+
+    ''' <summary>A key typed into a box of the dialog, through the box's KeyPress event.</summary>
+    Private Shared Sub Type(f As Form, strBox As String, strText As String)
+        Dim t As Control = f.Controls.Find(strBox, True)(0)
+        t.Text = strText
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(t, New Object() {New KeyPressEventArgs(ChrW(Keys.Enter))})
+    End Sub
+
+    Private Shared Function Box(f As Form, strBox As String) As String
+        Return f.Controls.Find(strBox, True)(0).Text
+    End Function
+
+    ''' <summary>Makes the part in CAD and opens the Edit CAD Models dialog on it.</summary>
+    Private Shared Function EditDialog(objAssy As AssemblyGTX, S As Object, ap As AssyPosition) As frmCadEditModelsGTX
+        Default1.objAssemblyGearTeq = objAssy
+        RecalculateALL()
+        Assert.True(CadRoutines.CreatePartInCad(S, ap, strDir & "EditTest.SLDPRT", 0))
+        Dim f As New frmCadEditModelsGTX
+        f.Show()
+        Return f
     End Function
 
     <Fact>
@@ -49,14 +73,72 @@ Public Class CadTests
             Assert.Empty(m.Texts)
         End Using
 
-        Dim strPart As String = Listing(strDir & g2.strName & ".SLDPRT")
-        Assert.Contains("configuration GearTrax", strPart)
-        Assert.Contains("    spline ", strPart)
-        Assert.Contains("dimension D2@Pattern" & g2.strName & " = " & g2.intTeethToPattern, strPart)
-        Dim strAssembly As String = Listing(strDir & strAssy & ".SLDASM")
-        Assert.Contains("component " & g1.strName & "-1", strAssembly)
-        Assert.Contains("component " & g2.strName & "-1", strAssembly)
-        Assert.Contains("[MateGear] on Axis1@" & g2.strName & "-1, Axis1@" & g1.strName & "-1", strAssembly)
+        ' The gear: its tooth sketch (involute spline and root arc), cut and patterned once per tooth.
+        Dim strPart As String = File.ReadAllText(LocalFile(strDir & g2.strName & ".SLDPRT"))
+        Assert.Contains("configuration GearTrax (Created by GearTrax)", strPart)
+        Assert.Contains("  property Number of Teeth = 28", strPart)
+        Assert.Matches("feature SketchToothSpurGear2 \[ProfileFeature\] on Front Plane\n    spline Spline1 .*\n    arc Arc1 ", strPart)
+        Assert.Contains("feature PatternSpurGear2 [CirPattern] on ToothExtrudeCutSpurGear2, Axis1 28 instances", strPart)
+        ' The pair: the gear's axis at the centre distance (2.3 in) from the pinion's, and a gear mate.
+        Dim strAssembly As String = File.ReadAllText(LocalFile(strDir & strAssy & ".SLDASM"))
+        Assert.Contains("component SpurGear1-1 = " & strDir & "SpurGear1.SLDPRT", strAssembly)
+        Assert.Contains("[MateDistance] on Axis1@SpurGear2-1, Right Plane align 0, distance 0.0584200", strAssembly)
+        Assert.Contains("[MateCoincident] on Front Plane@SpurGear2-1, Front Plane@SpurGear1-1", strAssembly)
+        Assert.Contains("[MateGear] on Axis1@SpurGear2-1, Axis1@SpurGear1-1", strAssembly)
+    End Sub
+
+    <Fact>
+    Public Sub CreateInCad_WithNoCadToStart_SaysSoAndMakesNothing()
+        Using m As New GfxModal(Nothing)
+            Default1.objOptions.CAD_Version = Options.SWVersion.CAMWorks
+            Try
+                Assert.False(CadRoutines.CreatePartInCad(DefaultGTX.objSpurGear1, DefaultGTX.objAPSpurGear1, strDir & "NoCad.SLDPRT", 0))
+            Finally
+                Default1.objOptions.CAD_Version = Options.SWVersion.Last_Session
+            End Try
+            Assert.Equal({"Could not start CAMWorks.", "CAMWorks was not started. See the options to select a different SOLIDWORKS version."}, m.Texts)
+        End Using
+        Assert.False(File.Exists(LocalFile(strDir & "NoCad.SLDPRT")))
+    End Sub
+
+    <Fact>
+    Public Sub EditSpur_NewPitchRecomputesTheModuleAndUpdateAllRewritesTheModel()
+        Using New GfxModal(Nothing)
+            Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objSpurAssy, DefaultGTX.objSpurGear2, DefaultGTX.objAPSpurGear2)
+            Type(f, "txtSpurDPnRevised", "12")
+            Assert.Equal("2.11667", Box(f, "txtSpurModuleNormalRevised"))
+            CType(f.Controls.Find("btnUpdateAll", True)(0), Button).PerformClick()
+            f.Close()
+        End Using
+        ' 28 teeth at 12 diametral pitch: a 2.3333 in pitch circle.
+        Dim swModel As Object = CadRoutines.GetCAD().ActiveDoc
+        Assert.Equal(28 / 12 * 0.0254, swModel.Parameter("PitchDiameter@AuxiliarySketchSpurGear2").SystemValue, 9)
+        Dim strValue As String = "", strResolved As String = ""
+        swModel.ConfigurationManager.ActiveConfiguration.CustomPropertyManager.Get2("Diametral Pitch", strValue, strResolved)
+        Assert.Equal("12.00000", strValue)
+    End Sub
+
+    <Fact>
+    Public Sub EditBevel_NewPitchRecomputesTheModule_AndANonNumberIsRejected()
+        Using New GfxModal(Nothing)
+            Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objBevelAssy, DefaultGTX.objBevel01, DefaultGTX.objAPBevel01)
+            Type(f, "txtBevelDiametralPitchRevised", "8")
+            Assert.Equal("3.17500", Box(f, "txtBevelModuleRevised"))
+            Type(f, "txtBevelDiametralPitchRevised", "abc")
+            Assert.Equal("8.0000", Box(f, "txtBevelDiametralPitchRevised"))
+            Assert.Equal("3.17500", Box(f, "txtBevelModuleRevised"))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditInternalSpline_NewPitchRecomputesTheModule()
+        Using New GfxModal(Nothing)
+            Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objSplineAssy, DefaultGTX.objSplineINT, DefaultGTX.objAPSplineINT)
+            Type(f, "txtSplineINTDiametralPitchRevised", "12")
+            Assert.Equal("2.11667", Box(f, "txtSplineINTModuleRevised"))
+            f.Close()
+        End Using
     End Sub
 
 End Class

@@ -3,17 +3,18 @@ Imports System.Drawing
 ''' <summary>Sprocket, synchronous-belt pulley and V-belt pulley: values, rules and drawing (issue 7, issue 3 slips).</summary>
 Public Class SprocketBeltTests
 
-    ' Draws through the program's own routine onto a bitmap set up like picScreen_Paint (inches,
-    ' origin in the middle) and returns the number of pixels that were drawn on.
+    ' Draws through the program's own routine onto a bitmap whose drawing unit is one inch, origin
+    ' in the middle, as picScreen_Paint sets it up (by a scale transform: Mono's DrawCurve ignores
+    ' PageUnit), and returns the number of pixels that were drawn on.
     Private Shared Function DrawnPixels(draw As Action(Of Graphics, Pen, AssyPosition)) As Integer
         Using bmp As New Bitmap(600, 600), g As Graphics = Graphics.FromImage(bmp), p As New Pen(Color.Black, 1 / 96.0F)
             g.Clear(Color.White)
-            g.PageUnit = GraphicsUnit.Inch
+            g.ScaleTransform(g.DpiX, g.DpiY)
             g.TranslateTransform(300 / g.DpiX, 300 / g.DpiY)
             draw(g, p, New AssyPosition("Test"))
             Dim n As Integer = 0
-            For x As Integer = 0 To 599 Step 2
-                For y As Integer = 0 To 599 Step 2
+            For x As Integer = 0 To 599
+                For y As Integer = 0 To 599
                     If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then n += 1
                 Next
             Next
@@ -38,7 +39,7 @@ Public Class SprocketBeltTests
         Assert.Equal((0.312 * 1.005 + 0.003) / 2, s.dblSeatRadius, 6)              ' 0.15828
         Assert.Equal(0.8 * 0.312 * Math.Cos(38 * Math.PI / 180), s.M, 5)          ' 0.19669 (inRad)
         Assert.Equal(0.5 * (0.6 + 1 / Math.Tan(Math.PI / 20)), s.OD, 6)           ' 3.4569
-        Assert.True(DrawnPixels(Sub(g, p, ap) s.DrawSprocket(g, s, ap, 999, p, 0, 0, 0, 1)) > 50)
+        Assert.True(DrawnPixels(Sub(g, p, ap) s.DrawSprocket(g, s, ap, 999, p, 0, 0, 0, 1)) > 1000)
     End Sub
 
     <Fact>
@@ -75,7 +76,7 @@ Public Class SprocketBeltTests
         s.Chain_Number = Sprocket.ChainNumber.DIN_08B_1_8187_1
         s.Number_of_Strands = 2
         Assert.Equal(s.dblPitchDiameter + 1.25 * s.dblChainPitch - s.dblRollerDiameter, s.OD, 6)
-        Assert.True(DrawnPixels(Sub(g, p, ap) s.DrawSprocket(g, s, ap, 999, p, 0, 0, 0, 1)) > 50)
+        Assert.True(DrawnPixels(Sub(g, p, ap) s.DrawSprocket(g, s, ap, 999, p, 0, 0, 0, 1)) > 1000)
     End Sub
 
     <Fact>
@@ -106,7 +107,7 @@ Public Class SprocketBeltTests
         Dim pd = b.Diameter_Pitch
         Assert.StartsWith("Starting with 2018 release", b.strWarnings(44))
         Assert.True(b.myDB(False, True).Length > 10)
-        Assert.True(DrawnPixels(Sub(g, p, ap) GearBelt.DrawGearBelt(b, ap, g, p, 0, 0, 0, 1)) > 50)
+        Assert.True(DrawnPixels(Sub(g, p, ap) GearBelt.DrawGearBelt(b, ap, g, p, 0, 0, 0, 1)) > 1000)
     End Sub
 
     <Fact>
@@ -136,7 +137,7 @@ Public Class SprocketBeltTests
         Assert.Equal(34.0, v.sGrooveAngle, 6)
         Assert.Equal(0.494, v.Wpulley, 6)
         Assert.Equal(5.0 + 2 * v.Xpulley, v.dblPulleyOD, 6)
-        Assert.True(DrawnPixels(Sub(g, p, ap) BeltPulley.DrawPulley(v, ap, g, p, 0, 0, 0, 1)) > 50)
+        Assert.True(DrawnPixels(Sub(g, p, ap) BeltPulley.DrawPulley(v, ap, g, p, 0, 0, 0, 1)) > 1000)
     End Sub
 
 End Class

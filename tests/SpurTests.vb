@@ -34,7 +34,7 @@ Public Class SpurTests
 
     <Fact>
     Public Sub ToothPoints_FollowTheInvoluteFromTipToBaseAndEndAtTheRoot()
-        frmGearTrax.blnCreatingModel = False ' the screen profile; a model's tips run 2.5 % longer
+        Global.GearTrax.My.MyProject.Forms.frmGearTrax.blnCreatingModel = False ' the screen profile; a model's tips run 2.5 % longer
         Dim s As New Spur("SpurTestTooth")
         s.Units = ciUnits.Inches
         s.intNumberOfTeeth = 18

@@ -1,0 +1,126 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports GearTrax
+
+''' <summary>
+''' The main window (Form1): clicks on the drawn controls, an edit through Text1 and the data sheet,
+''' on the default spur pair behind the licence gate.
+''' </summary>
+Public Class MainWindowTests
+
+    Private Shared ReadOnly f As Form1 = MainWindow()
+    Private Shared ReadOnly tmp As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "gtx_form1_tests")).FullName
+
+    ''' <summary>
+    ''' Starts the program as GraphicsExportTests does (the registration dialog closed unanswered).
+    ''' Under the test host StartupPath has no Documents\Languages, so Form1_Load stops before aw();
+    ''' the drawn controls are then built with aw() as Form1_Load does.
+    ''' </summary>
+    Private Shared Function MainWindow() As Form1
+        Dim gfx As frmGearTrax = Global.GearTrax.My.MyProject.Forms.frmGearTrax
+        If Not gfx.Visible Then
+            For Each a As AssemblyGTX In {DefaultGTX.objSpurAssy, DefaultGTX.objBevelAssy, DefaultGTX.objSprocketAssy, DefaultGTX.objGearBeltAssy,
+                    DefaultGTX.objPulleyAssy, DefaultGTX.objWormAssy, DefaultGTX.objSplineAssy, DefaultGTX.objCycloidalAssy, DefaultGTX.objEllipticalAssy}
+                a.colAssyPositions.Clear()
+                a.colAssyComponents.Clear()
+            Next
+            Default1.colGears.Clear()
+            AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception.ToString())
+            Using New GfxModal(Nothing)
+                gfx.Show()
+                Application.DoEvents()
+            End Using
+        End If
+        CreateControls.aw()
+        Return Global.GearTrax.My.MyProject.Forms.Form1
+    End Function
+
+    ''' <summary>The spur screen with the default 18/28 pair, 10 diametral pitch, in inches.</summary>
+    Private Shared Sub SpurScreen()
+        DefaultGTX.tabGearTraxSelectedIndex = 0
+        Default1.objAssemblyGearTeq = DefaultGTX.objSpurAssy
+        Module1.objFormControls.GearTraxTabs = FormControls.enmGearTraxTabs.Spur_Helical
+        f.colActive = Module1.colControlsSpur
+        For Each s As Spur In {DefaultGTX.objSpurGear1, DefaultGTX.objSpurGear2}
+            s.Units = ciUnits.Inches
+            s.Gear_Standard = Spur.Standards.Coarse_Pitch_Involute_20deg
+            s.dblHelicalAngle = 0
+            s.dblAddModCoef = 0
+            s.dblDiametralPitch = 10
+        Next
+        DefaultGTX.objSpurGear1.intNumberOfTeeth = 18
+        DefaultGTX.objSpurGear2.intNumberOfTeeth = 28
+    End Sub
+
+    Private Shared Sub Raise(c As Control, strOn As String, e As EventArgs)
+        GetType(Control).GetMethod(strOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
+    End Sub
+
+    ''' <summary>A left click on PIX at (x, y): move there, press, release.</summary>
+    Private Shared Sub Click(x As Integer, y As Integer)
+        For Each strOn As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            Raise(f.PIX, strOn, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ClickOnTheOptionsTitleButtonReachesItsHandler()
+        SpurScreen()
+        Click(Module1.btnOptions.Left + 8, Module1.btnOptions.Top + 8)
+        Assert.Same(Module1.btnOptions, Module1.objActiveControl)
+        Assert.Equal(9S, DefaultGTX.tabGearTraxSelectedIndex)
+        Assert.Same(Module1.colControlsOptions, f.colActive)
+        Assert.False(KCTools.MouseIsDown)
+        ' A second click goes back to the screen that was open before.
+        Click(Module1.btnOptions.Left + 8, Module1.btnOptions.Top + 8)
+        Assert.Equal(0S, DefaultGTX.tabGearTraxSelectedIndex)
+        Assert.Same(Module1.colControlsSpur, f.colActive)
+    End Sub
+
+    <Fact>
+    Public Sub ClickOnTheMenuComboShowsTheMenuStrip()
+        SpurScreen()
+        f.MenuStrip1.Visible = False
+        Click(50, 10)
+        Assert.Equal("Menu", CType(Module1.objActiveControl, ComboBoxKC).PropertyName)
+        Assert.True(f.MenuStrip1.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub EditingTheDiametralPitchThroughText1RecomputesThePair()
+        SpurScreen()
+        Dim tb As TextBoxKC = Module1.colControlsSpur.OfType(Of TextBoxKC).First(Function(t) t.PropertyName = "Pitch_Diametral")
+        Click(tb.Left + 10, tb.Top + 5)
+        Assert.Same(tb, Module1.objActiveControl)
+        Assert.True(f.Text1.Visible)
+        Raise(f.Text1, "OnGotFocus", EventArgs.Empty)
+        f.Text1.Text = "8"
+        Raise(f.Text1, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+        ' 18 and 28 teeth at 8 diametral pitch: pitch diameters 2.25 and 3.5, centre distance 2.875.
+        Assert.Equal(2.25, DefaultGTX.objSpurGear1.dblPitchDiameter, 9)
+        Assert.Equal(3.5, DefaultGTX.objSpurGear2.dblPitchDiameter, 9)
+        Assert.Equal(2.875, DefaultGTX.objAPSpurGear2.dblCenterDistanceActual, 6)
+        Assert.False(f.Text1.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub DataSheetCsvHoldsThePairsValues()
+        SpurScreen()
+        Default1.RecalculateALL()
+        Dim strOld As String = DefaultGTX.objSpurAssy.strFullAssyName
+        DefaultGTX.objSpurAssy.strFullAssyName = tmp.Replace("/", "\") & "\DataPair.gtx"
+        Try
+            Using New GfxModal(Nothing)
+                f.CreateDataFile(DataFileType.CSV, DefaultGTX.objAPSpurGear2)
+            End Using
+        Finally
+            DefaultGTX.objSpurAssy.strFullAssyName = strOld
+        End Try
+        Dim rows() As String = File.ReadAllLines(Path.Combine(tmp, "DataPair.csv"))
+        Assert.Equal("""TERM"",""SpurGear1"",""SpurGear2""", rows(0))
+        Assert.Contains("""Number of teeth"",""18"",""28""", rows)
+        Assert.Contains("""Diameter Pitch"",""" & DefaultGTX.objSpurGear1.Diameter_Pitch & """,""" & DefaultGTX.objSpurGear2.Diameter_Pitch & """", rows)
+        Assert.StartsWith("1.8", DefaultGTX.objSpurGear1.Diameter_Pitch)
+    End Sub
+
+End Class
