@@ -374,7 +374,8 @@ Partial Public Class Form1
             Dim objHit As Object = Nothing
             For Each col As Collection In New Collection() {colActive, colControlsForm, colExpandedCollection}
                 For Each o As Object In col
-                    If o.Visible AndAlso o.Enabled AndAlso Not (o.VisibleEnabledOnExpandedOnly AndAlso Not IsExpanded) AndAlso Not (o.VisibleEnabledOnRetractedOnly AndAlso IsExpanded) Then
+                    ' The window frame is drawn over everything but takes no clicks.
+                    If o.Visible AndAlso o.Enabled AndAlso Not TypeOf o Is FormFrameKC AndAlso Not (o.VisibleEnabledOnExpandedOnly AndAlso Not IsExpanded) AndAlso Not (o.VisibleEnabledOnRetractedOnly AndAlso IsExpanded) Then
                         ' A tab strip is drawn from 32 px left of its Left; a few buttons size by Square.
                         Dim intL As Integer = o.Left - If(TypeOf o Is TabsKC, 32, 0)
                         Dim intW As Integer = o.Width + If(TypeOf o Is TabsKC, 24, 0)

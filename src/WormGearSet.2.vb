@@ -890,6 +890,9 @@ Partial Public Class WormGearSet : Inherits Materials
             Return Direction_Gear = Direction.Right_Hand
         End Get
     End Property
+    ''' <summary>
+    ''' Every value of the set is worked out when it is read, so this only records the request.
+    ''' </summary>
     <Browsable(False)>
     Public Property Recalculate As Boolean
         Get

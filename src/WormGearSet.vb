@@ -114,7 +114,6 @@ Partial Public Class WormGearSet
             dblHubFilletSide(intSide) = dblHubFilletSide(intSide) * Factor
             dblHubProjectionSide(intSide) = dblHubProjectionSide(intSide) * Factor
         Next
-        Recalculate = True
     End Sub
 
 #Region "Properties"

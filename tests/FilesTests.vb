@@ -56,7 +56,7 @@ Public Class FilesTests
         DefaultGTX.objSpurGear1.intNumberOfTeeth = 21
         DefaultGTX.objSpurGear2.intNumberOfTeeth = 37
         DefaultGTX.objSpurGear1.dblHelicalAngle = 15
-        Using m As New GfxModal(Nothing)
+        Using m As New GfxModal(strFile)
             Save(DefaultGTX.objSpurAssy, 0, strFile)
             Assert.Contains("nsassem/GearTrax/GearTrax-2024%2C%20Version%3D2024.32", File.ReadAllText(strFile))
             Assert.Equal(strFile, frm.mnuNewRecentFilesItem0.Text)
@@ -80,7 +80,7 @@ Public Class FilesTests
         File.Delete(strFile)
         DefaultGTX.objBevel01.intNumberOfTeeth = 17
         DefaultGTX.objBevel02.intNumberOfTeeth = 41
-        Using m As New GfxModal(Nothing)
+        Using m As New GfxModal(strFile)
             Save(DefaultGTX.objBevelAssy, 1, strFile)
             DefaultGTX.objBevel01.intNumberOfTeeth = 20
             Run("SwitchComponentScreen", CShort(0))
@@ -98,7 +98,7 @@ Public Class FilesTests
     Public Sub FileOfAnOlderRelease_IsRewrittenToThisAssemblyAndOpens()
         Dim strFile As String = Path.Combine(tmp, "SpurPairSE2021.gtx")
         DefaultGTX.objSpurGear1.intNumberOfTeeth = 19
-        Using m As New GfxModal(Nothing)
+        Using m As New GfxModal(strFile)
             Save(DefaultGTX.objSpurAssy, 0, strFile)
             File.WriteAllText(strFile, File.ReadAllText(strFile).Replace("nsassem/GearTrax/GearTrax-2024%2C%20Version%3D2024.32", "nsassem/GearTraxSE/GearTraxSE-2021%2C%20Version%3D2021.10"))
             DefaultGTX.objSpurGear1.intNumberOfTeeth = 18
@@ -183,6 +183,23 @@ Public Class FilesTests
             If bytOld Is Nothing Then File.Delete(strFile.Replace("\", "/")) Else File.WriteAllBytes(strFile.Replace("\", "/"), bytOld)
             Default1.objOptions = objOld
             frm.LoadOptionsGTX_2ND()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EditedLabel_SavedWithTheLanguage_IsReadBackAtTheNextStart()
+        Dim strFile As String = (Default1.Path_Options() & "\Languages\LanguageENG.gtxlng").Replace("\", "/")
+        Dim bytOld() As Byte = File.ReadAllBytes(strFile)
+        Try
+            Default1.objOptions.Language.Diametral_Pitch = "DP (files test)"
+            Run("SaveLanguage")
+            Default1.objOptions.Language = New LanguageGTX
+            Run("OpenLanguage")
+            Assert.Equal("DP (files test)", Default1.objOptions.Language.Diametral_Pitch)
+            Assert.Contains(Module1.colControlsSpur.OfType(Of LabelKC), Function(l) l.PropertyName = "Diametral_Pitch" AndAlso l.Text = "DP (files test)")
+        Finally
+            File.WriteAllBytes(strFile, bytOld)
+            Run("OpenLanguage")
         End Try
     End Sub
 

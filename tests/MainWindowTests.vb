@@ -87,6 +87,17 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub ClickOnASideButtonOpensItsPanelAndASecondClickClosesIt()
+        SpurScreen()
+        Click(Module1.btnCADspur.Left + 5, Module1.btnCADspur.Top + 10)
+        Assert.True(f.IsExpanded)
+        Assert.True(Module1.colExpandedCollection.Count > 0)
+        Click(Module1.btnCADspur.Left + 5, Module1.btnCADspur.Top + 10)
+        Assert.False(f.IsExpanded)
+        Assert.Equal(0, Module1.colExpandedCollection.Count)
+    End Sub
+
+    <Fact>
     Public Sub EditingTheDiametralPitchThroughText1RecomputesThePair()
         SpurScreen()
         Dim tb As TextBoxKC = Module1.colControlsSpur.OfType(Of TextBoxKC).First(Function(t) t.PropertyName = "Pitch_Diametral")

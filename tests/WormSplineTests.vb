@@ -1,0 +1,132 @@
+Imports System.Drawing
+Imports System.Runtime.Serialization.Formatters.Soap
+
+''' <summary>Worm gear set and external/internal splines: values, rules and drawing (issue 6, issue 3 slips).</summary>
+Public Class WormSplineTests
+
+    ' Draws onto a bitmap set up like picScreen_Paint (inches, origin in the middle) and returns
+    ' the number of pixels that were drawn on.
+    Private Shared Function DrawnPixels(draw As Action(Of Graphics, Pen, AssyPosition)) As Integer
+        Using bmp As New Bitmap(800, 800), g As Graphics = Graphics.FromImage(bmp), p As New Pen(Color.Black, 1 / 96.0F)
+            g.Clear(Color.White)
+            g.PageUnit = GraphicsUnit.Inch
+            g.TranslateTransform(400 / g.DpiX, 400 / g.DpiY)
+            draw(g, p, New AssyPosition("Test"))
+            Dim n As Integer = 0
+            For x As Integer = 0 To 799 Step 2
+                For y As Integer = 0 To 799 Step 2
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then n += 1
+                Next
+            Next
+            Return n
+        End Using
+    End Function
+
+    Private Shared Function NewWorm() As WormGearSet
+        Dim w As New WormGearSet("Worm01")
+        w.Units = ciUnits.Inches
+        w.Gear_Standard = WormGearSet.Standards.Coarse_Pitch_Involute_20deg
+        w.Diametral_Pitch = "8"
+        w.Number_of_Teeth = "40"
+        w.Number_of_Threads = "2"
+        w.Diameter_Pitch_Worm = "1.5"
+        Return w
+    End Function
+
+    <Fact>
+    Public Sub WormSet_ComputesTheSet_AndDraws()
+        Dim w = NewWorm()
+        Assert.Equal(5.0, w.dblPitchDiameter, 6)                                   ' 40 / 8
+        Assert.Equal(2 * Math.PI / 8, w.dblWormLead, 6)                            ' 2 threads x axial pitch
+        Assert.Equal(Math.Atan(w.dblWormLead / (Math.PI * 1.5)) * 180 / Math.PI, w.dblWormHelixAngle, 6)
+        Assert.Equal(3.25, w.dblCenterDistance, 6)                                 ' (1.5 + 5) / 2
+        Assert.Equal(1.75, w.dblWormOD, 6)                                         ' addendum 1 / 8 each side
+        Assert.Equal(1.25 / 8, w.dblDedendumGear, 6)                               ' (1 + 0.25) / 8
+        Assert.Equal(5.25 + 0.4775 * Math.PI / 8, w.dblGearOD, 6)                  ' throat + 0.4775 p (2 threads)
+        Assert.Equal(Math.PI / 16, w.dblToothThicknessGear, 6)
+        Assert.True(DrawnPixels(Sub(g, p, ap) w.DrawWormGearSet(w, ap, g, p, 90 + w.dblWormHelixAngle, 0, 0, 1)) > 50)
+    End Sub
+
+    <Fact>
+    Public Sub WormSet_PressureAngle_EnteredAxialUnderCustom_FixedByInvoluteStandard()
+        Dim w = NewWorm()
+        w.Gear_Standard = WormGearSet.Standards.Custom_Coefficients
+        w.Pressure_Angle = "25"
+        Assert.Equal(25, w.dblPressureAngle, 6)
+        Assert.True(w.dblNormalPressureAngle < 25)                                 ' stored in the normal plane
+        w.Gear_Standard = WormGearSet.Standards.Fine_Pitch_Involute_14deg
+        w.Pressure_Angle = "25"
+        Assert.Equal(14.5, w.dblNormalPressureAngle, 6)
+    End Sub
+
+    <Fact>
+    Public Sub WormSet_RejectsACenterDistanceThatLeavesNoWorm()
+        Dim w = NewWorm()
+        w.Center_Distance = "2.6"                                                  ' worm PD 0.2, less than 2 addenda
+        Assert.Equal(1.5, w.dblWormPitchDiameter, 6)
+        w.Center_Distance = "3.5"
+        Assert.Equal(2.0, w.dblWormPitchDiameter, 6)
+    End Sub
+
+    <Fact>
+    Public Sub WormSet_CrowningNoteLandsInWarnings()
+        Dim w = NewWorm()
+        Dim s = w.Crowning_Drop
+        Assert.Equal("A crowning drop has not been specified. Models should not be used for manufacturing.", w.strWarnings(24))
+    End Sub
+
+    <Fact>
+    Public Sub AnsiSplinePair_Dimensions_AndDraw()
+        Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
+        For Each s As Object In {se, si}
+            s.Units = ciUnits.Inches
+            s.Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996
+            s.Pitch_Diametral = "16"
+            s.Number_of_teeth = 16
+        Next
+        Assert.Equal(1.0, se.dblPitchDiameter, 6)
+        Assert.Equal(17 / 16, se.dblMajorDiameterMax, 6)                           ' (N + 1) / P
+        Assert.Equal(17.8 / 16, si.dblMajorDiameterMin, 6)                         ' (N + 1.8) / P
+        Assert.Equal("EXT 16Z x 16/32 x 30R x 5 ANSI B92.1-1996", se.Designation)
+        Assert.Equal("INT 16Z x 16/32 x 30R x 5H ANSI B92.1-1996", si.Designation)
+        Assert.True(DrawnPixels(Sub(g, p, ap) se.DrawExternalSpline(ap, Nothing, se, g, p, 0, 0, 0, 0, 0, 6, 1)) > 50)
+        Assert.True(DrawnPixels(Sub(g, p, ap) si.DrawInternalSpline(ap, Nothing, si, g, p, 0, 0, 0, 0, 0, 6, 1)) > 50)
+    End Sub
+
+    <Fact>
+    Public Sub DinSplinePair_35x2x16_Dimensions()
+        Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
+        se.Standard = SplineInherit.InternationalStandard.DIN_5480
+        si.Standard = SplineInherit.InternationalStandard.DIN_5480
+        ' As SetDIN5480_Ref_Dia_and_Modification does for module 2, 16 teeth, reference diameter 35.
+        Dim x As Double = Formulas.dblDINShaftAddModCoef(2, 35, 16)
+        se.dblAddModCoef = x : si.dblAddModCoef = -x
+        Assert.Equal(ciUnits.Metric, se.Units)
+        Assert.Equal(32, se.dblPitchDiameter, 6)
+        Assert.Equal(34.6, se.dblMajorDiameterMax, 6)                              ' tip = 35 - 0.2 m
+        Assert.Equal(31, si.dblMinorDiameterMin, 6)                                ' hub tip = 35 - 2 m
+        Assert.Equal("DIN 5480-W35x2x30x16x8h", se.Designation)
+        Assert.Equal("DIN 5480-N35x2x30x16x8H", si.Designation)
+    End Sub
+
+    <Fact>
+    Public Sub SplineWarnings_LandInWarnings_AndExternalSplineSaves()
+        Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
+        se.Standard = SplineInherit.InternationalStandard.DIN_5480
+        se.dblDiametralPitch = 25.4 / 2.2
+        Dim m = se.dblModule
+        Assert.Equal("The Module is not a standard increment.", se.strWarnings(30))
+        si.Standard = SplineInherit.InternationalStandard.DIN_5482
+        Dim st = si.Standard
+        Assert.StartsWith("Internal and external spline profiles according to DIN 5482", si.strWarnings(60))
+        ' A saved .gtx is SOAP; the external spline must serialize like the internal one.
+        Dim ms As New MemoryStream
+        Dim objSoap As New SoapFormatter
+        objSoap.Serialize(ms, se)
+        ms.Position = 0
+        Dim back As SplineExternal = CType(objSoap.Deserialize(ms), SplineExternal)
+        Assert.Equal(SplineInherit.InternationalStandard.DIN_5480, back.Standard)
+        Assert.Equal(m, back.dblModule, 6)
+    End Sub
+
+End Class
