@@ -447,8 +447,9 @@ Partial Public Class frmGearTrax
                         ' -345.
                         For rotateAngle As Double = 0 To -359.999 Step -incAngle
                             ' Each pass takes three rows g, g+1 and g+2, and g steps by 2, so the
-                            ' end of one arc or line pair is the start of the next.
-                            For g As Integer = 0 To ((((float2D.Length) / 3) - 3)) Step 2
+                            ' end of one arc or line pair is the start of the next. float2D has one
+                            ' unfilled row after the points, so g + 2 stops at the last point.
+                            For g As Integer = 0 To ((((float2D.Length) / 3) - 4)) Step 2
                                 Dim x1, x2, x3, y1, y2, y3 As Double
                                 x1 = float2D(g, 0)
                                 ' For internal teeth the profile is mirrored by negating Y before
@@ -516,8 +517,8 @@ Partial Public Class frmGearTrax
                         For rotateAngle As Double = 0 To -359.999 Step -incAngle
 
                             ' Each pass takes three consecutive rows, and g steps by 2 so that
-                            ' consecutive segments share an endpoint.
-                            For g As Integer = 0 To ((dblXY.Length / 2) - 2) Step 2 'This is a involute loop
+                            ' consecutive segments share an endpoint; g + 2 stops at the last point.
+                            For g As Integer = 0 To ((dblXY.Length / 2) - 3) Step 2 'This is a involute loop
 
                                 Dim x1, x2, x3, y1, y2, y3 As Double
                                 x1 = float2D(g, 0)
@@ -767,7 +768,7 @@ Partial Public Class frmGearTrax
                     DrawDxfLineBasic(0, 0, intRadius * 1.05, 0, "0", writer)
                     ' The simple DXF holds one tooth at its own position, with no rotated copies.
                     If blnARCS = True Then
-                        For g As Integer = 0 To (dblXY.Length / 2) - 2 Step 2 'This is a involute loop
+                        For g As Integer = 0 To (dblXY.Length / 2) - 3 Step 2 'This is a involute loop
 
                             Dim x1, x2, x3, y1, y2, y3 As Double
                             x1 = float2D(g, 0)

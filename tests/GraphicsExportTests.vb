@@ -120,7 +120,7 @@ Public Class GraphicsExportTests
         Dim intPoints As Integer = s.myDB(s.Material_Condition, False, True).Length \ 2
         ' Each tooth: two lines per step of two points; an arc joins each tooth to the next and
         ' one closes the outline; the bore is a circle, or an arc and three lines with a keyway.
-        Dim intExpected As Integer = s.intNumberOfTeeth * 2 * ((intPoints - 2) \ 2 + 1) + s.intNumberOfTeeth
+        Dim intExpected As Integer = s.intNumberOfTeeth * 2 * ((intPoints - 3) \ 2 + 1) + s.intNumberOfTeeth
         If s.dblBore(s) > 0 Then intExpected += If(s.Keyway = HubBore.BoreKeyway.Bore_only, 1, 4)
         Dim lines() As String = File.ReadAllLines(strFile)
         Dim intStart As Integer = Array.IndexOf(lines, "ENTITIES")
