@@ -74,7 +74,7 @@ Partial Public Class Spur
     'Void variables needed for serialization prior to 2023.26.0.521
     Private m_TeethToPattern As TeethToPattern
     Public Bushing As New Bushing
-    Public Annotation As AnnotationSpur
+    Public Annotation As New AnnotationSpur
 
 
     Private m_dblT As Double

@@ -1960,7 +1960,7 @@ Public Class SpurSizing
             strCol(3) += 2
             ' An unsaved assembly writes its report beside the executable. Otherwise strAssyPath
             ' is joined with no separator added, so it has to end in one.
-            If DefaultGTX.objSpurAssy.strAssyPath = "File Not Saved" Then
+            If DefaultGTX.objSpurAssy.strAssyPath = "" Then
                 strFile2 = Application.StartupPath & "\" & strShortName & ".txt"
             Else
                 strFile2 = DefaultGTX.objSpurAssy.strAssyPath & strShortName & ".txt"
@@ -2027,7 +2027,7 @@ Public Class SpurSizing
             Dim strFile2 As String
             ' The CSV goes to the same .txt path as the text report, so each export replaces the
             ' other's file.
-            If DefaultGTX.objSpurAssy.strAssyPath = "File Not Saved" Then
+            If DefaultGTX.objSpurAssy.strAssyPath = "" Then
                 strFile2 = Application.StartupPath & "\" & strShortName & ".txt"
             Else
                 strFile2 = DefaultGTX.objSpurAssy.strAssyPath & strShortName & ".txt"
@@ -2053,7 +2053,7 @@ Public Class SpurSizing
 
                 If Left(strCellValue, 1) = "~" Then
                     strCellValue = Replace(strCellValue, "~", "")
-                    Print(1, strDot2 & strCellValue & strDot2)
+                    Print(1, strDot2 & strCellValue & strDot2 & ",")
                     PrintLine(1, strDot2 & strCellValue & strDot2)
                 Else
                     Print(1, strDot2 & strCellValue & strDot2 & ",")
