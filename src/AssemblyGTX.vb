@@ -101,7 +101,7 @@ Public Class AssemblyGTX
                 ' locate absolute path
                 intPos = Len(m_strFullAssyName)
                 For ii = intPos To 1 Step -1
-                    If Mid(m_strFullAssyName, ii, 1) = "\" Then
+                    If Mid(m_strFullAssyName, ii, 1) = "\" Or Mid(m_strFullAssyName, ii, 1) = "/" Then
                         Return Left(m_strFullAssyName, ii)
                     End If
                 Next ii
@@ -152,7 +152,7 @@ Public Class AssemblyGTX
             ' Everything after the last backslash is kept and a ".gtx" found in it drops the last
             ' four characters. Example: "C:\a\gear.gtx" gives position 5, then "gear.gtx", then
             ' "gear".
-            intPos = InStrRev(m_strFullAssyName, "\", , vbBinaryCompare)
+            intPos = Math.Max(InStrRev(m_strFullAssyName, "\", , vbBinaryCompare), InStrRev(m_strFullAssyName, "/", , vbBinaryCompare))
 
             If intPos > 0 Then ' gets rid of path before the file name
                 strFileName = Right(m_strFullAssyName, m_strFullAssyName.Length - intPos)

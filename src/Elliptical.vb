@@ -241,7 +241,7 @@ Public Class Elliptical
 	''' cached array is kept between calls and is rebuilt whenever the point count changes.
 	''' </summary>
 	Private Function GetPitchCurve(iPoints As Int16, Recalc As Boolean) As Double()
-		Static arrPitch(241) As Double
+		Static arrPitch() As Double
 
 
 		Static intOldPoints As Int16
@@ -317,7 +317,7 @@ Public Class Elliptical
 	''' array.
 	''' </summary>
 	Private Function GetMinorCurve(iPoints As Int16, Recalc As Boolean) As Double()
-		Static arrPitch(720) As Double
+		Static arrPitch() As Double
 
 		If arrPitch Is Nothing Then
 			ReDim arrPitch(1)
@@ -334,7 +334,7 @@ Public Class Elliptical
 	''' any enlargement made through adder.
 	''' </summary>
 	Private Function GetMajorCurve(iPoints As Int16, Recalc As Boolean, adder As Double) As Double()
-		Static arrPitch(720) As Double
+		Static arrPitch() As Double
 
 		If arrPitch Is Nothing Then
 			ReDim arrPitch(1)
