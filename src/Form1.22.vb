@@ -107,7 +107,7 @@ Partial Public Class Form1
         ' Capture the screen
         Call CaptureForm1()
         Clipboard.SetDataObject(m_Image)
-        Dim str As String = System.Windows.Forms.Application.UserAppDataPath & "\GearTraxTempSave1.jpg"
+        Dim str As String = IO.Path.Combine(System.Windows.Forms.Application.UserAppDataPath, "GearTraxTempSave1.jpg") ' Image.Save does not follow MONO_IOMAP
         m_Image.Save(str, ImageFormat.Jpeg)
 
         Try : Process.Start(str)

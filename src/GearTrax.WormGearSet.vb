@@ -113,36 +113,36 @@ Partial Public Class WormGearSet
             Dim offset! = WGS.dblCirclePitch / 2
             DrawLine3dRev2(G, myPen, s.Zs, s.Xs, s.Ys - offset, s.Ze, s.Xe, s.Ye - offset,
                 0, 0, 0.0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, s.Ze, s.Xe, s.Ye - offset, u.Zs, u.Xs, u.Ys - offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, u.Zs, u.Xs, u.Ys - offset, u.Ze, u.Xe, u.Ye - offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, u.Ze, u.Xe, u.Ye - offset, w.Zs, w.Xs, w.Ys - offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, w.Zs, w.Xs, w.Ys - offset, w.Ze, w.Xe, w.Ye - offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
 
 
             DrawLine3dRev2(G, myPen, s.Zs, s.Xs, s.Ys + offset, s.Ze, s.Xe, s.Ye + offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, s.Ze, s.Xe, s.Ye + offset, u.Zs, u.Xs, u.Ys + offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, u.Zs, u.Xs, u.Ys + offset, u.Ze, u.Xe, u.Ye + offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, u.Ze, u.Xe, u.Ye + offset, w.Zs, w.Xs, w.Ys + offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             DrawLine3dRev2(G, myPen, w.Zs, w.Xs, w.Ys + offset, w.Ze, w.Xe, w.Ye + offset,
                 0, 0, 0, 0, 0,
-                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
         End With
     End Sub
 
@@ -163,7 +163,7 @@ Partial Public Class WormGearSet
                 DrawLine3dRev2(G, myPen, 0, -DB(i + 1), DB(i),
                     0, -DB(i + 3), DB(i + 2),
                     0, 0, 0.0, 0, 0,
-                    sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch, 1)
+                    sngEW, sngNS, myAP.sngMateAngle * Math.PI / 180, Scale / WGS.Inch)
             Next i
         End With
     End Sub
@@ -216,12 +216,12 @@ Partial Public Class WormGearSet
         i = 2
         DrawCircle3d(G, pShaded, XYpoints(i, 1),
                         -myAP.dblZ, WGS.dblCenterDistance - myAP.dblY, XYpoints(i, 0) + myAP.dblX,
-                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
 
         i = 3
         DrawCircle3d(G, pShaded, XYpoints(i, 1),
                         -myAP.dblZ, WGS.dblCenterDistance - myAP.dblY, XYpoints(i, 0) + myAP.dblX,
-                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
 
         i = 2
         ' The far side mirrors the near side at negative axial positions. Its ring face starts at
@@ -236,7 +236,7 @@ Partial Public Class WormGearSet
         i = 3
         DrawCircle3d(G, pShaded, XYpoints(i, 1),
                 -myAP.dblZ, WGS.dblCenterDistance - myAP.dblY, (-XYpoints(i, 0) + myAP.dblX),
-                myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+                myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
 
         For i = 1 To 3
             ' Edges are drawn only where neighbouring rows differ in axial position. Rows 1 and 2
@@ -268,7 +268,7 @@ Partial Public Class WormGearSet
 
             DrawCircle3d(G, pPitchToolTip2, WGS.dblPitchDiameter,
                 -myAP.dblZ, WGS.dblCenterDistance - myAP.dblY, myAP.dblX,
-                myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+                myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
             DrawCenterPoint3D(G, -myAP.dblZ, WGS.dblCenterDistance / WGS.Inch - myAP.dblY, -myAP.dblX, myAP.sngMateAngle, sngEW, sngNS, Scale)
 
             pPitchToolTip2.Dispose()
@@ -325,7 +325,7 @@ Partial Public Class WormGearSet
             Else
                 DrawCircle3d(G, pShaded, XYpoints(i, 1),
                         -myAP.dblZ, WGS.dblCenterDistance - myAP.dblY, XYpoints(i, 0) + myAP.dblX,
-                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
             End If
         Next i
 
@@ -341,7 +341,7 @@ Partial Public Class WormGearSet
             Else
                 DrawCircle3d(G, pShaded, XYpoints(i, 1),
                         -myAP.dblZ, WGS.dblCenterDistance - myAP.dblY, (-XYpoints(i, 0) + myAP.dblX),
-                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+                        myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
             End If
         Next i
 
@@ -373,7 +373,7 @@ Partial Public Class WormGearSet
 
             DrawCircle3d(G, pPitchToolTip2, WGS.dblPitchDiameter,
                 -myAP.dblZ, WGS.dblCenterDistance - myAP.dblY, myAP.dblX,
-                myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+                myAP.sngMateAngle, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
             DrawCenterPoint3D(G, -myAP.dblZ, WGS.dblCenterDistance / WGS.Inch - myAP.dblY, -myAP.dblX, myAP.sngMateAngle, sngEW, sngNS, Scale)
 
             pPitchToolTip2.Dispose()
@@ -418,7 +418,7 @@ Partial Public Class WormGearSet
                 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ,
                 sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, objOptions.Shaded_Display_Near_Side.GetHashCode)
 
-        DrawCircle3d(G, pShaded, dblShaftDiameterAtChamfer, myAP.dblX, -myAP.dblY, myAP.dblZ + intFaceAtChamfer, 0, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+        DrawCircle3d(G, pShaded, dblShaftDiameterAtChamfer, myAP.dblX, -myAP.dblY, myAP.dblZ + intFaceAtChamfer, 0, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
 
         ' As in every DrawEdgesBetween2Circles call in this file, each diameter is listed beside
         ' the other circle's axial position. Keep new calls in the same pairing.
@@ -434,7 +434,7 @@ Partial Public Class WormGearSet
         DrawEdgesBetween2Circles(G, pShaded, "Z"c, WGS.dblWormODHalfWayToChamfer, myAP.dblX, -myAP.dblY, myAP.dblZ - intFaceAtChamfer, dblShaftDiameterAtChamfer, myAP.dblX, -myAP.dblY, myAP.dblZ - intFaceAtChamfer / 2,
            0, sngEW, sngNS, Scale / WGS.Inch)
 
-        DrawCircle3d(G, pShaded, dblShaftDiameterAtChamfer, myAP.dblX, -myAP.dblY, myAP.dblZ - intFaceAtChamfer, 0, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4, False, 0)
+        DrawCircle3d(G, pShaded, dblShaftDiameterAtChamfer, myAP.dblX, -myAP.dblY, myAP.dblZ - intFaceAtChamfer, 0, sngEW, sngNS, 60, Scale / WGS.Inch, 1 / 4)
 
         DrawEdgesBetween2Circles(G, pShaded, "Z"c, dblWormOD, myAP.dblX, -myAP.dblY, myAP.dblZ - intFaceAtChamfer / 2, WGS.dblWormODHalfWayToChamfer, myAP.dblX, -myAP.dblY, myAP.dblZ,
            0, sngEW, sngNS, Scale / WGS.Inch)

@@ -665,7 +665,7 @@ True, 0, sngEW, sngNS, 180, Scale / Inch, 0.25, False, objOptions.Shaded_Display
 
         DT.DashPattern = DASH_LINE
 
-        DrawRoutines.DrawCircle3d(G, DT, GB.dblPitchDiameter, myAP.dblX, NY, myAP.dblZ, 0, sngEW, sngNS, 180, Scale / Inch, 0.25, False, 0)
+        DrawRoutines.DrawCircle3d(G, DT, GB.dblPitchDiameter, myAP.dblX, NY, myAP.dblZ, 0, sngEW, sngNS, 180, Scale / Inch, 0.25, False)
 
         XY.Dispose()
         DT.Dispose()

@@ -17,6 +17,9 @@ Imports GearTrax.OrderedPropertyGrid
 	Private m_blnDoublePitchSingleDuty As Boolean
 	Private m_strSeries As String
 	Private m_intSeries As Integer
+	''' <summary>
+	''' Backing store for intNumberOfStrands. The getter ignores it for chain numbers 84 and above.
+	''' </summary>
 	Private m_intNumberOfStrands As Integer = 1
 	Private m_intNumberOfTeeth As Integer = 20
 	Private m_dblChainPitch As Double

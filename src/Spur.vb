@@ -134,9 +134,12 @@ Partial Public Class Spur
     <System.NonSerialized> Private m_dblhF As Double
     '=====================================================================================
     <System.NonSerialized> Private m_dblY As Double
+    ''' <summary>
+    ''' A zero here means no diameter has been entered, and the pitch diameter is used instead.
+    ''' </summary>
     <System.NonSerialized> Private m_dblCustomRollDiameter As Double
     <System.NonSerialized> Private m_blnPrecise As Boolean
-    <System.NonSerialized> Private m_blnUpdatingCenterDistance As Boolean
+    <System.NonSerialized> Private m_blnUpdatingCenterDistance As Boolean ' let us know if we are updating the center distance, so we do not end up in a classic programming deadlock 
     ' This variable is only used when updating center distance, as in, sometimes radius needs the lowest value
     ' and sometimes the highest, without having to double number of loops and create the Variable Helical
     ' repetitive variables again and again
@@ -146,8 +149,8 @@ Partial Public Class Spur
     <System.NonSerialized> Private m_dblOverUnderPinsHold As Double
     <System.NonSerialized> Private m_dblChordalMeasurement As Double
 
-    <System.NonSerialized> Private m_intStep As Integer
-    <System.NonSerialized> Private m_intTrochoidPoint As Integer
+    <System.NonSerialized> Private m_intStep As Integer ' used in the animation menu
+    <System.NonSerialized> Private m_intTrochoidPoint As Integer ' used as a slider in the animation 
 
     <System.NonSerialized> Private m_dblGearRatio As Double
     <System.NonSerialized> Private m_intDiametralPitch As Short

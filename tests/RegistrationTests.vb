@@ -9,7 +9,10 @@ Public Class RegistrationTests
         Dim f As New frmRegistration
         f.txt10DaySerialNumber.Text = "1234 5678 9012 3456"
         f.txt10DayCode.Text = "ABCD EFGH IJKL MNOP"
+        Dim intHiddenDate As Integer = Default1.objRegistration.GetHiddendate()
         Assert.False(f.OK_to_Run())
+        ' A refused code never reaches the trial branch, which would stamp the hidden date.
+        Assert.Equal(intHiddenDate, Default1.objRegistration.GetHiddendate())
         Assert.False(Default1.objRegistration.Killed)
     End Sub
 
@@ -37,12 +40,15 @@ Public Class RegistrationTests
     <Fact>
     Public Sub HaspSerialNumbersAnswerNotFound()
         Dim fp As New Fingerprint
-        Default1.objRegistration.Licensing = Registration.SerialNumberType.Use_a_SneakerNetHASP
-        Assert.Equal("SneakerNet not found (login).", fp.SerialNumber())
-        Default1.objRegistration.Licensing = Registration.SerialNumberType.Use_a_NetHASP
-        Assert.EndsWith("not found - HaspNotFound", fp.SerialNumber())
-        Assert.False(Default1.objRegistration.blnNetLogin)
-        Default1.objRegistration.Licensing = Registration.SerialNumberType.Please_Select
+        Try
+            Default1.objRegistration.Licensing = Registration.SerialNumberType.Use_a_SneakerNetHASP
+            Assert.Equal("SneakerNet not found (login).", fp.SerialNumber())
+            Default1.objRegistration.Licensing = Registration.SerialNumberType.Use_a_NetHASP
+            Assert.EndsWith("not found - HaspNotFound", fp.SerialNumber())
+            Assert.False(Default1.objRegistration.blnNetLogin)
+        Finally
+            Default1.objRegistration.Licensing = Registration.SerialNumberType.Please_Select
+        End Try
     End Sub
 
 End Class
