@@ -38,10 +38,15 @@ Public Class CoreTests
 
     <Fact>
     Public Sub CompanyStandard_ReadCoefficients_TakesTheStoredStandardOfItsIndex()
-        Default1.objOptions.objCS2.Coefficient_Addendum = "1.25"
-        Dim objGearStandard As New CompanyStandard With {.intIndex = 2}
-        objGearStandard.ReadCoefficients()
-        Assert.Equal(1.25, objGearStandard.dblAddendumCoefficient, 6)
+        Dim strOld As String = Default1.objOptions.objCS2.Coefficient_Addendum
+        Try
+            Default1.objOptions.objCS2.Coefficient_Addendum = "1.25"
+            Dim objGearStandard As New CompanyStandard With {.intIndex = 2}
+            objGearStandard.ReadCoefficients()
+            Assert.Equal(1.25, objGearStandard.dblAddendumCoefficient, 6)
+        Finally
+            Default1.objOptions.objCS2.Coefficient_Addendum = strOld
+        End Try
     End Sub
 
     <Fact>
