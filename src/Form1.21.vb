@@ -404,11 +404,10 @@ Partial Public Class Form1
                         sw.WriteLine(strLine & If(FileType = DataFileType.Text, "|", ""))
                     Next
                 End Using
-                ' The file is written before Notepad is asked to show it; without Notepad the file stays.
+                ' The file is written before Notepad is asked to show it; a failure to start Notepad is ignored.
                 Try
                     Shell("notepad.exe " & Chr(34) & strFile & Chr(34), AppWinStyle.NormalFocus)
                 Catch ex As Exception
-                    MessageBox.Show("The data sheet was written to " & strFile & ".", "GearTrax", MessageBoxButtons.OK)
                 End Try
         End Select
 

@@ -26,7 +26,8 @@ Partial Public Class frmGearTrax
         ' moves ix down by 12.
         If objOptions.Tether_Graphics_Form Then ix = 20 Else ix = 40
         ' Using disposes the font and brush even if a DrawString call throws.
-        Using myFont As New Font("Lucida Console", 8)
+        ' 8 points in the world's unit, the inch, so the text keeps its size under the scaled world.
+        Using myFont As New Font("Lucida Console", 8 / 72.0F, FontStyle.Regular, GraphicsUnit.World)
             Using myBrush As New SolidBrush(Color.DarkSalmon)
                 Select Case tabGearTraxSelectedIndex
                     Case 0
@@ -228,7 +229,7 @@ Partial Public Class frmGearTrax
                 If Not anyAlerts And objActiveComponent IsNot Nothing Then
                     ix = ix + 12
                     myBrush.Color = Color.MediumSeaGreen
-                    g.DrawString("No alerts are available for " + objActiveComponent.strname + ".", myFont, myBrush, New PointF(10, ix))
+                    g.DrawString("No alerts are available for " + objActiveComponent.strname + ".", myFont, myBrush, New PointF((-sngZeroX(tabGearTraxSelectedIndex) + 10) / g.DpiX, (-sngZeroY(tabGearTraxSelectedIndex) + ix) / g.DpiY))
                 End If
 
             End Using

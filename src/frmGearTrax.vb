@@ -197,10 +197,10 @@ Partial Public Class frmGearTrax
         End If
 
         Try
-            ' A file passed at launch arrives as activation data. Any exception here, including a
-            ' launch with no activation arguments, is ignored and startup carries on.
-            If Not AppDomain.CurrentDomain.SetupInformation.ActivationArguments.ActivationData Is Nothing Then
-                starr = AppDomain.CurrentDomain.SetupInformation.ActivationArguments.ActivationData
+            ' A file passed at launch arrives as activation data (ClickOnce) or, without it, on the
+            ' command line. Any exception here is ignored and startup carries on.
+            starr = If(AppDomain.CurrentDomain.SetupInformation.ActivationArguments?.ActivationData, Environment.GetCommandLineArgs().Skip(1).ToArray())
+            If starr.Length > 0 Then
                 Dim strFName As String
                 If starr(0) <> "" Then
                     strFName = starr(0)
@@ -216,7 +216,7 @@ Partial Public Class frmGearTrax
                         objAssemblyGearTeq.strFullAssyName = strFName
 
                         Form1.OpenAssembly(strFName)
-                        objAssemblyGearTeq.strAssyPath = strFName
+                        objAssemblyGearTeq.strAssyPath = IO.Path.GetDirectoryName(strFName) & IO.Path.DirectorySeparatorChar
                     Else
                         MessageBox.Show("Could not opening file " & strFName, "GearTrax", MessageBoxButtons.OK)
                     End If
@@ -369,15 +369,14 @@ Partial Public Class frmGearTrax
             rectClip = New Rectangle(5, 26, Me.Width - 10, Me.Height - 34)
         End If
 
+        g.SetClip(rectClip, CombineMode.Intersect)
         sngX = g.DpiX
         sngY = g.DpiY
         g.SmoothingMode = objOptions.Image_Quality
         ' From here on drawing units are inches. The pixel origin is divided by the DPI, e.g. 400
-        ' px at 96 dpi gives 4.1667 in.
-        g.PageUnit = GraphicsUnit.Inch
-        ' The clip is given in inches once the unit is set: libgdiplus (Mono) keeps a clip in the
-        ' units it was set in, so a pixel clip would be read as inches after the change.
-        g.SetClip(New RectangleF(rectClip.X / sngX, rectClip.Y / sngY, rectClip.Width / sngX, rectClip.Height / sngY), CombineMode.Intersect)
+        ' px at 96 dpi gives 4.1667 in. The world is scaled by the DPI rather than PageUnit set to
+        ' Inch: under Mono (libgdiplus) a page unit leaves the clip, curves and text in pixels.
+        g.ScaleTransform(sngX, sngY)
         g.TranslateTransform(sngZeroX(intTab) / g.DpiX, sngZeroY(intTab) / g.DpiX)
 
         ' The line weight enum value is taken as pixels and turned into inches, e.g. 2 at 96 dpi

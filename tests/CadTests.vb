@@ -11,19 +11,10 @@ Public Class CadTests
 
     Private Shared ReadOnly strDir As String = Path.Combine(Path.GetTempPath(), "gtx_cad_tests") & "\"
 
-    ''' <summary>
-    ''' Starts the program as frmGearTrax.Main does (data window, default sets); the registration
-    ''' dialog that opens without a licence is closed unanswered, so the licence gate stays closed.
-    ''' </summary>
+    ''' <summary>The program as it starts (data window, default sets), behind the licence gate.</summary>
     Shared Sub New()
         Directory.CreateDirectory(LocalFile(strDir))
-        ' An error while the windows load is reported rather than ending the message loop.
-        AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception)
-        Using New GfxModal(Nothing)
-            Global.GearTrax.My.MyProject.Forms.frmGearTrax.Show()
-            Application.DoEvents()
-        End Using
-        If DefaultGTX.objSpurAssy.colAssyPositions.Count = 0 Then DefaultGTX.CreateAssemblies()
+        TestProgram.Start()
     End Sub
 
     Private Shared Function LocalFile(strFile As String) As String

@@ -5,109 +5,113 @@ Imports GearTrax
 
 ''' <summary>
 ''' File jobs behind the File menu and the options screen (.gtx save and open, older assembly
-''' names, legacy text files, recent files, options file), run behind the licence gate: the
-''' routines the menu items call once their dialog has given a file name.
+''' names, legacy text files, recent files, options and language files), run behind the licence
+''' gate: the routines the menu items call once their dialog has given a file name.
 ''' </summary>
 Public Class FilesTests
 
     Private Shared ReadOnly tmp As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "gtx_files_tests")).FullName
-    Private Shared ReadOnly frm As Form1 = Start()
+    Private Shared ReadOnly frm As Form1
 
-    Private Shared Function Start() As Form1
-        ' TEMPORARY until TestProgram.Start is in TestSetup.vb
-        Dim strDocs As String = Path.Combine(Application.StartupPath, "Documents")
-        If Not Directory.Exists(strDocs) Then
-            Dim strSrc As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(Form1).Assembly.CodeBase).LocalPath), "Documents")
-            For Each f As String In Directory.GetFiles(strSrc, "*", SearchOption.AllDirectories)
-                Dim strTo As String = Path.Combine(strDocs, f.Substring(strSrc.Length + 1))
-                Directory.CreateDirectory(Path.GetDirectoryName(strTo))
-                File.Copy(f, strTo)
-            Next
-        End If
-        Dim g As frmGearTrax = Global.GearTrax.My.MyProject.Forms.frmGearTrax
-        If Not g.Visible Then
-            AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception.ToString())
-            Using New GfxModal(Nothing)
-                g.Show()
-                Application.DoEvents()
-            End Using
-        End If
-        Return Global.GearTrax.My.MyProject.Forms.Form1
-    End Function
-
-    ''' <summary>File▸Save on the current screen, as after a Save As to strFile.</summary>
-    Private Shared Sub Save(a As AssemblyGTX, intTab As Short, strFile As String)
-        DefaultGTX.tabGearTraxSelectedIndex = intTab
-        Default1.objAssemblyGearTeq = a
-        a.strFullAssyName = strFile
-        GetType(Form1).GetField("iCurrentSaveType", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, intTab)
-        Run("mnuFileSaveAssembly_Click", Nothing, EventArgs.Empty)
+    Shared Sub New()
+        TestProgram.Start()
+        frm = Global.GearTrax.My.MyProject.Forms.Form1
     End Sub
 
-    ''' <summary>Calls one of Form1's private menu handlers or routines.</summary>
+    ''' <summary>File▸Save on screen intTab, as after a Save As to strFile (the routine behind the menu item).</summary>
+    Private Shared Sub Save(a As AssemblyGTX, intTab As Short, strFile As String)
+        Run("SwitchComponentScreen", intTab)
+        a.strFullAssyName = strFile
+        GetType(Form1).GetField("iCurrentSaveType", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, intTab)
+        Run("subFileSaveAssembly", Nothing, EventArgs.Empty, intTab)
+    End Sub
+
+    ''' <summary>Calls one of Form1's private routines.</summary>
     Private Shared Sub Run(strSub As String, ParamArray args() As Object)
         GetType(Form1).GetMethod(strSub, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, args)
     End Sub
+
+    ''' <summary>
+    ''' Keeps a copy of a set and of the recent-file list; Dispose opens the copy back as the program
+    ''' does (same objects' values, names and drawing) and returns to the spur screen.
+    ''' </summary>
+    Private Class KeptSet
+        Implements IDisposable
+        Private ReadOnly strFile As String = Path.Combine(tmp, "Kept.gtx")
+        Private ReadOnly strName As String
+        Private ReadOnly arrRecent As Array = Default1.objOptions.strRecentFiles?.Clone()
+
+        Public Sub New(a As AssemblyGTX)
+            strName = a.strFullAssyName
+            Using fs As New FileStream(strFile, FileMode.Create)
+                Call New Runtime.Serialization.Formatters.Soap.SoapFormatter(Nothing, New Runtime.Serialization.StreamingContext(Runtime.Serialization.StreamingContextStates.File)).Serialize(fs, a)
+            End Using
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            frm.OpenAssembly(strFile)
+            Default1.objAssemblyGearTeq.strFullAssyName = strName
+            Default1.objOptions.strRecentFiles = arrRecent
+            Run("SwitchComponentScreen", CShort(0))
+        End Sub
+    End Class
 
     <Fact>
     Public Sub SpurPair_SavedThenOpenedFromTheRecentList_ComesBackWithItsValues()
         Dim strFile As String = Path.Combine(tmp, "SpurPairFilesTest.gtx")
         File.Delete(strFile)
-        DefaultGTX.objSpurGear1.intNumberOfTeeth = 21
-        DefaultGTX.objSpurGear2.intNumberOfTeeth = 37
-        DefaultGTX.objSpurGear1.dblHelicalAngle = 15
-        Using m As New GfxModal(strFile)
+        Using m As New GfxModal(strFile), kept As New KeptSet(DefaultGTX.objSpurAssy)
+            DefaultGTX.objSpurGear1.intNumberOfTeeth = 21
+            DefaultGTX.objSpurGear2.intNumberOfTeeth = 37
+            DefaultGTX.objSpurGear1.dblHelicalAngle = 15
             Save(DefaultGTX.objSpurAssy, 0, strFile)
             Assert.Contains("nsassem/GearTrax/GearTrax-2024%2C%20Version%3D2024.32", File.ReadAllText(strFile))
             Assert.Equal(strFile, frm.mnuNewRecentFilesItem0.Text)
             DefaultGTX.objSpurGear1.intNumberOfTeeth = 18
             DefaultGTX.objSpurGear2.intNumberOfTeeth = 28
             DefaultGTX.objSpurGear1.dblHelicalAngle = 0
-            Run("mnuNewRecentFilesItem0_Click", Nothing, EventArgs.Empty)
+            frm.OpenAssembly(frm.mnuNewRecentFilesItem0.Text) ' what the recent-file item does
             Assert.Empty(m.Texts)
+            Assert.Equal(21, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
+            Assert.Equal(37, CInt(DefaultGTX.objSpurGear2.intNumberOfTeeth))
+            Assert.Equal(15.0, DefaultGTX.objSpurGear1.dblHelicalAngle)
+            Assert.Same(DefaultGTX.objSpurGear1, Default1.colGears(1))
+            Assert.Equal("SpurPairFilesTestPinion", DefaultGTX.objSpurGear1.Name_Component)
         End Using
-        Assert.Equal(21, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
-        Assert.Equal(37, CInt(DefaultGTX.objSpurGear2.intNumberOfTeeth))
-        Assert.Equal(15.0, DefaultGTX.objSpurGear1.dblHelicalAngle)
-        Assert.Same(DefaultGTX.objSpurGear1, Default1.colGears(1))
-        Assert.Equal("SpurPairFilesTestPinion", DefaultGTX.objSpurGear1.Name_Component)
-        DefaultGTX.objSpurGear1.dblHelicalAngle = 0
     End Sub
 
     <Fact>
     Public Sub BevelPair_SavedAndOpened_ComesBackOnTheBevelScreen()
         Dim strFile As String = Path.Combine(tmp, "BevelPairFilesTest.gtx")
         File.Delete(strFile)
-        DefaultGTX.objBevel01.intNumberOfTeeth = 17
-        DefaultGTX.objBevel02.intNumberOfTeeth = 41
-        Using m As New GfxModal(strFile)
+        Using m As New GfxModal(strFile), kept As New KeptSet(DefaultGTX.objBevelAssy)
+            DefaultGTX.objBevel01.intNumberOfTeeth = 17
+            DefaultGTX.objBevel02.intNumberOfTeeth = 41
             Save(DefaultGTX.objBevelAssy, 1, strFile)
             DefaultGTX.objBevel01.intNumberOfTeeth = 20
             Run("SwitchComponentScreen", CShort(0))
             frm.OpenAssembly(strFile)
             Assert.Empty(m.Texts)
+            Assert.Equal(1, CInt(DefaultGTX.tabGearTraxSelectedIndex))
+            Assert.Equal(17, DefaultGTX.objBevel01.intNumberOfTeeth)
+            Assert.Equal(41, DefaultGTX.objBevel02.intNumberOfTeeth)
+            Assert.Same(DefaultGTX.objBevel01, Default1.colGears(3))
         End Using
-        Assert.Equal(1, CInt(DefaultGTX.tabGearTraxSelectedIndex))
-        Assert.Equal(17, DefaultGTX.objBevel01.intNumberOfTeeth)
-        Assert.Equal(41, DefaultGTX.objBevel02.intNumberOfTeeth)
-        Assert.Same(DefaultGTX.objBevel01, Default1.colGears(3))
-        Run("SwitchComponentScreen", CShort(0))
     End Sub
 
     <Fact>
     Public Sub FileOfAnOlderRelease_IsRewrittenToThisAssemblyAndOpens()
         Dim strFile As String = Path.Combine(tmp, "SpurPairSE2021.gtx")
-        DefaultGTX.objSpurGear1.intNumberOfTeeth = 19
-        Using m As New GfxModal(strFile)
+        Using m As New GfxModal(strFile), kept As New KeptSet(DefaultGTX.objSpurAssy)
+            DefaultGTX.objSpurGear1.intNumberOfTeeth = 19
             Save(DefaultGTX.objSpurAssy, 0, strFile)
             File.WriteAllText(strFile, File.ReadAllText(strFile).Replace("nsassem/GearTrax/GearTrax-2024%2C%20Version%3D2024.32", "nsassem/GearTraxSE/GearTraxSE-2021%2C%20Version%3D2021.10"))
             DefaultGTX.objSpurGear1.intNumberOfTeeth = 18
             frm.OpenAssembly(strFile)
             Assert.Empty(m.Texts)
+            Assert.Equal(19, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
+            Assert.Contains("nsassem/GearTrax/GearTrax-2024%2C%20Version%3D2021.10", File.ReadAllText(strFile))
         End Using
-        Assert.Equal(19, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
-        Assert.Contains("nsassem/GearTrax/GearTrax-2024%2C%20Version%3D2021.10", File.ReadAllText(strFile))
-        DefaultGTX.objSpurGear1.intNumberOfTeeth = 18
     End Sub
 
     <Fact>
@@ -136,17 +140,14 @@ Public Class FilesTests
 
     <Fact>
     Public Sub LegacySpurTextFile_OpensAsTheSpurPair()
-        Using m As New GfxModal(Nothing, DialogResult.OK)
+        Using m As New GfxModal(Nothing, DialogResult.OK), kept As New KeptSet(DefaultGTX.objSpurAssy)
             frm.OpenAssembly(LegacyFile("Spur/Helical"))
             Assert.Equal({"A legacy GearTrax file was opened."}, m.Texts.ToArray())
+            Assert.Equal(22, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
+            Assert.Equal(44, CInt(DefaultGTX.objSpurGear2.intNumberOfTeeth))
+            Assert.Equal(Spur.ExternalInternalRack.Internal, DefaultGTX.objSpurGear2.External_Internal_Rack)
+            Assert.Equal(0, CInt(DefaultGTX.tabGearTraxSelectedIndex))
         End Using
-        Assert.Equal(22, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
-        Assert.Equal(44, CInt(DefaultGTX.objSpurGear2.intNumberOfTeeth))
-        Assert.Equal(Spur.ExternalInternalRack.Internal, DefaultGTX.objSpurGear2.External_Internal_Rack)
-        Assert.Equal(0, CInt(DefaultGTX.tabGearTraxSelectedIndex))
-        DefaultGTX.objSpurGear2.External_Internal_Rack = Spur.ExternalInternalRack.External
-        DefaultGTX.objSpurGear1.intNumberOfTeeth = 18
-        DefaultGTX.objSpurGear2.intNumberOfTeeth = 28
     End Sub
 
     <Fact>

@@ -3,37 +3,13 @@ Imports System.Windows.Forms
 Imports GearTrax
 
 ''' <summary>
-''' Graphics window (toolbar views, zoom, animation) and exports (X-Y file, DXF, legacy spur
-''' conversion) on the default gear sets, behind the licence gate.
+''' Graphics window (toolbar views, zoom, animation) and exports (X-Y file, DXF) on the default
+''' gear sets, behind the licence gate.
 ''' </summary>
 Public Class GraphicsExportTests
 
-    Private Shared ReadOnly gfx As frmGearTrax = StartProgram()
+    Private Shared ReadOnly gfx As frmGearTrax = TestProgram.Start()
     Private Shared ReadOnly tmp As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "gtx_gfx_tests")).FullName
-
-    ''' <summary>
-    ''' Starts the program as frmGearTrax.Main does: both windows open, the default sets are built
-    ''' and drawn, and the registration dialog that opens without a licence is closed unanswered, so
-    ''' the gate stays shut. Sets that another test built before are taken out, so the start builds
-    ''' each one once. Under the test host StartupPath has no Documents folder, so Form1_Load stops
-    ''' at the languages; that error is written out instead of ending the program.
-    ''' </summary>
-    Private Shared Function StartProgram() As frmGearTrax
-        Dim f As frmGearTrax = Global.GearTrax.My.MyProject.Forms.frmGearTrax
-        If f.Visible Then Return f
-        For Each a As AssemblyGTX In {DefaultGTX.objSpurAssy, DefaultGTX.objBevelAssy, DefaultGTX.objSprocketAssy, DefaultGTX.objGearBeltAssy,
-                DefaultGTX.objPulleyAssy, DefaultGTX.objWormAssy, DefaultGTX.objSplineAssy, DefaultGTX.objCycloidalAssy, DefaultGTX.objEllipticalAssy}
-            a.colAssyPositions.Clear()
-            a.colAssyComponents.Clear()
-        Next
-        Default1.colGears.Clear()
-        AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception.ToString())
-        Using New GfxModal(Nothing)
-            f.Show()
-            Application.DoEvents()
-        End Using
-        Return f
-    End Function
 
     ''' <summary>The spur/helical screen with the program's default pair.</summary>
     Private Shared Sub SpurScreen()
@@ -87,11 +63,19 @@ Public Class GraphicsExportTests
     Public Sub InvoluteXYTextFileHoldsTheToothPointsOfThePinion()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
-        Dim strFile As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments & "\" & s.strName & ".txt"
+        ' The file goes beside the gear's own file: the gear is given the test folder for the export.
+        Dim fldPath As FieldInfo = GetType(Mating).GetField("m_strFullPathName", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim strOldPath As Object = fldPath.GetValue(s)
+        Dim strFile As String = Path.Combine(tmp, s.strName & ".txt")
         If File.Exists(strFile) Then File.Delete(strFile)
-        Using m As New GfxModal(Nothing, DialogResult.Yes, DialogResult.Yes)
-            gfx.CreateInvoluteXYFile(FileType.Text, Nothing, False, "")
-        End Using
+        s.strPath = tmp
+        Try
+            Using m As New GfxModal(Nothing, DialogResult.Yes, DialogResult.Yes)
+                gfx.CreateInvoluteXYFile(FileType.Text, Nothing, False, "")
+            End Using
+        Finally
+            fldPath.SetValue(s, strOldPath)
+        End Try
         s.Recalculate = True
         Dim db() As Double = s.myDB(s.Material_Condition, False, True)
         Dim rows() As String = File.ReadAllLines(strFile)
@@ -130,90 +114,9 @@ Public Class GraphicsExportTests
             If lines(i - 1).Trim = "0" AndAlso {"LINE", "ARC", "CIRCLE"}.Contains(lines(i)) Then intCount += 1
         Next
         Assert.Equal(intExpected, intCount)
+        ' Between the header and trailer of Documents\HeaderDXF.txt and TrailerDXF.txt.
+        Assert.Equal("HEADER", lines(3))
         Assert.Equal("EOF", lines.Last(Function(l) l <> ""))
     End Sub
 
-    Private Shared Function LegacyFile(strProduct As String) As String
-        Dim rows(59) As String
-        For i As Integer = 0 To 59
-            rows(i) = """Line" & i & """, 0"
-        Next
-        rows(2) = """ProductType"", """ & strProduct & """"
-        rows(3) = """Type"", ""Pinion"""
-        rows(16) = """Internal"", ""Yes"""
-        rows(17) = """InternalOD"", ""0in"""
-        rows(21) = """Gear Number of Teeth"", 44"
-        rows(22) = """Pinion Number of Teeth"", 22"
-        Dim strFile As String = Path.Combine(tmp, "Legacy" & strProduct.Replace("/", "") & ".gtx")
-        File.WriteAllLines(strFile, rows)
-        Return strFile
-    End Function
-
-    <Fact>
-    Public Sub LegacySpurFileConvertsIntoTheSpurPair()
-        SpurScreen()
-        Dim blnOK As Boolean
-        Using New GfxModal(Nothing)
-            blnOK = DefaultGTX.OpenGearTraxFile(LegacyFile("Spur/Helical"))
-        End Using
-        Assert.True(blnOK)
-        Assert.Equal(22, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
-        Assert.Equal(44, CInt(DefaultGTX.objSpurGear2.intNumberOfTeeth))
-        Assert.Equal(Spur.ExternalInternalRack.Internal, DefaultGTX.objSpurGear2.External_Internal_Rack)
-        Assert.Equal(Spur.ExternalInternalRack.External, DefaultGTX.objSpurGear1.External_Internal_Rack)
-        DefaultGTX.objSpurGear2.External_Internal_Rack = Spur.ExternalInternalRack.External
-    End Sub
-
-    <Fact>
-    Public Sub LegacyFileOfAnotherKindIsRefused()
-        Dim intTeeth As Integer = DefaultGTX.objSpurGear1.intNumberOfTeeth
-        Using m As New GfxModal(Nothing, DialogResult.OK)
-            Assert.False(DefaultGTX.OpenGearTraxFile(LegacyFile("Bevel")))
-            Assert.Equal({"Only spur gear files can be converted."}, m.Texts.ToArray())
-        End Using
-        Assert.Equal(intTeeth, CInt(DefaultGTX.objSpurGear1.intNumberOfTeeth))
-    End Sub
-
-End Class
-
-''' <summary>
-''' Answers the modal windows the program opens during a test: each message box gets the next
-''' queued answer (Cancel when none is left) and its text is kept; a file dialog is given
-''' strFile and confirmed; any other modal form is closed.
-''' </summary>
-Friend Class GfxModal
-    Implements IDisposable
-
-    Public ReadOnly Texts As New List(Of String)
-    Private ReadOnly answers As Queue(Of DialogResult)
-    Private ReadOnly strFile As String
-    Private WithEvents tmr As New Timer With {.Interval = 100}
-
-    Public Sub New(strFile As String, ParamArray answers() As DialogResult)
-        Me.strFile = strFile
-        Me.answers = New Queue(Of DialogResult)(answers)
-        tmr.Start()
-    End Sub
-
-    Private Sub tmr_Tick(sender As Object, e As EventArgs) Handles tmr.Tick
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If Not f.Modal Then Continue For
-            Select Case f.GetType.Name
-                Case "MessageBoxForm"
-                    Texts.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                    f.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.Cancel)
-                Case "DialogForm"
-                    Dim lbl As Control = f.Controls.OfType(Of Label).First(Function(c) c.Text = "File name:")
-                    f.Controls.OfType(Of ComboBox).OrderBy(Function(c) Math.Abs(c.Top - lbl.Top)).First().Text = strFile
-                    f.Controls.OfType(Of Button).First(Function(c) c.Text = "Save" Or c.Text = "Open").PerformClick()
-                Case Else
-                    f.DialogResult = DialogResult.Cancel
-            End Select
-        Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        tmr.Stop()
-        tmr.Dispose()
-    End Sub
 End Class

@@ -11,27 +11,8 @@ Public Class MainWindowTests
     Private Shared ReadOnly f As Form1 = MainWindow()
     Private Shared ReadOnly tmp As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "gtx_form1_tests")).FullName
 
-    ''' <summary>
-    ''' Starts the program as GraphicsExportTests does (the registration dialog closed unanswered).
-    ''' Under the test host StartupPath has no Documents\Languages, so Form1_Load stops before aw();
-    ''' the drawn controls are then built with aw() as Form1_Load does.
-    ''' </summary>
     Private Shared Function MainWindow() As Form1
-        Dim gfx As frmGearTrax = Global.GearTrax.My.MyProject.Forms.frmGearTrax
-        If Not gfx.Visible Then
-            For Each a As AssemblyGTX In {DefaultGTX.objSpurAssy, DefaultGTX.objBevelAssy, DefaultGTX.objSprocketAssy, DefaultGTX.objGearBeltAssy,
-                    DefaultGTX.objPulleyAssy, DefaultGTX.objWormAssy, DefaultGTX.objSplineAssy, DefaultGTX.objCycloidalAssy, DefaultGTX.objEllipticalAssy}
-                a.colAssyPositions.Clear()
-                a.colAssyComponents.Clear()
-            Next
-            Default1.colGears.Clear()
-            AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception.ToString())
-            Using New GfxModal(Nothing)
-                gfx.Show()
-                Application.DoEvents()
-            End Using
-        End If
-        CreateControls.aw()
+        TestProgram.Start()
         Return Global.GearTrax.My.MyProject.Forms.Form1
     End Function
 
@@ -66,6 +47,10 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ClickOnTheOptionsTitleButtonReachesItsHandler()
         SpurScreen()
+        ' Without a licence the gate keeps the drawn surface and the menus disabled; the clicks
+        ' below are raised on PIX directly and reach the handlers behind it.
+        Assert.False(f.PIX.Enabled)
+        Assert.False(f.mnuFile.Enabled)
         Click(Module1.btnOptions.Left + 8, Module1.btnOptions.Top + 8)
         Assert.Same(Module1.btnOptions, Module1.objActiveControl)
         Assert.Equal(9S, DefaultGTX.tabGearTraxSelectedIndex)
@@ -121,9 +106,7 @@ Public Class MainWindowTests
         Dim strOld As String = DefaultGTX.objSpurAssy.strFullAssyName
         DefaultGTX.objSpurAssy.strFullAssyName = tmp.Replace("/", "\") & "\DataPair.gtx"
         Try
-            Using New GfxModal(Nothing)
-                f.CreateDataFile(DataFileType.CSV, DefaultGTX.objAPSpurGear2)
-            End Using
+            f.CreateDataFile(DataFileType.CSV, DefaultGTX.objAPSpurGear2)
         Finally
             DefaultGTX.objSpurAssy.strFullAssyName = strOld
         End Try

@@ -1,2 +1,89 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports GearTrax
+
 ' The program keeps its state in modules and default form instances, so the tests run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The program, started once for every test class that needs its windows.
+''' </summary>
+Friend Module TestProgram
+
+    ''' <summary>
+    ''' Starts the program as frmGearTrax.Main does: both windows open, Form1_Load builds the drawn
+    ''' controls, the default sets are built and drawn, and the registration dialog that opens
+    ''' without a licence is closed unanswered, so the licence gate stays shut. Under dotnet test
+    ''' StartupPath is the test host's folder, so the program's Documents folder (languages, DXF
+    ''' templates) is copied there first. Default sets that a test built before are taken out, so
+    ''' the start builds each one once. An error while the windows load is written out rather than
+    ''' ending the message loop.
+    ''' </summary>
+    Public Function Start() As frmGearTrax
+        Dim f As frmGearTrax = Global.GearTrax.My.MyProject.Forms.frmGearTrax
+        If f.Visible Then Return f
+        Dim strDocs As String = Path.Combine(Application.StartupPath, "Documents")
+        If Not Directory.Exists(strDocs) Then
+            Dim strSrc As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(Form1).Assembly.CodeBase).LocalPath), "Documents")
+            For Each strFile As String In Directory.GetFiles(strSrc, "*", SearchOption.AllDirectories)
+                Dim strTo As String = Path.Combine(strDocs, strFile.Substring(strSrc.Length + 1))
+                Directory.CreateDirectory(Path.GetDirectoryName(strTo))
+                File.Copy(strFile, strTo)
+            Next
+        End If
+        For Each a As AssemblyGTX In {DefaultGTX.objSpurAssy, DefaultGTX.objBevelAssy, DefaultGTX.objSprocketAssy, DefaultGTX.objGearBeltAssy,
+                DefaultGTX.objPulleyAssy, DefaultGTX.objWormAssy, DefaultGTX.objSplineAssy, DefaultGTX.objCycloidalAssy, DefaultGTX.objEllipticalAssy}
+            a.colAssyPositions.Clear()
+            a.colAssyComponents.Clear()
+        Next
+        Default1.colGears.Clear()
+        AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception.ToString())
+        Using New GfxModal(Nothing)
+            f.Show()
+            Application.DoEvents()
+        End Using
+        Return f
+    End Function
+End Module
+
+''' <summary>
+''' Answers the modal windows the program opens during a test: each message box gets the next
+''' queued answer (Cancel when none is left) and its text is kept; a file dialog is given
+''' strFile and confirmed; any other modal form is closed.
+''' </summary>
+Friend Class GfxModal
+    Implements IDisposable
+
+    Public ReadOnly Texts As New List(Of String)
+    Private ReadOnly answers As Queue(Of DialogResult)
+    Private ReadOnly strFile As String
+    Private WithEvents tmr As New Timer With {.Interval = 100}
+
+    Public Sub New(strFile As String, ParamArray answers() As DialogResult)
+        Me.strFile = strFile
+        Me.answers = New Queue(Of DialogResult)(answers)
+        tmr.Start()
+    End Sub
+
+    Private Sub tmr_Tick(sender As Object, e As EventArgs) Handles tmr.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not f.Modal Then Continue For
+            Select Case f.GetType.Name
+                Case "MessageBoxForm"
+                    Texts.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                    f.DialogResult = If(answers.Count > 0, answers.Dequeue(), DialogResult.Cancel)
+                Case "DialogForm"
+                    Dim lbl As Control = f.Controls.OfType(Of Label).First(Function(c) c.Text = "File name:")
+                    f.Controls.OfType(Of ComboBox).OrderBy(Function(c) Math.Abs(c.Top - lbl.Top)).First().Text = strFile
+                    f.Controls.OfType(Of Button).First(Function(c) c.Text = "Save" Or c.Text = "Open").PerformClick()
+                Case Else
+                    f.DialogResult = DialogResult.Cancel
+            End Select
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        tmr.Stop()
+        tmr.Dispose()
+    End Sub
+End Class
