@@ -6,8 +6,8 @@
 <Serializable()> Public Class PartFeaturesALL
     ''' <summary>
     ''' Front, Top and Right are the plane numbers 1, 2 and 3 that strPlane takes (the callers
-    ''' pass GetHashCode). ciPlane_Unknown is 5, the value frmCadEditModelsGTX passes as a number.
-    ''' The other planes are built by the routines themselves and passed as objects.
+    ''' pass GetHashCode). The other planes are built by the routines themselves and passed as
+    ''' objects.
     ''' </summary>
     Public Enum PlanesCI
         Origin
