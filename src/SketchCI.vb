@@ -1,17 +1,5 @@
 <Serializable()> Public Class SketchCI
     ''' <summary>
-    ''' The entity kinds of a sketch. Line is 1, the first item of the Entities Collection.
-    ''' </summary>
-    Public Enum EntityType
-        Line = 1
-        ArcByCSE
-        Circle
-        Ellipse
-        Rectangle
-        Spline
-    End Enum
-
-    ''' <summary>
     ''' Entities starts as Nothing, unlike the collections in GuideCurveSetCI, so a Collection must
     ''' be assigned before items are added.
     ''' </summary>

@@ -176,7 +176,7 @@ Partial Public Class frmCadEditModelsGTX
             Dim cltProfileLines As Collection
             Dim line As LineCI
             ' The first line of the revolve base sketch drives every dimension set below.
-            cltProfileLines = objPartCI.PartCAD(OneInstance:=False).SketchRevolveBase.SketchCI.Entities(SketchCI.EntityType.Line)
+            cltProfileLines = objPartCI.PartCAD(OneInstance:=False).SketchRevolveBase.SketchCI.Entities
 
             If blnLegacy = False Then
                 ' Abs keeps the side lengths positive when the line lies on negative X. With Xs =
