@@ -3,9 +3,6 @@ Imports System.Drawing.Drawing2D
 
 Module DrawRoutines
 
-  Private Const DegToRad As Double = Math.PI / 180
-  Private Const Deg2Rad As Double = DegToRad
-  Private Const Rpd As Double = DegToRad
 
   ''' <summary>
   ''' The Direction argument of DrawLine3dRev2: the sign its rotation is taken with.

@@ -16,6 +16,9 @@ Partial Module Formulas
    Public Const PIOVER180 As Double = Math.PI / 180
    Public Const RadConvert As Double = PIOVER180
    Public Const DEG_RAD As Double = PIOVER180
+   ''' <summary>The same factor under the names the drawing, gear and window code use.</summary>
+   Public Const DegToRad As Double = PIOVER180, Deg2Rad As Double = PIOVER180, Rpd As Double = PIOVER180, Radians As Double = PIOVER180
+   Public Const myRad As Double = PIOVER180, inRad As Double = PIOVER180, DegreesToRadians As Double = PIOVER180, radPerDeg As Double = PIOVER180
 #End Region
 #End Region
 #Region "Methods"

@@ -6,7 +6,6 @@ Imports GearTrax.DrawRoutines
 Partial Public Class GearBelt
     Inherits HubBore
 
-    Private Const myRad As Double = Math.PI / 180 'radians per degree
 
     ''' <summary>
     ''' Draws one pulley. The revolved body goes first, then the teeth, then the hub. Each belt

@@ -7,7 +7,6 @@ Imports System.Windows.Forms
 Partial Public Class Sprocket
     Inherits HubBore
 
-    Private Const inRad As Double = PI / 180 'radians per degree
 
     <System.ComponentModel.Browsable(False)> _
     Public Property h1() As Double

@@ -174,8 +174,6 @@ Partial Public Class Spur
     '=====================================================================================
     <System.NonSerialized> Private m_blnLockCenterDistance As Boolean
 
-    Private Const Radians As Double = Math.PI / 180
-    Private Const deg2rad As Double = Radians
 
     ''' <summary>
     ''' ExtractSimpleValue's Places argument: the number of decimals the entry is shown with.

@@ -17,7 +17,6 @@ Partial Public Class WormGearSet
     ' Custom coefficients, read only under Custom_Coefficients; worm counterparts of m_dblAddModCoef and m_dblBacklash.
     Private m_dblAddendumCoef As Double = 1, m_dblClearanceCoef As Double = 0.25, m_dblFilletCoef As Double = 0.3
     Private m_dblAddModCoefWorm As Double, m_dblBacklashWorm As Double
-    Private Const DegreesToRadians As Double = PI / 180, radPerDeg As Double = PI / 180
 #End Region
 #Region "Strings"
 #End Region

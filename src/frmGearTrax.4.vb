@@ -6,8 +6,6 @@ Partial Public Class frmGearTrax
 	Inherits System.Windows.Forms.Form
 
 #Region "Private Variables"
-    ' Radians per degree: sngMateCompensateAngle is in radians, the steps below in degrees.
-    Private Const RPD As Double = Math.PI / 180
 
 #End Region
 
