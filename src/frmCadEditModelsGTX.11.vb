@@ -175,19 +175,19 @@ Partial Public Class frmCadEditModelsGTX
         Try
             Dim cltProfileLines As Collection
             Dim line As LineCI
-            ' The first line of the revolve base sketch drives every dimension set below.
-            cltProfileLines = objPartCI.PartCAD(OneInstance:=False).SketchRevolveBase.SketchCI.Entities
+            ' The second line, the top edge at the outside radius, drives every dimension set below.
+            cltProfileLines = objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities
 
             If blnLegacy = False Then
                 ' Abs keeps the side lengths positive when the line lies on negative X. With Xs =
                 ' -0.5 and inch = 1, Side1 = 0.0127. OutsideRadius takes Ys without Abs.
-                objCadEditPart.Parameter("Side1@" & strSketchName).SystemValue = Math.Abs(cltProfileLines.Item(1).Xs * dblMetersToInches)
-                objCadEditPart.Parameter("Side2@" & strSketchName).SystemValue = Math.Abs(cltProfileLines.Item(1).Xe * dblMetersToInches)
-                objCadEditPart.Parameter("OutsideRadius@" & strSketchName).SystemValue = (cltProfileLines.Item(1).Ys * dblMetersToInches)
+                objCadEditPart.Parameter("Side1@" & strSketchName).SystemValue = Math.Abs(cltProfileLines.Item(2).Xs * dblMetersToInches)
+                objCadEditPart.Parameter("Side2@" & strSketchName).SystemValue = Math.Abs(cltProfileLines.Item(2).Xe * dblMetersToInches)
+                objCadEditPart.Parameter("OutsideRadius@" & strSketchName).SystemValue = (cltProfileLines.Item(2).Ys * dblMetersToInches)
             Else
                 Dim myDiameter As Object = objCadEditPart.Parameter("Major Diameter" & "@" & "Spline-BaseSketch")
                 ' Diameter is twice |Ys|. With Ys = 1.0 and inch = 1, it is 0.0508.
-                myDiameter.SystemValue = (Math.Abs(cltProfileLines.Item(1).Ys * dblMetersToInches) * 2)
+                myDiameter.SystemValue = (Math.Abs(cltProfileLines.Item(2).Ys * dblMetersToInches) * 2)
 
                 Dim strBaseFeatureName As String = objCadEditPart.CustomInfo("BaseFeatureName")
 

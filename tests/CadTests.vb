@@ -36,6 +36,8 @@ Public Class CadTests
     Private Shared Function EditDialog(objAssy As AssemblyGTX, S As Object, ap As AssyPosition) As frmCadEditModelsGTX
         Default1.objAssemblyGearTeq = objAssy
         RecalculateALL()
+        ' SOLIDWORKS opens a file once: the part an earlier test made under this name is closed first.
+        CadRoutines.CloseCadDoc(CadRoutines.GetCAD(), "EditTest.SLDPRT")
         Assert.True(CadRoutines.CreatePartInCad(S, ap, strDir & "EditTest.SLDPRT", 0))
         Dim f As New frmCadEditModelsGTX
         f.Show()
@@ -120,6 +122,18 @@ Public Class CadTests
             Assert.Equal("3.17500", Box(f, "txtBevelModuleRevised"))
             f.Close()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditExternalSpline_UpdateAllRewritesTheBlankRadius()
+        Using New GfxModal(Nothing)
+            Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objSplineAssy, DefaultGTX.objSplineEXT, DefaultGTX.objAPSplineEXT)
+            Type(f, "txtSplineEXTDiametralPitchRevised", "8")
+            CType(f.Controls.Find("btnUpdateAll", True)(0), Button).PerformClick()
+            f.Close()
+        End Using
+        ' 16 teeth at 8 diametral pitch: a major diameter of about 17 / 8 in.
+        Assert.Equal(17 / 8 / 2 * 0.0254, CadRoutines.GetCAD().ActiveDoc.Parameter("OutsideRadius@SketchRevolveSplineEXT").SystemValue, 4)
     End Sub
 
     <Fact>
