@@ -91,12 +91,17 @@ Public Class MainWindowTests
         Assert.True(f.Text1.Visible)
         Raise(f.Text1, "OnGotFocus", EventArgs.Empty)
         f.Text1.Text = "8"
-        Raise(f.Text1, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
-        ' 18 and 28 teeth at 8 diametral pitch: pitch diameters 2.25 and 3.5, centre distance 2.875.
-        Assert.Equal(2.25, DefaultGTX.objSpurGear1.dblPitchDiameter, 9)
-        Assert.Equal(3.5, DefaultGTX.objSpurGear2.dblPitchDiameter, 9)
-        Assert.Equal(2.875, DefaultGTX.objAPSpurGear2.dblCenterDistanceActual, 6)
-        Assert.False(f.Text1.Visible)
+        Try
+            Raise(f.Text1, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+            ' 18 and 28 teeth at 8 diametral pitch: pitch diameters 2.25 and 3.5, centre distance 2.875.
+            Assert.Equal(2.25, DefaultGTX.objSpurGear1.dblPitchDiameter, 9)
+            Assert.Equal(3.5, DefaultGTX.objSpurGear2.dblPitchDiameter, 9)
+            Assert.Equal(2.875, DefaultGTX.objAPSpurGear2.dblCenterDistanceActual, 6)
+            Assert.False(f.Text1.Visible)
+        Finally
+            DefaultGTX.objSpurGear1.Pitch_Diametral = "10"
+            Default1.RecalculateALL()
+        End Try
     End Sub
 
     <Fact>
