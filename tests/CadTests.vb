@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports GearTrax
 
@@ -72,10 +73,11 @@ Public Class CadTests
         Assert.Contains("  property Number of Teeth = 28", strPart)
         Assert.Matches("feature SketchToothSpurGear2 \[ProfileFeature\] on Front Plane\n    spline Spline1 .*\n    arc Arc1 ", strPart)
         Assert.Contains("feature PatternSpurGear2 [CirPattern] on ToothExtrudeCutSpurGear2, Axis1 28 instances", strPart)
-        ' The pair: the gear's axis at the centre distance (2.3 in) from the pinion's, and a gear mate.
+        ' The pair: the gear's axis at the centre distance from the pinion's, and a gear mate.
         Dim strAssembly As String = File.ReadAllText(LocalFile(strDir & strAssy & ".SLDASM"))
         Assert.Contains("component SpurGear1-1 = " & strDir & "SpurGear1.SLDPRT", strAssembly)
-        Assert.Contains("[MateDistance] on Axis1@SpurGear2-1, Right Plane align 0, distance 0.0584200", strAssembly)
+        Dim strDistance As String = Regex.Match(strAssembly, "\[MateDistance\] on Axis1@SpurGear2-1, Right Plane align 0, distance ([^,]+)").Groups(1).Value
+        Assert.Equal((g1.dblPitchDiameter + g2.dblPitchDiameter) / 2 * 0.0254, Val(strDistance), 6)
         Assert.Contains("[MateCoincident] on Front Plane@SpurGear2-1, Front Plane@SpurGear1-1", strAssembly)
         Assert.Contains("[MateGear] on Axis1@SpurGear2-1, Axis1@SpurGear1-1", strAssembly)
     End Sub
@@ -99,7 +101,7 @@ Public Class CadTests
         Using New GfxModal(Nothing)
             Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objSpurAssy, DefaultGTX.objSpurGear2, DefaultGTX.objAPSpurGear2)
             Type(f, "txtSpurDPnRevised", "12")
-            Assert.Equal("2.11667", Box(f, "txtSpurModuleNormalRevised"))
+            Assert.Equal(25.4 / 12, Val(Box(f, "txtSpurModuleNormalRevised")), 5)      ' shown to the decimal places of the options
             CType(f.Controls.Find("btnUpdateAll", True)(0), Button).PerformClick()
             f.Close()
         End Using
@@ -108,7 +110,7 @@ Public Class CadTests
         Assert.Equal(28 / 12 * 0.0254, swModel.Parameter("PitchDiameter@AuxiliarySketchSpurGear2").SystemValue, 9)
         Dim strValue As String = "", strResolved As String = ""
         swModel.ConfigurationManager.ActiveConfiguration.CustomPropertyManager.Get2("Diametral Pitch", strValue, strResolved)
-        Assert.Equal("12.00000", strValue)
+        Assert.Equal(12, Val(strValue))
     End Sub
 
     <Fact>
