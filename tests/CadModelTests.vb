@@ -9,6 +9,10 @@ Public Class CadModelTests
 
     Private Shared ReadOnly strDir As String = Path.GetTempPath()
 
+    Shared Sub New()
+        TestProgram.Start()
+    End Sub
+
     Private Shared Function NewSpur(intTeeth As Integer) As Spur
         Dim objSpur As New Spur("CadTestSpur") With {.Units = ciUnits.Inches}
         objSpur.intNumberOfTeeth = intTeeth
