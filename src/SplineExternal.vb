@@ -277,8 +277,8 @@ Partial Public Class SplineExternal
                     Case Else
                         MessageBox.Show("The value is not in the preferred series for DIN splines.", "GearTrax")
                 End Select
-                Dim intRefDia As Short = CShort(dblDINReferenceDiameter)
                 dblDiametralPitch = 25.4 / value2
+                Dim intRefDia As Short = CShort(dblDINReferenceDiameter)
                 dblAddModCoef = Formulas.dblDINShaftAddModCoef(value2, intRefDia, CShort(intNumberOfTeeth))
             End If
             dblDiametralPitch = 25.4 / value2
