@@ -1041,7 +1041,7 @@ Partial Public Class Form1
                                 List1.Visible = False
                                 Exit Sub
 
-                            Case "Series"
+                            Case "Chain_Series"
                                 Dim enumValue As Sprocket.Series =
                                     [Enum].Parse(GetType(Sprocket.Series), sender.text)
                                 pi.SetValue(obj, enumValue)

@@ -570,9 +570,9 @@ Partial Public Class frmGearTrax
                         ' first point of the unrotated tooth, which completes the outline.
                         DrawDxfArcByCSE(0, 0, intXe, intYe, dblOriginX, dblOriginY, "0", intLayers, writer)
                         intLayers = intLayers + 1
-                        ' Only external profiles get a bore or keyway. The internal branch draws
-                        ' its blank circle instead.
-                        If objCom.dblBore(objCom) > 0 Then
+                        ' Only external profiles of HubBore components get a bore or keyway; an
+                        ' external spline has none. The internal branch draws its blank circle instead.
+                        If TypeOf objCom Is HubBore AndAlso objCom.dblBore(objCom) > 0 Then
                             'Keyway Position
 
                             If objCom.Keyway = HubBore.BoreKeyway.Bore_only Then

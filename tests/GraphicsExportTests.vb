@@ -119,4 +119,19 @@ Public Class GraphicsExportTests
         Assert.Equal("EOF", lines.Last(Function(l) l <> ""))
     End Sub
 
+    <Fact>
+    Public Sub DxfOfTheExternalSplineIsWrittenWhole()
+        Dim s As SplineExternal = DefaultGTX.objSplineEXT
+        Dim strFile As String = Path.Combine(tmp, "SplineEXT.DXF")
+        If File.Exists(strFile) Then File.Delete(strFile)
+        Using m As New GfxModal(strFile, DialogResult.No)
+            gfx.CreateInvoluteXYFile(FileType.DXF, s, False, s.strName)
+            Assert.Contains(strFile & " was created.  Would you like to open the file in the default DXF program?", m.Texts)
+        End Using
+        ' The entities section is closed and the trailer follows it.
+        Dim lines() As String = File.ReadAllLines(strFile)
+        Assert.Contains("ENDSEC", lines)
+        Assert.Equal("EOF", lines.Last(Function(l) l <> ""))
+    End Sub
+
 End Class

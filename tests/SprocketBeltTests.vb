@@ -1,4 +1,6 @@
 Imports System.Drawing
+Imports System.Reflection
+Imports System.Windows.Forms
 
 ''' <summary>Sprocket, synchronous-belt pulley and V-belt pulley: values, rules and drawing (issue 7, issue 3 slips).</summary>
 Public Class SprocketBeltTests
@@ -68,6 +70,40 @@ Public Class SprocketBeltTests
         s.Chain_Number = Sprocket.ChainNumber.ANSI_60__ISO_12A_Chain
         Dim n = s.Number_of_Strands
         Assert.Equal("", s.strWarnings(49))
+    End Sub
+
+    ''' <summary>A click on a drawn combo of the main window (move, press, release on PIX), then
+    ''' a click on strItem in the list it drops down.</summary>
+    Private Shared Sub Pick(f As Form1, cbo As ComboBoxKC, strItem As String)
+        For Each strOn As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            GetType(Control).GetMethod(strOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.PIX, New Object() {New MouseEventArgs(MouseButtons.Left, 1, cbo.Left + 10, cbo.Top + 5, 0)})
+        Next
+        f.List1.SelectedIndex = f.List1.FindStringExact(strItem)
+    End Sub
+
+    <Fact>
+    Public Sub PickingHeavySeriesInTheComboReachesTheSprocket()
+        TestProgram.Start()
+        Dim f As Form1 = Global.GearTrax.My.MyProject.Forms.Form1
+        Dim s As Sprocket = DefaultGTX.objSprocket01
+        Dim cbo As ComboBoxKC = Module1.colControlsSprocket.OfType(Of ComboBoxKC).First(Function(c) c.PropertyName = "Chain_Series")
+        Dim intChain As Sprocket.ChainNumber = s.Chain_Number
+        Pick(f, Module1.cboGearTraxTabs, "Sprockets")
+        Try
+            s.Chain_Number = Sprocket.ChainNumber.ANSI_60__ISO_12A_Chain
+            s.Number_of_Strands = 2
+            Pick(f, cbo, "Heavy_Series")
+            Assert.Equal(Sprocket.Series.Heavy_Series, s.Chain_Series)
+            Assert.Equal("Heavy_Series", cbo.Text)
+            ' ANSI 60 heavy series: the second strand sits 1.028 in over instead of 0.897 in.
+            Assert.Equal(1.028 * s.Inch + s.dblSprocketWidth, s.dblSprocketWidthTotal, 4)
+            Assert.False(f.List1.Visible)
+        Finally
+            s.Chain_Series = Sprocket.Series.Standard_Series
+            s.Number_of_Strands = 1
+            s.Chain_Number = intChain
+            Pick(f, Module1.cboGearTraxTabs, "Spur_Helical")
+        End Try
     End Sub
 
     <Fact>
