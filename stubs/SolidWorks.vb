@@ -2,7 +2,8 @@
 ' namespaces). It is not a CAD system: it keeps what the calls create (documents from templates,
 ' sketches and their entities, features, planes, dimensions, configurations, custom properties,
 ' components and mates), selects by name, and saving a document writes a readable text listing of
-' what it holds. CreateObject("SldWorks.Application") reaches the class SldWorks through its ProgId.
+' what it holds. CreateObject("SldWorks.Application") reaches the class SldWorks through its ProgId;
+' the ProgIds of CAMWorks and SolidCAM 2017 to 2024 reach the same stand-in.
 Imports System.IO
 Imports System.Runtime.InteropServices
 
@@ -128,6 +129,17 @@ Namespace SldWorks
     Public Class SldWorks2024
         Inherits SldWorks
     End Class
+
+    ''' <summary>CAMWorks and SolidCAM, CAD/CAM systems built on SOLIDWORKS: the program drives them as SOLIDWORKS.</summary>
+    <ProgId("CAMWorksSolids.Application"), ComVisible(True)> Public Class CAMWorks : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2017.Application"), ComVisible(True)> Public Class SolidCAM2017 : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2018.Application"), ComVisible(True)> Public Class SolidCAM2018 : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2019.Application"), ComVisible(True)> Public Class SolidCAM2019 : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2020.Application"), ComVisible(True)> Public Class SolidCAM2020 : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2021.Application"), ComVisible(True)> Public Class SolidCAM2021 : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2022.Application"), ComVisible(True)> Public Class SolidCAM2022 : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2023.Application"), ComVisible(True)> Public Class SolidCAM2023 : Inherits SldWorks : End Class
+    <ProgId("SolidCAMCAD2024.Application"), ComVisible(True)> Public Class SolidCAM2024 : Inherits SldWorks : End Class
 
     Public Class DocumentSpecification
         Public Property FileName As String

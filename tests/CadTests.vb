@@ -83,17 +83,21 @@ Public Class CadTests
     End Sub
 
     <Fact>
-    Public Sub CreateInCad_WithNoCadToStart_SaysSoAndMakesNothing()
+    Public Sub SpurGear_CreatedWithCAMWorksChosen_ListsItsToothPattern()
+        Dim enmWas As Options.SWVersion = Default1.objOptions.CAD_Version
+        File.Delete(LocalFile(strDir & "CAMWorks.SLDPRT"))
         Using m As New GfxModal(Nothing)
+            Default1.objAssemblyGearTeq = DefaultGTX.objSpurAssy
+            RecalculateALL()
             Default1.objOptions.CAD_Version = Options.SWVersion.CAMWorks
             Try
-                Assert.False(CadRoutines.CreatePartInCad(DefaultGTX.objSpurGear1, DefaultGTX.objAPSpurGear1, strDir & "NoCad.SLDPRT", 0))
+                Assert.True(CadRoutines.CreatePartInCad(DefaultGTX.objSpurGear2, DefaultGTX.objAPSpurGear2, strDir & "CAMWorks.SLDPRT", 0))
             Finally
-                Default1.objOptions.CAD_Version = Options.SWVersion.Last_Session
+                Default1.objOptions.CAD_Version = enmWas
             End Try
-            Assert.Equal({"Could not start CAMWorks.", "CAMWorks was not started. See the options to select a different SOLIDWORKS version."}, m.Texts)
+            Assert.Empty(m.Texts)
         End Using
-        Assert.False(File.Exists(LocalFile(strDir & "NoCad.SLDPRT")))
+        Assert.Contains("feature PatternSpurGear2 [CirPattern] on ToothExtrudeCutSpurGear2, Axis1 28 instances", File.ReadAllText(LocalFile(strDir & "CAMWorks.SLDPRT")))
     End Sub
 
     <Fact>

@@ -1,3 +1,4 @@
+Imports Microsoft.Win32
 Imports System.Runtime.Serialization
 Imports System.Runtime.Serialization.Formatters.Soap
 Imports GearTrax
@@ -49,6 +50,23 @@ Public Class RegistrationTests
         Finally
             Default1.objRegistration.Licensing = Registration.SerialNumberType.Please_Select
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ComputerIdIsMadeFromTheWindowsProductId()
+        Dim strKey As String = "SOFTWARE\Microsoft\Windows NT\CurrentVersion"
+        Dim f As New frmRegistration
+        f.Show()
+        Registry.LocalMachine.CreateSubKey(strKey).SetValue("ProductId", "00330-80000-00000-AA478")
+        Try
+            f.cboSerialNumberType.SelectedItem = Registration.SerialNumberType.Create_an_ID_for_this_computer
+        Finally
+            Registry.LocalMachine.OpenSubKey(strKey, True).DeleteValue("ProductId")
+            Default1.objRegistration.Licensing = Registration.SerialNumberType.Please_Select
+        End Try
+        Assert.Equal("5151 5656 5255 6565", f.txtGeneratedSerialNumber.Text)
+        Assert.False(f.OK_to_Run())
+        f.Close()
     End Sub
 
 End Class
