@@ -376,11 +376,12 @@ Partial Public Class Form1
                 For Each o As Object In col
                     ' The window frame is drawn over everything but takes no clicks.
                     If o.Visible AndAlso o.Enabled AndAlso Not TypeOf o Is FormFrameKC AndAlso Not (o.VisibleEnabledOnExpandedOnly AndAlso Not IsExpanded) AndAlso Not (o.VisibleEnabledOnRetractedOnly AndAlso IsExpanded) Then
-                        ' A tab strip is drawn from 32 px left of its Left; a few buttons size by Square.
+                        ' A tab strip is drawn from 32 px left of its Left; a few buttons size by Square;
+                        ' a label has no size of its own and is hit on the box its last Draw measured.
                         Dim intL As Integer = o.Left - If(TypeOf o Is TabsKC, 32, 0)
                         Dim intW As Integer = o.Width + If(TypeOf o Is TabsKC, 24, 0)
                         If intW = 0 AndAlso o.GetType.GetProperty("Square") IsNot Nothing Then intW = o.Square
-                        If e.X >= intL AndAlso e.X <= intL + intW AndAlso e.Y >= o.Top AndAlso e.Y <= o.Top + o.Height Then objHit = o
+                        If If(TypeOf o Is LabelKC, o.DrawnBox.Contains(e.X, e.Y), e.X >= intL AndAlso e.X <= intL + intW AndAlso e.Y >= o.Top AndAlso e.Y <= o.Top + o.Height) Then objHit = o
                     End If
                 Next
             Next

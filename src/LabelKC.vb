@@ -15,6 +15,8 @@ Public Class LabelKC
     Private m_strProperty As String
 #End Region
 
+    ''' <summary>The box the last Draw put the text in; a click on PIX hits the label there.</summary>
+    Public DrawnBox As RectangleF
 
     Public Sub Draw(ByVal GFX As System.Drawing.Graphics)
 
@@ -36,6 +38,7 @@ Public Class LabelKC
                 Using f As New Font(objOptions.Style.FontLabel.FontFamily, objOptions.Style.FontLabel.Size, objOptions.Style.FontLabel.Style, GraphicsUnit.Pixel)
                     Using brush As New SolidBrush(objOptions.Style.Color_Font_TypicalLabel)
                         GFX.DrawString(Text, f, brush, Me.Left, Me.Top, sf)
+                        DrawnBox = New RectangleF(New PointF(Me.Left, Me.Top), GFX.MeasureString(Text, f))
                     End Using
                 End Using
 
@@ -51,6 +54,7 @@ Public Class LabelKC
                     Using brush As New SolidBrush(objOptions.Style.Color_Font_TypicalLabel)
                         'with a screen index coordinate
                         GFX.DrawString(Text, f, brush, Me.Left - intOffset, Me.Top, sf)
+                        DrawnBox = New RectangleF(Me.Left - intOffset, Me.Top, objSize.Width, objSize.Height)
                     End Using
 
                 End Using
@@ -69,6 +73,7 @@ Public Class LabelKC
                             ' so the text starts at Left-60.
                             Dim intOffset As Int16 = objSize.Width / 2
                             GFX.DrawString(Text, f, brush, Me.Left - intOffset, Me.Top, sf)
+                            DrawnBox = New RectangleF(Me.Left - intOffset, Me.Top, objSize.Width, objSize.Height)
                         End Using
 
                     Else
@@ -79,6 +84,7 @@ Public Class LabelKC
                             ' This branch draws without the StringFormat used by the other
                             ' branches.
                             GFX.DrawString(Text, f, brush, Me.Left - intOffset, Me.Top)
+                            DrawnBox = New RectangleF(Me.Left - intOffset, Me.Top, objSize.Width, objSize.Height)
                         End Using
 
                     End If

@@ -128,6 +128,11 @@ Partial Public Class frmGearTrax
     End Sub
 
     Private Sub frmGearTrax_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Under Mono a change of ShowInTaskbar (picScreen_Paint sets it from the tether option)
+        ' makes the window anew and raises Load again; the start below runs once.
+        Static blnLoaded As Boolean
+        If blnLoaded Then Exit Sub
+        blnLoaded = True
         Dim starr As String()
         Form1.Show()
         ' Making picScreen its parent places picScreen2 over picScreen, with coordinates relative

@@ -122,4 +122,55 @@ Public Class MainWindowTests
         Assert.StartsWith("1.8", DefaultGTX.objSpurGear1.Diameter_Pitch)
     End Sub
 
+    <Fact>
+    Public Sub WithLabelEditTickedAClickOnAnOptionsLabelRenamesIt()
+        SpurScreen()
+        Click(Module1.btnOptions.Left + 8, Module1.btnOptions.Top + 8)
+        Click(Module1.chkEnableLabelEdit.Left + 4, Module1.chkEnableLabelEdit.Top + 4)
+        Dim lbl As LabelKC = Module1.colControlsOptions.OfType(Of LabelKC).First(Function(l) l.PropertyName = "Language_Selector")
+        Dim strOld As String = objOptions.Language.Language_Selector
+        Try
+            ' A click in the middle of the drawn text, not on the label's top-left pixel.
+            Click(lbl.Left + 30, lbl.Top + 6)
+            Assert.Same(lbl, Module1.objActiveControl)
+            Assert.True(f.Text1.Visible)
+            Raise(f.Text1, "OnGotFocus", EventArgs.Empty)
+            f.Text1.Text = "Sprache"
+            Raise(f.Text1, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+            Assert.Equal("Sprache", objOptions.Language.Language_Selector)
+            Assert.Equal("Sprache", lbl.Text)
+        Finally
+            objOptions.Language.Language_Selector = strOld
+            f.ResetLabelTextALL()
+            Click(Module1.chkEnableLabelEdit.Left + 4, Module1.chkEnableLabelEdit.Top + 4)
+            Click(Module1.btnOptions.Left + 8, Module1.btnOptions.Top + 8)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClickOnTheTetherButtonUntethersAndRetethersTheGraphicsWindowInTheSameSession()
+        SpurScreen()
+        Dim g As frmGearTrax = TestProgram.Start()
+        DefaultGTX.objSpurGear1.intNumberOfTeeth = 19
+        Try
+            ' The button is drawn only with PRO on but takes the click at its place; the paint that
+            ' follows changes ShowInTaskbar, for which Mono makes the graphics window anew.
+            For Each blnTethered As Boolean In {False, True}
+                Using New GfxModal(Nothing)
+                    Click(Module1.btnTether.Left + 4, Module1.btnTether.Top + 4)
+                    g.picScreen.Refresh()
+                    Application.DoEvents()
+                End Using
+                Assert.Equal(blnTethered, objOptions.Tether_Graphics_Form)
+                Assert.Equal(Not blnTethered, g.ShowInTaskbar)
+                ' A second start would have put back the 18 teeth and added the pair again.
+                Assert.Equal(19, DefaultGTX.objSpurGear1.intNumberOfTeeth)
+                Assert.Equal(2, DefaultGTX.objSpurAssy.colAssyPositions.Count)
+            Next
+            Assert.Equal(f.Top + f.Height, g.Top)
+        Finally
+            DefaultGTX.objSpurGear1.intNumberOfTeeth = 18
+        End Try
+    End Sub
+
 End Class

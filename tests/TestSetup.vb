@@ -38,6 +38,10 @@ Friend Module TestProgram
         Next
         Default1.colGears.Clear()
         AddHandler Application.ThreadException, Sub(o, e) Console.WriteLine(e.Exception.ToString())
+        ' With the gate shut, the pointer leaving Form1 closes the program (frmMain_MouseLeave); the
+        ' pointer waits in a corner that no window covers, so no window made, moved or closed puts
+        ' the pointer into Form1 or out of it.
+        Cursor.Position = New Drawing.Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
         Using New GfxModal(Nothing)
             f.Show()
             Application.DoEvents()
