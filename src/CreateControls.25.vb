@@ -4,6 +4,7 @@ Partial Module CreateControls
         ' might add to that collection would be removed by the Clear.
         Call CreateControlsSpurCAD()
         Call CreateControlsSpurAnnotate()
+        Call CreateControlsSpurPlanet()
         Call CreateControlsSpurHub()
         Call CreateControlsSpurBalance()
         Call CreateControlsSpurInspect()
@@ -1529,8 +1530,8 @@ Partial Module CreateControls
 
         'Main Form Tabs
         Dim btnWidth As Short = 14
-        ' Tabs are 65 px tall and stack downward from Top 24. The six tabs get tops of 24, 89,
-        ' 154, 219, 284 and 349.
+        ' Tabs are 65 px tall and stack downward from Top 24. The seven tabs get tops of 24, 89,
+        ' 154, 219, 284, 349 and 414.
         Dim btnHeight As Short = 65
         Dim btnLeft As Short = 18
         Dim btnTop As Short = 24
@@ -1633,9 +1634,21 @@ Partial Module CreateControls
             .VisibleEnabledOnRetractedOnly = False
             .Alignment = StringFormatFlags.DirectionVertical
         End With
-        ' Leaves btnTop at 414, the bottom of the last tab, which is where a further tab would
-        ' start.
         btnTop += btnHeight
+        colControlsSpur.Add(btnPlanetSpur)
+        With btnPlanetSpur
+            .Left = CShort(Form1.Width - btnLeft)
+            .Top = btnTop
+            .Width = btnWidth
+            .Height = btnHeight
+            .Text = objOptions.Language.Planetary.ToString
+            .PropertyName = "Planetary"
+            .Components.Add(objFormControls)
+            .UniqueName = "SpurPlanet"
+            .FontStyle = FontStyle.Regular
+            .VisibleEnabledOnRetractedOnly = False
+            .Alignment = StringFormatFlags.DirectionVertical
+        End With
 
         'MUST be initialized AFTER ALL controls are created
         For Each ctrl In colControlsSpur

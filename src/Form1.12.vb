@@ -132,6 +132,21 @@ Partial Public Class Form1
                     End If
                     ShiftControlsLeft(colControlsSpur, False)
                 End If
+            Case "SpurPlanet"
+                If btnLastExpansionButtonPushed = mySB.UniqueName Then
+                    btnLastExpansionButtonPushed = "nothing"
+                    colExpandedCollection.Clear()
+                    Me.IsExpanded = False
+                    Me.Width = intFormWidthStandard(0)
+                    ShiftControlsLeft(colControlsSpur, True)
+                Else
+                    Me.Width = intFormWidthStandard(2)
+                    btnSideRetractor.Left = intFormWidthStandard(1) - 40
+                    blnSpurActivePlanet = True
+                    colExpandedCollection = CopyCollection(colSpurExpPlanet)
+                    Me.IsExpanded = True
+                    ShiftControlsLeft(colControlsSpur, False)
+                End If
             Case "SpurHub"
                 If btnLastExpansionButtonPushed = mySB.UniqueName Then
                     btnLastExpansionButtonPushed = "nothing"
@@ -898,10 +913,10 @@ Partial Public Class Form1
                 SaveOptionsGTX()
         End Select
 
-        ' Several cases open a panel without recording the button name themselves: Spur CAD, hub,
-        ' balance, inspect, sizing and options, plus the sprocket, belt, pulley, worm, spline,
-        ' cycloidal and elliptical cases. They all depend on this step. When a case leaves
-        ' IsExpanded untouched, its earlier value decides whether this button is recorded.
+        ' Several cases open a panel without recording the button name themselves: Spur CAD,
+        ' planetary, hub, balance, inspect, sizing and options, plus the sprocket, belt, pulley,
+        ' worm, spline, cycloidal and elliptical cases. They all depend on this step. When a case
+        ' leaves IsExpanded untouched, its earlier value decides whether this button is recorded.
         If IsExpanded Then
             btnLastExpansionButtonPushed = mySB.UniqueName
         End If

@@ -122,4 +122,45 @@ Public Class MainWindowTests
         Assert.StartsWith("1.8", DefaultGTX.objSpurGear1.Diameter_Pitch)
     End Sub
 
+    <Fact>
+    Public Sub PlanetSideTabOpensThePanelAndItsSetUpGivesTheFiguresRatio()
+        SpurScreen()
+        Dim a As AssemblyGTX = DefaultGTX.objSpurAssy
+        Dim aps() As Object = a.colAssyPositions.Cast(Of Object).ToArray(), gears() As Object = Default1.colGears.Cast(Of Object).ToArray()
+        Dim types() As Spur.GearType = {DefaultGTX.objSpurGear1.Gear_Type, DefaultGTX.objSpurGear2.Gear_Type, DefaultGTX.objAPSpurGear1.GearType, DefaultGTX.objAPSpurGear2.GearType}
+        Click(Module1.btnPlanetSpur.Left + 5, Module1.btnPlanetSpur.Top + 10)
+        Try
+            Assert.True(f.IsExpanded)
+            Assert.Contains(Module1.nudSun, Module1.colExpandedCollection.Cast(Of Object))
+            ' The figure chooser steps up on its right quarter and down on its left: 5, 6, 5.
+            Dim pic As PictureIndexerKC = Module1.colExpandedCollection.OfType(Of PictureIndexerKC).First()
+            Click(pic.Left + pic.Width - 10, pic.Top + 100)
+            Assert.Equal("1:1.193", Module1.objPlanetarySetup.Ratio)
+            Click(pic.Left + 10, pic.Top + 100)
+            Click(Module1.radSun.Left + 5, Module1.radSun.Top + 5)
+            Assert.True(Module1.objPlanetarySetup.blnSun)
+            ' OK runs the set-up only with PRO on, which the licence gate keeps off: it is run here
+            ' directly, as OK would.
+            Module1.objPlanetarySetup.SetUpPlanetary()
+            Assert.Equal(Options.PlanetMode.Figure_5, a.Mode_Planet)
+            Assert.Equal(3, a.intPlanets)
+            Assert.Equal({26, 31, 17, 74}, {DefaultGTX.objSpurGear1, DefaultGTX.objSpurGear2, DefaultGTX.objSpurGear3, DefaultGTX.objSpurGear4}.Select(Function(s) s.intNumberOfTeeth))
+            ' Figure 5: 1 + ring * planet 1 / (planet 2 * sun).
+            Assert.Equal(1 + 74 * 31 / (17 * 26), a.dblPlanetRatio, 9)
+            Assert.Equal("1:6.190", Module1.objPlanetarySetup.Ratio)
+        Finally
+            Click(Module1.radRing.Left + 5, Module1.radRing.Top + 5)
+            Click(Module1.btnPlanetSpur.Left + 5, Module1.btnPlanetSpur.Top + 10)
+            a.Spur_Gear_Mode = SpurGearMode.External_Set
+            a.colAssyPositions.Clear()
+            Default1.colGears.Clear()
+            For Each o As Object In aps : a.colAssyPositions.Add(o) : Next
+            For Each o As Object In gears : Default1.colGears.Add(o) : Next
+            DefaultGTX.objSpurGear1.Gear_Type = types(0) : DefaultGTX.objSpurGear2.Gear_Type = types(1)
+            DefaultGTX.objAPSpurGear1.GearType = types(2) : DefaultGTX.objAPSpurGear2.GearType = types(3)
+            DefaultGTX.objAPSpurGear1.blnBelongsToPlanetSet = False : DefaultGTX.objAPSpurGear2.blnBelongsToPlanetSet = False
+        End Try
+        Assert.False(f.IsExpanded)
+    End Sub
+
 End Class
