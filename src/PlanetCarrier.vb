@@ -36,6 +36,18 @@ Public Class PlanetCarrier
         End Set
     End Property
 
+    ''' <summary>
+    ''' Pitch circle of the planet pins: twice planet 1's center distance, 0 without a planet 1.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property dblPitchDiameter As Double
+        Get
+            Dim apPlanet As AssyPosition = objAssemblyGearTeq.apPlanet_1
+            If apPlanet Is Nothing Then Return 0
+            Return 2 * apPlanet.dblCenterDistanceActual
+        End Get
+    End Property
+
     <Browsable(False)>
     Public Property dblCarrierThickness As Double
         Get
@@ -58,14 +70,16 @@ Public Class PlanetCarrier
     End Property
 
     ''' <summary>
-    ''' Draws the plate at the carrier position, turned by its compensate angle plus Rotation: both
-    ''' faces, the plate center and, for each planet, its center and a hole of the planet bore.
+    ''' Draws the plate at the carrier position, turned with planet 1 plus Rotation: both faces, the
+    ''' plate center and, for each planet, its center and a hole of the planet bore.
     ''' </summary>
     Public Shared Sub RevolveCarrier(ByVal objAssy As AssemblyGTX, ByVal myAP As AssyPosition, ByVal objPC As PlanetCarrier, ByVal mInstance As Integer, ByVal G As Graphics, ByVal myPen As Pen, ByVal sngEW As Single, ByVal sngNS As Single, ByVal Rotation As Single, ByVal Scale As Single)
         Dim point1 As PointF() = Nothing
         Dim sngScale As Single = Scale / objPC.Inch
         Dim apPlanet As AssyPosition = objAssy.apPlanet_1
-        Dim dblAngle As Double = myAP.sngMateCompensateAngle + Rotation
+        ' The carrier angle places planet 1 (AssemblyGTX.SetPlanetaryAPs) with a sign that differs
+        ' by figure, so the plate takes its angle from where planet 1's center stands.
+        Dim dblAngle As Double = If(apPlanet Is Nothing, 0, Math.Atan2(apPlanet.dblY - myAP.dblY, apPlanet.dblX - myAP.dblX)) + Rotation
         Dim dblFaces() As Double = {objPC.dblCarrierThickness / 2, -objPC.dblCarrierThickness / 2}
 
         For Each dblZ As Double In dblFaces

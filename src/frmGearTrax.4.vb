@@ -140,6 +140,8 @@ Partial Public Class frmGearTrax
                         objGear = colGears.Item(1)
                         .sngMateCompensateAngle += (((100 / objGear.intNumberOfTeeth) / lngSpeed) * RPD)
                 End Select
+                ' The other members of a planet set follow the stepped carrier, sun or ring.
+                objAssemblyGearTeq.SetPlanetaryAPs()
             Else
                 objGear = colGears.Item(1)
                 .sngMateCompensateAngle += (((360 / objGear.intNumberOfTeeth) / lngSpeed) * RPD)

@@ -199,7 +199,17 @@ Public Class MainWindowTests
             ' Figure 5: 1 + ring * planet 1 / (planet 2 * sun).
             Assert.Equal(1 + 74 * 31 / (17 * 26), a.dblPlanetRatio, 9)
             Assert.Equal("1:6.190", Module1.objPlanetarySetup.Ratio)
+            ' The graphics window fits the set, then a drive step turns the carrier: planet 1 goes
+            ' round with it and the sun turns the ratio times as far (the ring is held).
+            For Each b As ToolBarButtonsKC In {ToolBarButtonsKC.Zoom_to_Fit, ToolBarButtonsKC.Step_Forward}
+                GetType(frmGearTrax).GetMethod("ToolBarAction", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TestProgram.Start(), New Object() {b})
+            Next
+            Dim sngCarrier As Single = DefaultGTX.objAPPlanetCarrier.sngMateCompensateAngle
+            Assert.NotEqual(0.0F, sngCarrier)
+            Assert.Equal(-sngCarrier, Math.Atan2(DefaultGTX.objAPSpurGear2.dblY, DefaultGTX.objAPSpurGear2.dblX), 4)
+            Assert.Equal(-sngCarrier * a.dblPlanetRatio, DefaultGTX.objAPSpurGear1.sngMateCompensateAngle, 4)
         Finally
+            DefaultGTX.objAPSpurGear2.sngMateAngle = 0
             Click(Module1.radRing.Left + 5, Module1.radRing.Top + 5)
             Click(Module1.btnPlanetSpur.Left + 5, Module1.btnPlanetSpur.Top + 10)
             a.Spur_Gear_Mode = SpurGearMode.External_Set
