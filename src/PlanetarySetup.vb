@@ -349,6 +349,8 @@ Public Class PlanetarySetup
         End With
         cboSpurGearMode.Components.Clear()
         cboSpurGearMode.Components.Add(objAssemblyGearTeq)
+        ' The members start in mesh at the carrier's present angle.
+        objAssemblyGearTeq.SetPlanetaryAPs()
         UpdateTABs()
         Form1.ResetValuesAll()
     End Sub
