@@ -94,19 +94,13 @@ Public Class GraphicsExportTests
     Public Sub DxfOfThePinionHasOneEntityPerSegmentArcAndBore()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
-        Dim strFile As String = Path.Combine(tmp, "Pinion.DXF")
-        If File.Exists(strFile) Then File.Delete(strFile)
-        Using m As New GfxModal(strFile, DialogResult.No)
-            gfx.CreateInvoluteXYFile(FileType.DXF, s, False, s.strName)
-            Assert.Contains(strFile & " was created.  Would you like to open the file in the default DXF program?", m.Texts)
-        End Using
+        Dim lines() As String = DxfLines(s, "Pinion.DXF")
         s.Recalculate = True
         Dim intPoints As Integer = s.myDB(s.Material_Condition, False, True).Length \ 2
         ' Each tooth: two lines per step of two points; an arc joins each tooth to the next and
         ' one closes the outline; the bore is a circle, or an arc and three lines with a keyway.
         Dim intExpected As Integer = s.intNumberOfTeeth * 2 * ((intPoints - 3) \ 2 + 1) + s.intNumberOfTeeth
         If s.dblBore(s) > 0 Then intExpected += If(s.Keyway = HubBore.BoreKeyway.Bore_only, 1, 4)
-        Dim lines() As String = File.ReadAllLines(strFile)
         Dim intStart As Integer = Array.IndexOf(lines, "ENTITIES")
         Dim intEnd As Integer = Array.IndexOf(lines, "ENDSEC", intStart)
         Dim intCount As Integer = 0
@@ -119,17 +113,21 @@ Public Class GraphicsExportTests
         Assert.Equal("EOF", lines.Last(Function(l) l <> ""))
     End Sub
 
-    <Fact>
-    Public Sub DxfOfTheExternalSplineIsWrittenWhole()
-        Dim s As SplineExternal = DefaultGTX.objSplineEXT
-        Dim strFile As String = Path.Combine(tmp, "SplineEXT.DXF")
+    ''' <summary>The DXF of a component written through the graphics window, its offer to open it declined.</summary>
+    Private Function DxfLines(objCom As Object, strName As String) As String()
+        Dim strFile As String = Path.Combine(tmp, strName)
         If File.Exists(strFile) Then File.Delete(strFile)
         Using m As New GfxModal(strFile, DialogResult.No)
-            gfx.CreateInvoluteXYFile(FileType.DXF, s, False, s.strName)
+            gfx.CreateInvoluteXYFile(FileType.DXF, objCom, False, objCom.strName)
             Assert.Contains(strFile & " was created.  Would you like to open the file in the default DXF program?", m.Texts)
         End Using
+        Return File.ReadAllLines(strFile)
+    End Function
+
+    <Fact>
+    Public Sub DxfOfTheExternalSplineIsWrittenWhole()
         ' The entities section is closed and the trailer follows it.
-        Dim lines() As String = File.ReadAllLines(strFile)
+        Dim lines() As String = DxfLines(DefaultGTX.objSplineEXT, "SplineEXT.DXF")
         Assert.Contains("ENDSEC", lines)
         Assert.Equal("EOF", lines.Last(Function(l) l <> ""))
     End Sub

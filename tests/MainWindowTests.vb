@@ -33,17 +33,6 @@ Public Class MainWindowTests
         DefaultGTX.objSpurGear2.intNumberOfTeeth = 28
     End Sub
 
-    Private Shared Sub Raise(c As Control, strOn As String, e As EventArgs)
-        GetType(Control).GetMethod(strOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
-    End Sub
-
-    ''' <summary>A left click on PIX at (x, y): move there, press, release.</summary>
-    Private Shared Sub Click(x As Integer, y As Integer)
-        For Each strOn As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
-            Raise(f.PIX, strOn, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
-        Next
-    End Sub
-
     <Fact>
     Public Sub ClickOnTheOptionsTitleButtonReachesItsHandler()
         SpurScreen()

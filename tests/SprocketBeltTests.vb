@@ -1,6 +1,4 @@
 Imports System.Drawing
-Imports System.Reflection
-Imports System.Windows.Forms
 
 ''' <summary>Sprocket, synchronous-belt pulley and V-belt pulley: values, rules and drawing (issue 7, issue 3 slips).</summary>
 Public Class SprocketBeltTests
@@ -72,12 +70,9 @@ Public Class SprocketBeltTests
         Assert.Equal("", s.strWarnings(49))
     End Sub
 
-    ''' <summary>A click on a drawn combo of the main window (move, press, release on PIX), then
-    ''' a click on strItem in the list it drops down.</summary>
+    ''' <summary>A click on a drawn combo of the main window, then a click on strItem in the list it drops down.</summary>
     Private Shared Sub Pick(f As Form1, cbo As ComboBoxKC, strItem As String)
-        For Each strOn As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
-            GetType(Control).GetMethod(strOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.PIX, New Object() {New MouseEventArgs(MouseButtons.Left, 1, cbo.Left + 10, cbo.Top + 5, 0)})
-        Next
+        Click(cbo.Left + 10, cbo.Top + 5)
         f.List1.SelectedIndex = f.List1.FindStringExact(strItem)
     End Sub
 

@@ -48,6 +48,17 @@ Friend Module TestProgram
         End Using
         Return f
     End Function
+
+    Public Sub Raise(c As Control, strOn As String, e As EventArgs)
+        GetType(Control).GetMethod(strOn, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {e})
+    End Sub
+
+    ''' <summary>A left click on Form1's PIX at (x, y): move there, press, release.</summary>
+    Public Sub Click(x As Integer, y As Integer)
+        For Each strOn As String In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            Raise(Global.GearTrax.My.MyProject.Forms.Form1.PIX, strOn, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+        Next
+    End Sub
 End Module
 
 ''' <summary>
