@@ -321,7 +321,7 @@ Partial Module CreateControls
             .Text1 = "Cancel"
             .Components.Add(objPlanetarySetup)
             .PropertyName = "btnCancel"
-            .UniqueName = "btnSpurPlanetCamcel"
+            .UniqueName = "btnSpurPlanetCancel"
         End With
 
         top += newButtonTxt.Height + columnSpacingY

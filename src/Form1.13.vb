@@ -43,6 +43,7 @@ Partial Public Class Form1
                     End If
 
                 Case "btnSpurPlanetCancel"
+                    Retract()
 
                 Case "btnSpurLoadDefaultAnno"
                     Dim objX As Object

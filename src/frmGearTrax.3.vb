@@ -172,6 +172,7 @@ Partial Public Class frmGearTrax
         If Not Default1.objActivePosition Is Nothing Then
             Default1.objActivePosition.sngMateCompensateAngle = 0.0#
         End If
+        If objAssemblyGearTeq.Mode_Planet <> Options.PlanetMode.None Then objAssemblyGearTeq.SetPlanetaryAPs()
 
     End Sub
 

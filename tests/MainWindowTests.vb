@@ -189,8 +189,9 @@ Public Class MainWindowTests
             Assert.Equal(1 + 74 * 31 / (17 * 26), a.dblPlanetRatio, 9)
             Assert.Equal("1:6.190", Module1.objPlanetarySetup.Ratio)
             ' The graphics window fits the set, then a drive step turns the carrier: planet 1 goes
-            ' round with it and the sun turns the ratio times as far (the ring is held).
-            For Each b As ToolBarButtonsKC In {ToolBarButtonsKC.Zoom_to_Fit, ToolBarButtonsKC.Step_Forward}
+            ' round with it and the sun turns the ratio times as far (the ring is held); a second
+            ' fit leaves the set in mesh.
+            For Each b As ToolBarButtonsKC In {ToolBarButtonsKC.Zoom_to_Fit, ToolBarButtonsKC.Step_Forward, ToolBarButtonsKC.Zoom_to_Fit}
                 GetType(frmGearTrax).GetMethod("ToolBarAction", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TestProgram.Start(), New Object() {b})
             Next
             Dim sngCarrier As Single = DefaultGTX.objAPPlanetCarrier.sngMateCompensateAngle
@@ -211,6 +212,17 @@ Public Class MainWindowTests
             DefaultGTX.objAPSpurGear1.blnBelongsToPlanetSet = False : DefaultGTX.objAPSpurGear2.blnBelongsToPlanetSet = False
         End Try
         Assert.False(f.IsExpanded)
+    End Sub
+
+    <Fact>
+    Public Sub PlanetPanelsCancelClosesItAndSetsUpNothing()
+        SpurScreen()
+        Click(Module1.btnPlanetSpur.Left + 5, Module1.btnPlanetSpur.Top + 10)
+        Dim btn As ButtonTxtKC = Module1.colExpandedCollection.OfType(Of ButtonTxtKC).First(Function(b) b.PropertyName = "btnCancel")
+        Click(btn.Left + 5, btn.Top + 5)
+        Assert.False(f.IsExpanded)
+        Assert.Equal(Options.PlanetMode.None, DefaultGTX.objSpurAssy.Mode_Planet)
+        Assert.Equal({18, 28}, {DefaultGTX.objSpurGear1.intNumberOfTeeth, DefaultGTX.objSpurGear2.intNumberOfTeeth})
     End Sub
 
 End Class
