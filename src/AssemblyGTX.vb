@@ -817,10 +817,10 @@ Public Class AssemblyGTX
                     ' planet carrier case that is fixed is an output and driven by an external gear set
                     'fixed ring is driven by the driving gear set where planet1 is attached to planet carrier,
                     'planet 2 rotates with planet 1 meshing with sun gear is the driven.
-                    '1 + (T_Planet_2 * T_Sun) / (T_Planet_1 * T_Ring)
+                    '1 + (T_Planet_1 * T_Sun) / (T_Planet_2 * T_Ring)
                     If apRing Is Nothing Or apSun Is Nothing Or apPlanet_1 Is Nothing Or apPlanet_2 Is Nothing Then Return 0
 
-                    Return 1 + (apPlanet_2.objComponent.intNumberOfTeeth * apSun.objComponent.intNumberOfTeeth) / (apPlanet_1.objComponent.intNumberOfTeeth * apRing.objComponent.intNumberOfTeeth)
+                    Return 1 + (apPlanet_1.objComponent.intNumberOfTeeth * apSun.objComponent.intNumberOfTeeth) / (apPlanet_2.objComponent.intNumberOfTeeth * apRing.objComponent.intNumberOfTeeth)
 
                 Case Options.PlanetMode.Figure_9 ' ratio of assembly gearing
                     ' fixed sun, ring is driven, planet arm is follower
@@ -1224,7 +1224,7 @@ Public Class AssemblyGTX
                 dblSunMating = dblPlanetCarrierMating * (1.0 + (objSunGear.intNumberOfTeeth * objPlanet_2.intNumberOfTeeth) / (objPlanet.intNumberOfTeeth * objRingGear.intNumberOfTeeth))
                 ' A half ring tooth, scaled by the planet 1 to planet 2 tooth ratio.
                 dblRingGearMating = Math.PI / (objRingGear.intNumberOfTeeth * (objPlanet.intNumberOfTeeth / objPlanet_2.intNumberOfTeeth))
-                objRing.sngMateCompensateAngle = -(dblSunMating - dblRingGearMating + Math.PI / objRingGear.intNumberOfTeeth)
+                objRing.sngMateCompensateAngle = dblSunMating - dblRingGearMating + Math.PI / objRingGear.intNumberOfTeeth
                 objPlanet1.sngMateAngle = -apArm.sngMateCompensateAngle / (Math.PI / 180) 'modulation
                 objRing.sngMateAngle = -apArm.sngMateCompensateAngle / (Math.PI / 180) 'modulation
 
@@ -1281,7 +1281,7 @@ Public Class AssemblyGTX
                 ' An odd planet tooth count drops the scaled half-tooth offset on the ring.
                 If Not IsEven(objPlanet.intNumberOfTeeth) Then dblSunMating = 0
 
-                objRing.sngMateCompensateAngle = -(dblSunMating + Math.PI / objRingGear.intNumberOfTeeth)
+                objRing.sngMateCompensateAngle = dblSunMating + Math.PI / objRingGear.intNumberOfTeeth
 
                 objPlanet1.sngMateAngle = -apArm.sngMateCompensateAngle / (Math.PI / 180) 'modulation
                 objRing.sngMateAngle = -apArm.sngMateCompensateAngle / (Math.PI / 180) 'modulation
@@ -1317,7 +1317,7 @@ Public Class AssemblyGTX
                 ' This is the reciprocal of the Figure_8 gear ratio. The carrier angle follows
                 ' from the ring angle and is stored before the planets use it.
                 Dim dblPlanetMating As Double = 1 / (1 + (objPlanet.intNumberOfTeeth * objSunGear.intNumberOfTeeth / (objPlanet2Gear.intNumberOfTeeth * objRingGear.intNumberOfTeeth)))
-                dblPlanetCarrierMating = -objRing.sngMateCompensateAngle * dblPlanetMating
+                dblPlanetCarrierMating = objRing.sngMateCompensateAngle * dblPlanetMating
                 apArm.sngMateCompensateAngle = dblPlanetCarrierMating
                 dblPlanetCarrierMating = dblPlanetCarrierMating * (1.0 + objSunGear.intNumberOfTeeth / objPlanet2Gear.intNumberOfTeeth)
                 objPlanet1.sngMateCompensateAngle = -dblPlanetCarrierMating + Math.PI / objPlanet.intNumberOfTeeth
@@ -1367,7 +1367,7 @@ Public Class AssemblyGTX
                 objPlanet1.sngMateCompensateAngle = -apArm.sngMateCompensateAngle * (1 + objSunGear.intNumberOfTeeth / objPlanet.intNumberOfTeeth) + Math.PI / objPlanet.intNumberOfTeeth
                 objPlanet1.sngMateAngle = -apArm.sngMateCompensateAngle / (Math.PI / 180) 'modulation
 
-                objRing.sngMateCompensateAngle = -apArm.sngMateCompensateAngle * dblPlanetMating
+                objRing.sngMateCompensateAngle = apArm.sngMateCompensateAngle * dblPlanetMating
 
                 If IsEven(objPlanet.intNumberOfTeeth) Then
                     objSun.sngMateCompensateAngle = 0
@@ -1447,7 +1447,7 @@ Public Class AssemblyGTX
                 Dim dblRatio As Single = 1 / dblPlanetMating
                 ' The carrier angle comes from the ring angle divided by 1 + S/R and is stored for
                 ' the mate angles below.
-                Dim dblPlanetCarrier As Single = -objRing.sngMateCompensateAngle * dblRatio
+                Dim dblPlanetCarrier As Single = objRing.sngMateCompensateAngle * dblRatio
                 objPlanet1.sngMateCompensateAngle = dblPlanetCarrier - dblPlanetCarrier * (objRingGear.intNumberOfTeeth / objPlanet.intNumberOfTeeth) + Math.PI / objPlanet.intNumberOfTeeth
                 apArm.sngMateCompensateAngle = dblPlanetCarrier 'Carrier = Gear/(1+Ns/Nr) [relation between sun and planet teeth, positive spin direction]
                 objPlanet1.sngMateAngle = -apArm.sngMateCompensateAngle / (Math.PI / 180) 'modulation

@@ -58,8 +58,8 @@ Public Class PlanetarySetup
                 sngRatio = 1 + sngPlanet1 * sngRing / (sngPlanet2 * sngSun)
             End If
         ElseIf intFig = Options.PlanetMode.Figure_8.GetHashCode Then
-            If sngPlanet1 * sngRing <> 0 Then
-                sngRatio = 1 + sngPlanet2 * sngSun / (sngPlanet1 * sngRing)
+            If sngPlanet2 * sngRing <> 0 Then
+                sngRatio = 1 + sngPlanet1 * sngSun / (sngPlanet2 * sngRing)
             End If
         ElseIf intFig = Options.PlanetMode.Figure_9.GetHashCode Then
             If sngRing <> 0 Then
@@ -268,84 +268,105 @@ Public Class PlanetarySetup
 
         Form1.ShiftControlsLeft(colControlsSpur, False)
         With objPlanetarySetup
-            ' Only Figure_5 builds gears and mates here. The other figures leave colGears and
-            ' colAssyPositions as they were.
+            ' Each figure names its members in the panel's column order (Form1.SetUpPlanetaryAlso),
+            ' with their teeth and the GearType by which AssemblyGTX finds them (apSun, apRing,
+            ' apPlanet_1, apPlanet_2) and tells the fixed, driving and following members apart.
+            Dim sngTeeth() As Single = Nothing
+            Dim Types() As Spur.GearType = Nothing
+            Dim CarrierType As Spur.GearType = Spur.GearType.Planet_Carrier_Driver
             Select Case objAssemblyGearTeq.Mode_Planet
 
                 Case Options.PlanetMode.Figure_1
-                Case Options.PlanetMode.Figure_2
+                    sngTeeth = {.sngSun, .sngPlanet1}
+                    Types = {Spur.GearType.Sun_Fixed, Spur.GearType.Revolving_Driver}
+                Case Options.PlanetMode.Figure_2, Options.PlanetMode.Figure_30
+                    sngTeeth = {.sngRing, .sngPlanet1}
+                    Types = {Spur.GearType.Ring_Gear_Fixed, Spur.GearType.Revolving_Driver}
                 Case Options.PlanetMode.Figure_5
-                    objSpurGear1.intNumberOfTeeth = .sngSun
-                    objSpurGear2.intNumberOfTeeth = .sngPlanet1
-                    objSpurGear3.intNumberOfTeeth = .sngPlanet2
                     ' The order is sun, first planet, second planet, ring. The same order is used
                     ' for colGears and colAssyPositions below.
-                    objSpurGear4.intNumberOfTeeth = .sngRing
+                    sngTeeth = {.sngSun, .sngPlanet1, .sngPlanet2, .sngRing}
+                    Types = {Spur.GearType.Sun_Follower, Spur.GearType.Planet_Revolving_Follower, Spur.GearType.Revolving_Follower, Spur.GearType.Ring_Gear_Fixed}
+                Case Options.PlanetMode.Figure_6
+                    sngTeeth = {.sngSun, .sngPlanet1, .sngPlanet2, .sngRing}
+                    Types = {Spur.GearType.Sun_Fixed, Spur.GearType.Planet_Revolving_Follower, Spur.GearType.Revolving_Follower, Spur.GearType.Ring_Gear_Follower}
+                Case Options.PlanetMode.Figure_7
+                    sngTeeth = {.sngSun, .sngPlanet1, .sngPlanet2, .sngRing}
+                    Types = {Spur.GearType.Sun_Driver, Spur.GearType.Planet_Revolving_Follower, Spur.GearType.Revolving_Follower, Spur.GearType.Ring_Gear_Fixed}
+                    CarrierType = Spur.GearType.Planet_Carrier_Follower
+                Case Options.PlanetMode.Figure_8
+                    sngTeeth = {.sngRing, .sngPlanet1, .sngPlanet2, .sngSun}
+                    Types = {Spur.GearType.Ring_Gear_Driver, Spur.GearType.Planet_Revolving_Follower, Spur.GearType.Revolving_Follower, Spur.GearType.Sun_Fixed}
+                    CarrierType = Spur.GearType.Planet_Carrier_Follower
+                Case Options.PlanetMode.Figure_9
+                    sngTeeth = {.sngRing, .sngPlanet1, .sngSun}
+                    Types = {Spur.GearType.Ring_Gear_Follower, Spur.GearType.Planet_Revolving_Follower, Spur.GearType.Sun_Fixed}
+                Case Options.PlanetMode.Figure_10
+                    sngTeeth = {.sngRing, .sngPlanet1, .sngSun}
+                    Types = {Spur.GearType.Ring_Gear_Fixed, Spur.GearType.Planet_Revolving_Follower, Spur.GearType.Sun_Driver}
+                    CarrierType = Spur.GearType.Planet_Carrier_Follower
+                Case Options.PlanetMode.Figure_11
+                    sngTeeth = {.sngRing, .sngPlanet1, .sngSun}
+                    Types = {Spur.GearType.Ring_Gear_Driver, Spur.GearType.Planet_Revolving_Follower, Spur.GearType.Sun_Fixed}
+                    CarrierType = Spur.GearType.Planet_Carrier_Follower
+                Case Options.PlanetMode.Figure_12
+                    sngTeeth = {.sngRing, .sngPlanet1, .sngSun}
+                    Types = {Spur.GearType.Ring_Gear_Fixed, Spur.GearType.Revolving_Driver, Spur.GearType.Sun_Follower}
+                Case Options.PlanetMode.Invalid
+                Case Options.PlanetMode.Invalid_30
+            End Select
 
-                    objSpurGear1.Gear_Type = Spur.GearType.Sun_Follower
-                    objAPSpurGear1.GearType = Spur.GearType.Sun_Follower
-                    objSpurGear2.Gear_Type = Spur.GearType.Planet_Revolving_Follower
-                    objAPSpurGear2.GearType = Spur.GearType.Planet_Revolving_Follower
-                    objSpurGear3.Gear_Type = Spur.GearType.Revolving_Follower
-                    objAPSpurGear3.GearType = Spur.GearType.Revolving_Follower
-                    objSpurGear4.Gear_Type = Spur.GearType.Ring_Gear_Fixed
-                    objAPSpurGear4.GearType = Spur.GearType.Ring_Gear_Fixed
+            ' Invalid figures leave colGears and colAssyPositions as they were.
+            If Types IsNot Nothing Then
+                Dim Gears() As Spur = {objSpurGear1, objSpurGear2, objSpurGear3, objSpurGear4}
+                Dim APs() As AssyPosition = {objAPSpurGear1, objAPSpurGear2, objAPSpurGear3, objAPSpurGear4}
+                ' Both collections are cleared before adding, so repeated setups do not
+                ' accumulate duplicate entries.
+                colGears.Clear()
+                objAssemblyGearTeq.colAssyPositions.Clear()
+                For i As Integer = 0 To Types.Length - 1
+                    Gears(i).intNumberOfTeeth = sngTeeth(i)
+                    ' Their tooth forms are drawn anew for the new teeth.
+                    Gears(i).Recalculate = True
+                    Gears(i).Gear_Type = Types(i)
+                    APs(i).GearType = Types(i)
+                    ' The ring is internal, the others external.
+                    If Types(i) >= Spur.GearType.Ring_Gear_Driver And Types(i) <= Spur.GearType.Ring_Gear_Follower Then
+                        Gears(i).External_Internal_Rack = Spur.ExternalInternalRack.Internal
+                    Else
+                        Gears(i).External_Internal_Rack = Spur.ExternalInternalRack.External
+                    End If
+                    APs(i).strComponentName = Gears(i).Name_Component
+                    APs(i).blnBelongsToPlanetSet = True
+                    colGears.Add(Gears(i))
+                    objAssemblyGearTeq.colAssyPositions.Add(APs(i))
+                Next
+                colGears.Add(objPlanetCarrier)
 
-                    objSpurGear1.External_Internal_Rack = Spur.ExternalInternalRack.External
-                    objSpurGear2.External_Internal_Rack = Spur.ExternalInternalRack.External
-                    objSpurGear3.External_Internal_Rack = Spur.ExternalInternalRack.External
-                    objSpurGear4.External_Internal_Rack = Spur.ExternalInternalRack.Internal
+                objAPPlanetCarrier.blnBelongsToPlanetSet = True
+                objAPPlanetCarrier.intMateType = MateType.None
+                objAPPlanetCarrier.strComponentName = objPlanetCarrier.strName
+                objAPPlanetCarrier.GearType = CarrierType
 
-                    objAPSpurGear1.strComponentName = objSpurGear1.Name_Component
-                    objAPSpurGear2.strComponentName = objSpurGear2.Name_Component
-                    objAPSpurGear3.strComponentName = objSpurGear3.Name_Component
-                    objAPSpurGear4.strComponentName = objSpurGear4.Name_Component
-
-                    objAPSpurGear1.blnBelongsToPlanetSet = True
-                    objAPSpurGear2.blnBelongsToPlanetSet = True
-                    objAPSpurGear3.blnBelongsToPlanetSet = True
-                    objAPSpurGear4.blnBelongsToPlanetSet = True
-
-                    objAPPlanetCarrier.blnBelongsToPlanetSet = True
-                    ' Both collections are cleared before adding, so repeated setups do not
-                    ' accumulate duplicate entries.
-                    colGears.Clear()
-                    colGears.Add(objSpurGear1)
-                    colGears.Add(objSpurGear2)
-                    colGears.Add(objSpurGear3)
-                    colGears.Add(objSpurGear4)
-                    colGears.Add(objPlanetCarrier)
-
-                    objAPPlanetCarrier.intMateType = MateType.None
-                    objAPPlanetCarrier.strComponentName = objPlanetCarrier.strName
-                    objAPPlanetCarrier.GearType = Spur.GearType.Planet_Carrier_Driver
-
-                    ' The second planet shares a shaft with the first planet's position, offset by
-                    ' dblZ = 1. The ring then meshes with the second planet at 180°.
+                ' The second member meshes with the first (its default gear mate). With four
+                ' members the third shares a shaft with the second's position, offset by dblZ = 1,
+                ' and the fourth meshes with the third at 180°. With three, the third meshes with
+                ' the second at 180°.
+                If Types.Length = 4 Then
                     objAPSpurGear3.Mating_Assembly_Position = objAPSpurGear2.Name_Position
                     objAPSpurGear3.Mate_Type = MateType.Shaft
                     objAPSpurGear3.dblZ = 1
                     objAPSpurGear4.Mating_Assembly_Position = objAPSpurGear3.Name_Position
                     objAPSpurGear4.Mate_Type = MateType.Gear
                     objAPSpurGear4.sngMateAngle = 180
-                    objAssemblyGearTeq.colAssyPositions.Clear()
-                    objAssemblyGearTeq.colAssyPositions.Add(objAPSpurGear1)
-                    objAssemblyGearTeq.colAssyPositions.Add(objAPSpurGear2)
-                    objAssemblyGearTeq.colAssyPositions.Add(objAPSpurGear3)
-                    objAssemblyGearTeq.colAssyPositions.Add(objAPSpurGear4)
-                    objAssemblyGearTeq.colAssyPositions.Add(objAPPlanetCarrier)
-
-                Case Options.PlanetMode.Figure_6
-                Case Options.PlanetMode.Figure_7
-                Case Options.PlanetMode.Figure_8
-                Case Options.PlanetMode.Figure_9
-                Case Options.PlanetMode.Figure_10
-                Case Options.PlanetMode.Figure_11
-                Case Options.PlanetMode.Figure_12
-                Case Options.PlanetMode.Figure_30
-                Case Options.PlanetMode.Invalid
-                Case Options.PlanetMode.Invalid_30
-            End Select
+                ElseIf Types.Length = 3 Then
+                    objAPSpurGear3.Mating_Assembly_Position = objAPSpurGear2.Name_Position
+                    objAPSpurGear3.Mate_Type = MateType.Gear
+                    objAPSpurGear3.dblZ = 0
+                    objAPSpurGear3.sngMateAngle = 180
+                End If
+                objAssemblyGearTeq.colAssyPositions.Add(objAPPlanetCarrier)
+            End If
         End With
         cboSpurGearMode.Components.Clear()
         cboSpurGearMode.Components.Add(objAssemblyGearTeq)

@@ -164,6 +164,83 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub PlanetSideTabOpensThePanelAndItsSetUpGivesTheFiguresRatio()
+        PlanetPanel(
+            Sub(a As AssemblyGTX)
+                Assert.Contains(Module1.nudSun, Module1.colExpandedCollection.Cast(Of Object))
+                ' The figure chooser steps up on its right quarter and down on its left: 5, 6, 5.
+                Dim pic As PictureIndexerKC = Module1.colExpandedCollection.OfType(Of PictureIndexerKC).First()
+                Click(pic.Left + pic.Width - 10, pic.Top + 100)
+                Assert.Equal("1:1.193", Module1.objPlanetarySetup.Ratio)
+                Click(pic.Left + 10, pic.Top + 100)
+                Click(Module1.radSun.Left + 5, Module1.radSun.Top + 5)
+                Assert.True(Module1.objPlanetarySetup.blnSun)
+                ' OK runs the set-up only with PRO on, which the licence gate keeps off: it is run here
+                ' directly, as OK would.
+                Module1.objPlanetarySetup.SetUpPlanetary()
+                Assert.Equal(Options.PlanetMode.Figure_5, a.Mode_Planet)
+                Assert.Equal(3, a.intPlanets)
+                Assert.Equal({26, 31, 17, 74}, {DefaultGTX.objSpurGear1, DefaultGTX.objSpurGear2, DefaultGTX.objSpurGear3, DefaultGTX.objSpurGear4}.Select(Function(s) s.intNumberOfTeeth))
+                ' Figure 5: 1 + ring * planet 1 / (planet 2 * sun).
+                Assert.Equal(1 + 74 * 31 / (17 * 26), a.dblPlanetRatio, 9)
+                Assert.Equal("1:6.190", Module1.objPlanetarySetup.Ratio)
+                ' The graphics window fits the set, then a drive step turns the carrier: planet 1 goes
+                ' round with it and the sun turns the ratio times as far (the ring is held); a second
+                ' fit leaves the set in mesh.
+                For Each b As ToolBarButtonsKC In {ToolBarButtonsKC.Zoom_to_Fit, ToolBarButtonsKC.Step_Forward, ToolBarButtonsKC.Zoom_to_Fit}
+                    Tool(b)
+                Next
+                Dim sngCarrier As Single = DefaultGTX.objAPPlanetCarrier.sngMateCompensateAngle
+                Assert.NotEqual(0.0F, sngCarrier)
+                Assert.Equal(-sngCarrier, Math.Atan2(DefaultGTX.objAPSpurGear2.dblY, DefaultGTX.objAPSpurGear2.dblX), 4)
+                Assert.Equal(-sngCarrier * a.dblPlanetRatio, DefaultGTX.objAPSpurGear1.sngMateCompensateAngle, 4)
+                Click(Module1.radRing.Left + 5, Module1.radRing.Top + 5)
+            End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Every figure the chooser reaches: OK builds the members it names, its ratio is the panel's,
+    ''' and a drive step holds the fixed member and turns the others at that ratio.
+    ''' </summary>
+    <Fact>
+    Public Sub EachPlanetFigureBuildsItsMembersAndTurnsThemAtThePanelsRatio()
+        PlanetPanel(
+            Sub(a As AssemblyGTX)
+                Dim p As PlanetarySetup = Module1.objPlanetarySetup
+                For Each fig As Integer In {1, 2, 5, 6, 7, 8, 9, 10, 11, 12, 30}
+                    ' Teeth by the panel's rules: sun + planet 1 + planet 2 = ring (Figures 5 to 8),
+                    ' sun + 2 * planet 1 = ring (Figures 9 to 12).
+                    p.intFigure = fig : p.sngSun = 24 : p.sngPlanet1 = 31 : p.sngPlanet2 = 17 : p.sngRing = If(fig >= 9 And fig <= 12, 86, 72)
+                    p.SetUpPlanetary()
+                    Assert.Equal(fig <> 2 And fig <> 30, a.apSun IsNot Nothing)
+                    Assert.Equal(fig <> 1, a.apRing IsNot Nothing AndAlso a.apRing.objComponent.External_Internal_Rack = Spur.ExternalInternalRack.Internal)
+                    Assert.Equal(fig >= 5 And fig <= 8, a.apPlanet_2 IsNot Nothing)
+                    Dim r As Double = a.dblPlanetRatio
+                    Assert.Equal(p.Ratio, If(fig = 30, Format(r, "0.000") & ":1", "1:" & Format(r, "0.000")))
+                    ' Turns, counter-clockwise: the carrier (where planet 1 stands), the sun, the ring
+                    ' (drawn turned back by its angle) and planet 1.
+                    Dim Turns = Function() New Double() {Math.Atan2(a.apPlanet_1.dblY, a.apPlanet_1.dblX), If(a.apSun Is Nothing, 0, a.apSun.sngMateCompensateAngle), If(a.apRing Is Nothing, 0, -a.apRing.sngMateCompensateAngle), a.apPlanet_1.sngMateCompensateAngle}
+                    Dim before() As Double = Turns()
+                    Tool(ToolBarButtonsKC.Step_Forward)
+                    Dim d() As Double = Turns().Zip(before, Function(x, y) x - y).ToArray()
+                    d(0) = Math.IEEERemainder(d(0), 2 * Math.PI)
+                    Assert.NotEqual(0, d(0), 3)
+                    Dim blnSunFixed As Boolean = a.apSun IsNot Nothing AndAlso a.apSun.GearType = Spur.GearType.Sun_Fixed
+                    Assert.Equal(0, If(blnSunFixed, d(1), d(2)), 5)
+                    Select Case fig
+                        Case 1, 2 : Assert.Equal(r * d(0), d(3), 4)
+                        Case 30 : Assert.Equal(-r * d(3), d(0), 4)
+                        Case Else : Assert.Equal(r * d(0), If(blnSunFixed, d(2), d(1)), 4)
+                    End Select
+                Next
+            End Sub)
+    End Sub
+
+    Private Shared Sub Tool(b As ToolBarButtonsKC)
+        GetType(frmGearTrax).GetMethod("ToolBarAction", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TestProgram.Start(), New Object() {b})
+    End Sub
+
+    ''' <summary>Runs body with the Planet panel open, then closes it and puts the spur pair back.</summary>
+    Private Shared Sub PlanetPanel(body As Action(Of AssemblyGTX))
         SpurScreen()
         Dim a As AssemblyGTX = DefaultGTX.objSpurAssy
         Dim aps() As Object = a.colAssyPositions.Cast(Of Object).ToArray(), gears() As Object = Default1.colGears.Cast(Of Object).ToArray()
@@ -171,36 +248,9 @@ Public Class MainWindowTests
         Click(Module1.btnPlanetSpur.Left + 5, Module1.btnPlanetSpur.Top + 10)
         Try
             Assert.True(f.IsExpanded)
-            Assert.Contains(Module1.nudSun, Module1.colExpandedCollection.Cast(Of Object))
-            ' The figure chooser steps up on its right quarter and down on its left: 5, 6, 5.
-            Dim pic As PictureIndexerKC = Module1.colExpandedCollection.OfType(Of PictureIndexerKC).First()
-            Click(pic.Left + pic.Width - 10, pic.Top + 100)
-            Assert.Equal("1:1.193", Module1.objPlanetarySetup.Ratio)
-            Click(pic.Left + 10, pic.Top + 100)
-            Click(Module1.radSun.Left + 5, Module1.radSun.Top + 5)
-            Assert.True(Module1.objPlanetarySetup.blnSun)
-            ' OK runs the set-up only with PRO on, which the licence gate keeps off: it is run here
-            ' directly, as OK would.
-            Module1.objPlanetarySetup.SetUpPlanetary()
-            Assert.Equal(Options.PlanetMode.Figure_5, a.Mode_Planet)
-            Assert.Equal(3, a.intPlanets)
-            Assert.Equal({26, 31, 17, 74}, {DefaultGTX.objSpurGear1, DefaultGTX.objSpurGear2, DefaultGTX.objSpurGear3, DefaultGTX.objSpurGear4}.Select(Function(s) s.intNumberOfTeeth))
-            ' Figure 5: 1 + ring * planet 1 / (planet 2 * sun).
-            Assert.Equal(1 + 74 * 31 / (17 * 26), a.dblPlanetRatio, 9)
-            Assert.Equal("1:6.190", Module1.objPlanetarySetup.Ratio)
-            ' The graphics window fits the set, then a drive step turns the carrier: planet 1 goes
-            ' round with it and the sun turns the ratio times as far (the ring is held); a second
-            ' fit leaves the set in mesh.
-            For Each b As ToolBarButtonsKC In {ToolBarButtonsKC.Zoom_to_Fit, ToolBarButtonsKC.Step_Forward, ToolBarButtonsKC.Zoom_to_Fit}
-                GetType(frmGearTrax).GetMethod("ToolBarAction", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TestProgram.Start(), New Object() {b})
-            Next
-            Dim sngCarrier As Single = DefaultGTX.objAPPlanetCarrier.sngMateCompensateAngle
-            Assert.NotEqual(0.0F, sngCarrier)
-            Assert.Equal(-sngCarrier, Math.Atan2(DefaultGTX.objAPSpurGear2.dblY, DefaultGTX.objAPSpurGear2.dblX), 4)
-            Assert.Equal(-sngCarrier * a.dblPlanetRatio, DefaultGTX.objAPSpurGear1.sngMateCompensateAngle, 4)
+            body(a)
         Finally
             DefaultGTX.objAPSpurGear2.sngMateAngle = 0
-            Click(Module1.radRing.Left + 5, Module1.radRing.Top + 5)
             Click(Module1.btnPlanetSpur.Left + 5, Module1.btnPlanetSpur.Top + 10)
             a.Spur_Gear_Mode = SpurGearMode.External_Set
             a.colAssyPositions.Clear()
