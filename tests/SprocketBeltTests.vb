@@ -3,25 +3,6 @@ Imports System.Drawing
 ''' <summary>Sprocket, synchronous-belt pulley and V-belt pulley: values, rules and drawing (issue 7, issue 3 slips).</summary>
 Public Class SprocketBeltTests
 
-    ' Draws through the program's own routine onto a bitmap whose drawing unit is one inch, origin
-    ' in the middle, as picScreen_Paint sets it up (by a scale transform: Mono's DrawCurve ignores
-    ' PageUnit), and returns the number of pixels that were drawn on.
-    Private Shared Function DrawnPixels(draw As Action(Of Graphics, Pen, AssyPosition)) As Integer
-        Using bmp As New Bitmap(600, 600), g As Graphics = Graphics.FromImage(bmp), p As New Pen(Color.Black, 1 / 96.0F)
-            g.Clear(Color.White)
-            g.ScaleTransform(g.DpiX, g.DpiY)
-            g.TranslateTransform(300 / g.DpiX, 300 / g.DpiY)
-            draw(g, p, New AssyPosition("Test"))
-            Dim n As Integer = 0
-            For x As Integer = 0 To 599
-                For y As Integer = 0 To 599
-                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then n += 1
-                Next
-            Next
-            Return n
-        End Using
-    End Function
-
     Private Shared Function NewSprocket() As Sprocket
         Dim s As New Sprocket("Sprocket01")
         s.Units = ciUnits.Inches

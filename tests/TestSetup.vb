@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Drawing
 Imports System.Windows.Forms
 Imports GearTrax
 
@@ -59,6 +60,25 @@ Friend Module TestProgram
             Raise(Global.GearTrax.My.MyProject.Forms.Form1.PIX, strOn, New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
         Next
     End Sub
+
+    ' Draws through the program's own routine onto a bitmap whose drawing unit is one inch, origin
+    ' in the middle, as picScreen_Paint sets it up (by a scale transform: Mono's DrawCurve ignores
+    ' PageUnit), and returns the number of pixels that were drawn on.
+    Public Function DrawnPixels(draw As Action(Of Graphics, Pen, AssyPosition)) As Integer
+        Using bmp As New Bitmap(600, 600), g As Graphics = Graphics.FromImage(bmp), p As New Pen(Color.Black, 1 / 96.0F)
+            g.Clear(Color.White)
+            g.ScaleTransform(g.DpiX, g.DpiY)
+            g.TranslateTransform(300 / g.DpiX, 300 / g.DpiY)
+            draw(g, p, New AssyPosition("Test"))
+            Dim n As Integer = 0
+            For x As Integer = 0 To 599
+                For y As Integer = 0 To 599
+                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then n += 1
+                Next
+            Next
+            Return n
+        End Using
+    End Function
 End Module
 
 ''' <summary>

@@ -4,24 +4,6 @@ Imports System.Runtime.Serialization.Formatters.Soap
 ''' <summary>Worm gear set and external/internal splines: values, rules and drawing (issue 6, issue 3 slips).</summary>
 Public Class WormSplineTests
 
-    ' Draws onto a bitmap set up like picScreen_Paint (inches, origin in the middle) and returns
-    ' the number of pixels that were drawn on.
-    Private Shared Function DrawnPixels(draw As Action(Of Graphics, Pen, AssyPosition)) As Integer
-        Using bmp As New Bitmap(800, 800), g As Graphics = Graphics.FromImage(bmp), p As New Pen(Color.Black, 1 / 96.0F)
-            g.Clear(Color.White)
-            g.PageUnit = GraphicsUnit.Inch
-            g.TranslateTransform(400 / g.DpiX, 400 / g.DpiY)
-            draw(g, p, New AssyPosition("Test"))
-            Dim n As Integer = 0
-            For x As Integer = 0 To 799 Step 2
-                For y As Integer = 0 To 799 Step 2
-                    If bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then n += 1
-                Next
-            Next
-            Return n
-        End Using
-    End Function
-
     Private Shared Function NewWorm() As WormGearSet
         Dim w As New WormGearSet("Worm01")
         w.Units = ciUnits.Inches
