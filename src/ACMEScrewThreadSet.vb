@@ -645,10 +645,10 @@ Public Class ACMEScrewThreadSet
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property dblThreadsPerInch() As Double
         Get
-            ' Parsed as (1 / dblPitch) * intStarts. Pitch 0.2 with 1 start gives 5, and with 3
-            ' starts gives 15. Every allowance switches from 0.02 to 0.01 once this exceeds 10. A
+            ' Taken as 1 / dblPitch whatever the number of starts, so pitch 0.2 gives 5. Every
+            ' allowance switches from 0.02 to 0.01 once this exceeds 10. A
             ' pitch of zero gives Infinity, which lands in the 0.01 branch.
-            Return 1 / dblPitch * intStarts
+            Return 1 / dblPitch
         End Get
     End Property
 
@@ -874,8 +874,8 @@ Public Class ACMEScrewThreadSet
             Circle.DimX(0) = dblPitchDiameter
             Circle.DimY(0) = dblPitchDiameter
             Circle.Construction = True
-            Circle(0) = EntitiesCI.DimensionOrient.Concentric
-            Circle.DimensionPartner(0) = 0
+            Circle(1) = EntitiesCI.DimensionOrient.Concentric
+            Circle.DimensionPartner(1) = 0
             Return Collect
         End Get
         Set(ByVal value As Collection)
