@@ -148,7 +148,7 @@ Public Class AnnotationCycloidal
         ' strHeader is Nothing, the & operator treats it as an empty string.
         If Number_of_Lobes = True Then strReturn = strReturn & Default1.CadCase("Lobes:".PadRight(intJustify)) & strHeader & """Lobes""" & vbNewLine
         If Pin_Diameter = True Then strReturn = strReturn & Default1.CadCase("Pin Diameter:".PadRight(intJustify)) & strHeader & """Pin Diameter""" & vbNewLine
-        If Pitch_Diameter = True Then strReturn = strReturn & "Pitch Diameter:".PadRight(intJustify) & strHeader & """Pitch Diameter""" & vbNewLine
+        If Pitch_Diameter = True Then strReturn = strReturn & Default1.CadCase("Pitch Diameter:".PadRight(intJustify)) & strHeader & """Pitch Diameter""" & vbNewLine
         If r1 = True Then strReturn = strReturn & Default1.CadCase("r1:".PadRight(intJustify)) & strHeader & """r1""" & vbNewLine
         If r2 = True Then strReturn = strReturn & Default1.CadCase("r2:".PadRight(intJustify)) & strHeader & """r2""" & vbNewLine
         If Thickness = True Then strReturn = strReturn & Default1.CadCase("Thickness:".PadRight(intJustify)) & strHeader & """Thickness""" & vbNewLine
