@@ -203,7 +203,7 @@ Imports System.ComponentModel
         If Diametral_Pitch Then strNote &= Default1.CadCase("Diametral Pitch:".PadRight(shtLength)) & CStr(strHeader & Chr(34) & "Diametral Pitch" & Chr(34)) & vbCrLf
         If Module_ Then strNote &= Default1.CadCase("Module:".PadRight(shtLength)) & CStr(strHeader & Chr(34) & "Module" & Chr(34)) & vbCrLf
         If Circular_Pitch Then strNote &= Default1.CadCase("Circular Pitch:".PadRight(shtLength)) & CStr(strHeader & Chr(34) & "Circular Pitch" & Chr(34)) & vbCrLf
-        If Pitch_Curve_Length Then strNote &= "Pitch Curve Length:".PadRight(shtLength) & CStr(strHeader & Chr(34) & "Pitch Curve Length" & Chr(34)) & vbCrLf
+        If Pitch_Curve_Length Then strNote &= Default1.CadCase("Pitch Curve Length:".PadRight(shtLength)) & CStr(strHeader & Chr(34) & "Pitch Curve Length" & Chr(34)) & vbCrLf
         If Major_Outside_Radius Then strNote &= Default1.CadCase("Major Outside Radius:".PadRight(shtLength)) & CStr(strHeader & Chr(34) & "Major Outside Radius" & Chr(34)) & vbCrLf
         If Minor_Outside_Radius Then strNote &= Default1.CadCase("Minor Outside Radius:".PadRight(shtLength)) & CStr(strHeader & Chr(34) & "Minor Outside Radius" & Chr(34)) & vbCrLf
         If Major_Pitch_Radius Then strNote &= Default1.CadCase("Major Pitch Radius:".PadRight(shtLength)) & CStr(strHeader & Chr(34) & "Major Pitch Radius" & Chr(34)) & vbCrLf
