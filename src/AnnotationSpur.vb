@@ -727,14 +727,6 @@ Public Class AnnotationSpur
             End If
         End If
 
-        If DIN_Tolerances And Not myLegacy Then   'tolerances from Preferences don't apply to the legacy versions
-            strString = strString & Default1.CadCase("Gear Tooth Quality:".PadRight(b)) & strHeader & Chr(34) & "Gear Tooth Quality" & Chr(34) & vbNewLine
-            strString = strString & Default1.CadCase("Series Allowance:".PadRight(b)) & strHeader & Chr(34) & "Series Allowance" & Chr(34) & vbNewLine
-            strString = strString & Default1.CadCase("Series Tolerance:".PadRight(b)) & strHeader & Chr(34) & "Series Tolerance" & Chr(34) & vbNewLine
-            strString = strString & Default1.CadCase("Tooth Thickness Tolerance:".PadRight(b)) & strHeader & Chr(34) & "Tooth Thickness Tolerance" & Chr(34) & vbNewLine
-            strString = strString & Default1.CadCase("Upper Tooth Thickness Allowance:".PadRight(b)) & strHeader & Chr(34) & "Upper Tooth Thickness Allowance" & Chr(34) & vbNewLine
-        End If
-
         ' Helical gears are measured over balls and spur gears over pins. The four cases below
         ' otherwise have the same layout.
         If blnHelical Then
