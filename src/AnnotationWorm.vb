@@ -411,9 +411,6 @@ Public Class AnnotationWorm
             str += Default1.CadCase("Add. Mod. Coefficient Worm:".PadRight(td)) & strHeader & """Addendum Modification Coefficient Worm""" & vbCrLf
         End If
         If Direction_Gear = True Then str += Default1.CadCase("Direction Gear:".PadRight(td)) & strHeader & """Direction Gear""" & vbCrLf
-        If Lead_Gear = True Then str += Default1.CadCase("Lead Gear:".PadRight(td)) & strHeader & """Lead Gear""" & vbCrLf
-        If Lead_Worm = True Then str += Default1.CadCase("Lead Worm:".PadRight(td)) & strHeader & """Lead Worm""" & vbCrLf
-        If Lead_Worm_Angle Then str += Default1.CadCase("Lead Worm Angle:".PadRight(td)) & strHeader & """Lead Worm Angle""" & vbCrLf
         If Worm_Outside_Diameter Then str += Default1.CadCase("Worm Outside Diameter:".PadRight(td)) & strHeader & """Worm Outside Diameter""" & vbCrLf
         If Throat_Diameter Then str += Default1.CadCase("Throat Diameter:".PadRight(td)) & strHeader & """Throat Diameter""" & vbCrLf
         If Gear_Outside_Diameter = True Then str += Default1.CadCase("Gear Outside Diameter:".PadRight(td)) & strHeader & """Gear Outside Diameter""" & vbCrLf
