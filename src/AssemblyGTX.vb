@@ -770,11 +770,11 @@ Public Class AssemblyGTX
                     Return 1.0 ' ratio of assembly gearing - 1:1
                 Case Options.PlanetMode.Figure_1 ' ratio of assembly gearing
                     ' fixed ring, planet arm is driver, sun is follower
-                    If apSun Is Nothing Or apPlanet_1 Is Nothing Then Return 0
+                    If apSun Is Nothing OrElse apPlanet_1 Is Nothing OrElse apSun.objComponent Is Nothing OrElse apPlanet_1.objComponent Is Nothing Then Return 0
 
                     ' In VB "/" always divides as Double, even for two integers, so tooth counts
                     ' are not truncated. A zero tooth count gives Infinity or NaN rather than an
-                    ' exception. Only the positions are null-checked here, not their components.
+                    ' exception.
                     ' Example: sun 20 and planet 40 give 1 + 20/40 = 1.5.
                     Return 1 + apSun.objComponent.intNumberOfTeeth / apPlanet_1.objComponent.intNumberOfTeeth
 
