@@ -138,7 +138,7 @@ Partial Public Class AssyPosition
                 Dim sideA As Double = value
                 Dim sideB As Double = Me.dblYdelta
                 Dim deg As Single = 0
-                If sideA < 0 And sideB > 0 Then
+                If sideA < 0 And sideB >= 0 Then
                     deg = 180
                 ElseIf sideA < 0 And sideB < 0 Then
                     deg = 180
@@ -159,15 +159,19 @@ Partial Public Class AssyPosition
                 If Not value = 0 Then
                     ' Atan only returns −90°..90°, so deg moves the result into 0..360. Example:
                     ' X=−3, Y=4 gives distance 5 and −53.13° + 180 = 126.87°. A zero X sets the
-                    ' angle to 0 instead of dividing by it.
+                    ' angle to 90 or 270 from the sign of Y (0 when Y is also zero) instead of dividing by it.
                     sngMateAngle = (Math.Atan(sideB / value) / (System.Math.PI / 180)) + deg
+                ElseIf sideB > 0 Then
+                    sngMateAngle = 90.0!
+                ElseIf sideB < 0 Then
+                    sngMateAngle = 270.0!
                 Else
                     sngMateAngle = 0.0!
                 End If
             ElseIf intMateType = MateType.Gear Then  'spur do not work backwards like this
                 ' Gear mates keep the mate angle. Only a Spur updates its center distance, from
-                ' the new X and the current absolute Y.
-                Dim sideA As Double = dblY
+                ' the new X and the current Y offset from the parent.
+                Dim sideA As Double = dblYdelta
                 If TypeOf objComponent Is Spur Then
                     dblCenterDistanceSpur = Math.Sqrt(Math.Pow(value, 2) + Math.Pow(sideA, 2))
                 End If
@@ -251,6 +255,8 @@ Partial Public Class AssyPosition
                         ElseIf TypeOf obj Is GearBelt Then
                             If intMateType = MateType.Belt_or_Chain Then 'GearBelt
                                 Return dblCenterDistanceGearBelt * Math.Sin(sngMateAngle * (System.Math.PI / 180)) + objParentAssyPosition.dblY
+                            ElseIf intMateType = MateType.Shaft Then 'shaft connect
+                                Return objParentAssyPosition.dblY
                             Else
                                 Return m_dblY
                             End If
@@ -317,7 +323,7 @@ Partial Public Class AssyPosition
                 Dim sideA As Double = dblXdelta
                 Dim sideB As Double = value
                 Dim deg As Single = 0
-                If sideA < 0 And sideB > 0 Then
+                If sideA < 0 And sideB >= 0 Then
                     deg = 180
                 ElseIf sideA < 0 And sideB < 0 Then
                     deg = 180
@@ -336,15 +342,19 @@ Partial Public Class AssyPosition
 
                 End If
 
-                If Not value = 0 Then
-                    ' Only the Y value is checked for zero, while the division is by the X offset.
+                If Not sideA = 0 Then
+                    ' The X offset is checked for zero, as the division is by it.
                     sngMateAngle = (Math.Atan(sideB / sideA) / (System.Math.PI / 180)) + deg
+                ElseIf sideB > 0 Then
+                    sngMateAngle = 90.0!
+                ElseIf sideB < 0 Then
+                    sngMateAngle = 270.0!
                 Else
                     sngMateAngle = 0.0!
                 End If
             ElseIf intMateType = MateType.Gear Then  'spur do not work backwards like this
-                ' Uses the current absolute X, not the offset.
-                Dim sideA As Double = dblX
+                ' Uses the current X offset from the parent.
+                Dim sideA As Double = dblXdelta
                 If TypeOf objComponent Is Spur Then
                     dblCenterDistanceSpur = Math.Sqrt(Math.Pow(value, 2) + Math.Pow(sideA, 2))
                 End If
