@@ -37,6 +37,7 @@ Partial Public Class AssyPosition
                 Else
                     ' Side 1 stacks the part on the positive side: parent Z plus both mid-plane
                     ' offsets. Side 2 below uses minus, stacking on the negative side.
+                    If objParentComponent Is Nothing Then Return objParentAP.dblZ + objRefComponent.dblMidPlane
                     Return objParentAP.dblZ + objParentComponent.dblMidPlane + objRefComponent.dblMidPlane
 
                 End If
@@ -47,6 +48,7 @@ Partial Public Class AssyPosition
 
                     Return 0
                 Else
+                    If objParentComponent Is Nothing Then Return objParentAP.dblZ - objRefComponent.dblMidPlane
                     Return objParentAP.dblZ - objParentComponent.dblMidPlane - objRefComponent.dblMidPlane
 
                 End If
@@ -626,7 +628,7 @@ Partial Public Class AssyPosition
             If myValid Then
                 ' Accepted only strictly between 10 and 180 degrees.
                 If myValue > 10 And myValue < 180 Then
-                    If Math.Round(m_sngMateAngle, 3) <> Math.Round(myValue, 3) Then
+                    If Math.Round(m_dblSumofPitchAngles, 3) <> Math.Round(myValue, 3) Then
                         IsDirty = True
                     End If
                     Me.dblSumofPitchAngles = myValue
