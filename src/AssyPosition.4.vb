@@ -311,6 +311,7 @@ L9040:                            'Calculate Final Circular Thickness and Tooth 
             If apP Is Nothing Then Return 0
 
             objP = apP.objComponent
+            If objP Is Nothing Then Return 0
             If objP.Bevel_Type = Bevel.BevelType.Straight Then
                 Return Format(dblContactRatioBevelStraight, "0.000")
             Else
