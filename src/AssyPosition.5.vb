@@ -431,13 +431,13 @@ Partial Public Class AssyPosition
                             RootCosine_PressureAngle = cos(WorkingPressure)
 
                             If ThisSpur.External_Internal_Rack = Spur.ExternalInternalRack.Internal Or IntGear.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
-                                RootCosine_PressureAngle = WorkingPressure
+                                RootCosine_PressureAngle = cos(WorkingPressure)
                             End If
 
                             'find out if there is a helical component
                             If ThisSpur.dblHelicalAngle > 0.001 Then
                                 Dim ArcTanAngle As Double
-                                ArcTanAngle = Atan(WorkingPressure) * cos(ThisSpur.dblHelicalAngle * DegToRad)
+                                ArcTanAngle = Atan(Tan(WorkingPressure) * cos(ThisSpur.dblHelicalAngle * DegToRad))
                                 RootCosine_PressureAngle = cos(ArcTanAngle) / cos(ThisSpur.dblHelicalAngle * DegToRad) ^ 2
 
                             End If
