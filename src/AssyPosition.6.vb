@@ -389,7 +389,7 @@ Partial Public Class AssyPosition
                   ' base diameter. Example: h = 1.2, j = 1.0 and base diameter 1.8 give sqrt(0.04
                   ' + 3.24) = 1.811.
                   h = 2 * .dblCenterDistanceActual * Math.Sin(dblWorkingPressureAngle(Me, .objParentAssyPosition) * (System.Math.PI / 180))
-                  j = Math.Sqrt(Math.Pow((objP.dblMajorDiameter / objP.Inch * objP.Inch), 2) - Math.Pow((objP.dblBaseDiameter / objP.Inch * objP.Inch), 2))
+                  j = Math.Sqrt(Math.Pow((objP.dblMajorDiameter / objP.Inch * objMe.Inch), 2) - Math.Pow((objP.dblBaseDiameter / objP.Inch * objMe.Inch), 2))
                   k = Math.Pow(objMe.dblBaseDiameter, 2)
                   g = Math.Sqrt(Math.Pow(h - j, 2) + k)
                 Else
@@ -519,6 +519,7 @@ Partial Public Class AssyPosition
 
           'Save True value of Teeth:
           Dim intSaveTeeth As Int16 = DefaultGTX.objSpurGear2.intNumberOfTeeth
+          Try
 
           'Treat the rack as a large external gear:
           DefaultGTX.objSpurGear2.intNumberOfTeeth = 10000
@@ -548,13 +549,14 @@ Partial Public Class AssyPosition
           Me.m_dblApproachLength = (dblNearEndPinion - Math.Abs(dblNearPinion))
           Me.m_dblRecessLength = (dblContactDisengagement - dblNearEndPinion)
 
+          Finally
           DefaultGTX.objSpurGear2.intNumberOfTeeth = intSaveTeeth
           DefaultGTX.objSpurGear2.External_Internal_Rack = Spur.ExternalInternalRack.Rack
+          End Try
 
 
         Else
-          ' If dblLPSTC throws, only the approach length is reset to 0. The recess length keeps
-          ' whatever an earlier read stored.
+          ' If dblLPSTC throws, both the approach length and the recess length are reset to 0.
           Try
             'No saved teeth to reload into gear 2...
 
@@ -564,6 +566,7 @@ Partial Public Class AssyPosition
 
           Catch ex As Exception
             Me.m_dblApproachLength = 0#
+            Me.m_dblRecessLength = 0#
           End Try
         End If
 
