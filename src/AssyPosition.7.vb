@@ -257,6 +257,7 @@ Partial Public Class AssyPosition
 
             Dim dblNewValue As Double
             ExtractLinearValue(Value, dblNewValue, ExtractionMode.LinearReadback, LengthUnits, blnErr)
+            Dim dblOldActual As Double = Me.dblCenterDistanceActual
             If blnErr Then
                 ' When item 2 of the collection is checked, the new value is stored directly and
                 ' the distribution dialog is skipped.
@@ -336,13 +337,14 @@ Partial Public Class AssyPosition
                     End Select
 
                     objfrmCDesign.Close()
+                    objfrmCDesign.Dispose()
 
                 End If
             End If
             objSpurGear2.blnUpdatingCenterDistance = False
-            ' Compares after the changes above, so the item is marked dirty only when the actual
-            ' center distance really moved.
-            If Not Me.dblCenterDistanceActual = dblNewValue Then
+            ' Compares the value saved before the changes above with the one after them, so the
+            ' item is marked dirty only when the actual center distance really moved.
+            If Not Me.dblCenterDistanceActual = dblOldActual Then
                 Me.IsDirty = True
             End If
 
@@ -700,7 +702,7 @@ Partial Public Class AssyPosition
             ExtractLinearValue(Value, dblNewValue, ExtractionMode.LinearReadback, LengthUnits, blnErr)
             If blnErr Then
                 Dim objGear As Spur = Me.objComponent
-                If Not Me.m_dblCenterDistanceExtension = dblNewValue Then
+                If Not Me.dblCenterDistanceExtensionBacklash = dblNewValue Then
                     Me.IsDirty = True
                 End If
                 ' Inverse of dblCenterDistanceExtensionBacklash, so the typed backlash round-trips
@@ -737,6 +739,9 @@ Partial Public Class AssyPosition
             ExtractLinearValue(Value, dblNewValue, ExtractionMode.LinearReadback, LengthUnits, blnErr)
             If blnErr Then
                 Dim objGear As Spur = Me.objComponent
+                If Not Me.dblCenterDistanceExtensionBacklashArcMinute = dblNewValue Then
+                    Me.IsDirty = True
+                End If
                 ' Inverse of the arc-minute getter: tan(value / 120 degrees) * D recovers the
                 ' backlash before it is converted to an extension.
                 Dim dblCenterDist_BL_Backlash As Double = Math.Tan(dblNewValue / 120 * DegToRad) * objGear.dblPitchDiameter
