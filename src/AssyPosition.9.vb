@@ -235,7 +235,7 @@ Partial Public Class AssyPosition
 
                         Dim dblAlpha As Double
                         If dblCenterDistanceChain = 0 Then
-                            dblAlpha = objActiveSproc.dblPitchDiameter * PI
+                            dblAlpha = 0
                         Else
                             ' ArcSin is only defined when the radius difference is no larger than
                             ' the centre distance. Zero is handled above, so the division never
@@ -244,10 +244,11 @@ Partial Public Class AssyPosition
                         End If
 
                         ' The larger sprocket is wrapped by 180 + 2*alpha degrees of chain and the
-                        ' smaller by 180 - 2*alpha. Each wrap counts as that share of teeth times
+                        ' smaller by 180 - 2*alpha, with alpha converted from radians to degrees
+                        ' for the wrap shares. Each wrap counts as that share of teeth times
                         ' pitch, and the two straight spans are added. With alpha at zero, two
                         ' 20-tooth sprockets on a 0.5 pitch at C = 10 give 5 + 5 + 20 = 30.
-                        Return (180 + (2 * dblAlpha)) / 360 * shtBigSprocketTeeth * objActiveSproc.dblChainPitch + ((180 - (2 * dblAlpha)) / 360 * shtSmallSprocketTeeth * objActiveSproc.dblChainPitch) + (2 * dblCenterDistanceChain * Math.Cos(dblAlpha))
+                        Return (180 + (2 * dblAlpha * 180 / PI)) / 360 * shtBigSprocketTeeth * objActiveSproc.dblChainPitch + ((180 - (2 * dblAlpha * 180 / PI)) / 360 * shtSmallSprocketTeeth * objActiveSproc.dblChainPitch) + (2 * dblCenterDistanceChain * Math.Cos(dblAlpha))
                     End If
                 End If
             End If
