@@ -534,7 +534,7 @@ Partial Public Class AssyPosition
             If objComponent IsNot Nothing Then
                 Return objComponent.strDecimals
             Else
-                Return "in"
+                Return "0.0000"
             End If
         End Get
     End Property
@@ -639,7 +639,7 @@ Partial Public Class AssyPosition
         If TypeOf objComponent Is SplineExternal Then
             For Each objAP As AssyPosition In Default1.objAssemblyGearTeq.colAssyPositions
                 If TypeOf objAP.objComponent Is SplineInternal Then
-                    If objAP.objParentAssyPosition.objComponent.strName = objComponent.strName Then
+                    If objAP.objParentAssyPosition IsNot Nothing AndAlso objAP.objParentAssyPosition.objComponent.strName = objComponent.strName Then
                         Return objAP
                     End If
                 End If
@@ -647,7 +647,7 @@ Partial Public Class AssyPosition
         ElseIf TypeOf objComponent Is SplineInternal Then
             For Each objAP As AssyPosition In Default1.objAssemblyGearTeq.colAssyPositions
                 If TypeOf objAP.objComponent Is SplineExternal Then
-                    If objAP.objParentAssyPosition.objComponent.strName = objComponent.strName Then
+                    If objAP.objParentAssyPosition IsNot Nothing AndAlso objAP.objParentAssyPosition.objComponent.strName = objComponent.strName Then
                         Return objAP
                     End If
                 End If
@@ -707,7 +707,7 @@ Partial Public Class AssyPosition
             Dim blnGood As Boolean
             Default1.ExtractLinearValue(Value, dblTemp, 4, LengthUnits, blnGood)
             ' Text that does not parse leaves the stored value unchanged.
-            If blnGood Then dblX = dblTemp
+            If blnGood Then dblXdelta = dblTemp
         End Set
     End Property
 
