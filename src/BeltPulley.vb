@@ -121,8 +121,7 @@ Partial Public Class BeltPulley
         End Get
         Set(ByVal Value As Boolean)
             If Not blnLocked Then
-                If UCase(Mid(Belt_Section.ToString, 3, 4)) = "POLY" Then m_blnDeepGroove = False
-                m_blnDeepGroove = Value
+                If UCase(Mid(Belt_Section.ToString, 3, 4)) = "POLY" Then m_blnDeepGroove = False Else m_blnDeepGroove = Value
             End If
         End Set
     End Property
@@ -196,7 +195,13 @@ Description("Defines the pulley outside diameter.  Changing this value will also
             ' This inverts the V-belt branch of dblPulleyOD, pitch = OD - 2 * Xpulley. For an
             ' A section, not deep, with Xpulley 0.125 in, an OD of 5.25 in gives a pitch of
             ' 5.0 in.
-            If blnFound Then dblPitchDiameter = dblSearchedValue - Xpulley * 2R
+            If blnFound Then
+                If UCase(Mid(Belt_Section.ToString, 3, 4)) = "POLY" Then
+                    dblPitchDiameter = dblSearchedValue + DIN7867_DepthStart * 2R
+                Else
+                    dblPitchDiameter = dblSearchedValue - Xpulley * 2R
+                End If
+            End If
         End Set
     End Property
 
@@ -266,7 +271,7 @@ Public Property strNotes() As String
                             Select Case dblPitchDiameter
                                 Case Is <= 6.8R * Inch
                                     Return 0.612R * Inch
-                                Case Is > 7R * Inch
+                                Case Is > 6.8R * Inch
                                     Return 0.625R * Inch
                             End Select
                         Case BeltType.C_Pulley
@@ -390,7 +395,7 @@ Public Property strNotes() As String
                             Select Case dblPitchDiameter
                                 Case Is <= 6.8R * Inch
                                     Return 34R
-                                Case Is > 7R * Inch
+                                Case Is > 6.8R * Inch
                                     Return 38R
                             End Select
                         Case BeltType.C_Pulley
@@ -1370,9 +1375,8 @@ Public Property strNotes() As String
             End If
         Next
 
-        ' Drawing is what sets dblPulleyThickness; dblDist still holds the last groove's
-        ' offset here.
-        V.dblPulleyThickness = V.Epulley * 2 - dblDist
+        ' Drawing is what sets dblPulleyThickness to the full face width.
+        V.dblPulleyThickness = dblMp * 2R
 
         myPen3.Dispose()
 
@@ -1503,6 +1507,8 @@ Public Property strNotes() As String
         Next
 
         myPen3.Dispose()
+        myPen2.Dispose()
+        myPen_1stSide.Dispose()
 
     End Sub
 
@@ -1902,7 +1908,7 @@ Public Property strNotes() As String
                 .Xe = dblMidPlane
                 .Ye = 0R
                 .Restraint(0) = EntitiesCI.Restraints.Horizontal
-                .Restraint(0) = EntitiesCI.Restraints.Fixed
+                .Restraint(1) = EntitiesCI.Restraints.Fixed
             End With
 
             Return colEnts
