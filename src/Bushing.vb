@@ -755,7 +755,7 @@ Public Class Bushing
     ''' </summary>
     Public ReadOnly Property dblTapMinorDiaMin(sngTapSize As Single, Inch As Single) As Double
         Get
-            Select Case sngTapSize / Inch
+            Select Case Round(sngTapSize / Inch, 5)
                 Case 0.1875, 0.19
                     Return 0.145 * Inch '    '#10-24"
                 Case 0.25
@@ -919,6 +919,7 @@ Public Class Bushing
                 Case MountingStyle.Bushing_2012_0_500_to_2_000_Bore : Return 0.453 * Inch
                 Case MountingStyle.Bushing_2517_0_500_to_2_500_Bore : Return 0.515 * Inch
                 Case MountingStyle.Bushing_2525_0_750_to_2_500_Bore : Return 0.515 * Inch
+                Case MountingStyle.Bushing_3020_0_938_to_3_000_Bore : Return 0.656 * Inch
                 Case MountingStyle.Bushing_3030_0_938_to_3_000_Bore : Return 0.656 * Inch
                 Case MountingStyle.Bushing_3535_1_188_to_3_500_Bore : Return 0.53125 * Inch
                 Case MountingStyle.Bushing_4040_1_438_to_4_000_Bore : Return 0.65625 * Inch
