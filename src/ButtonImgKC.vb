@@ -146,7 +146,7 @@ Public Class ButtonImgKC
                         ' On hover the gradient runs BottomColor to TopColor, the reverse of the
                         ' idle face. It ends 3 pixels below the button so it also spans the shadow
                         ' offset.
-                        Dim lgb As New Drawing.Drawing2D.LinearGradientBrush(New Drawing.Point(Left, Top), New Drawing.Point(Left, Top + Height + 3), BottomColor, TopColor)
+                        Using lgb As New Drawing.Drawing2D.LinearGradientBrush(New Drawing.Point(Left, Top), New Drawing.Point(Left, Top + Height + 3), BottomColor, TopColor)
                         ' While pressed, the face is filled at the shadow position. It covers the
                         ' shadow and appears pushed in by 2 pixels.
                         If KCTools.MouseIsDown Then
@@ -154,6 +154,7 @@ Public Class ButtonImgKC
                         Else
                             GFX.FillPolygon(lgb, points)
                         End If
+                        End Using
                         ' The caption is drawn twice: black 1 pixel right and down, then the
                         ' colour on top. Centring uses integer halves, so Width 80 and a text
                         ' width of 30.6 (rounded to 31, halved to 15) give x = Left + 40 - 15 + 2.
@@ -186,8 +187,9 @@ Public Class ButtonImgKC
                             GFX.FillPolygon(sb, pointsShaddow)
                         End Using
 
-                        Dim lgb As New Drawing.Drawing2D.LinearGradientBrush(New Drawing.Point(Left, Top), New Drawing.Point(Left, Top + Height + 3), TopColor, BottomColor)
-                        GFX.FillPolygon(lgb, points)
+                        Using lgb As New Drawing.Drawing2D.LinearGradientBrush(New Drawing.Point(Left, Top), New Drawing.Point(Left, Top + Height + 3), TopColor, BottomColor)
+                            GFX.FillPolygon(lgb, points)
+                        End Using
                         GFX.DrawString(Text, fntTextbox, Drawing.Brushes.Black, Left + (Width \ 2) - (MouseS.Width \ 2) + 2, Top + (Height \ 2) - (MouseS.Height \ 2) + 1, sf)
 
                         Using sb As New Drawing.SolidBrush(FontColor)
