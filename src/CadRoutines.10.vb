@@ -146,7 +146,7 @@ Partial Module CadRoutines
                     ' Only this branch creates the helix, axis and cut. Every path through it
                     ' returns here, so the rebuild, configuration and unsuppress steps that follow
                     ' are not run for it.
-                    If mySpur.dblHelicalAngle > 0.001 And blnCreateWithHelix = True Then
+                    If mySpur.dblHelicalAngle > 0.01 And blnCreateWithHelix = True Then
                         Dim helixInfo As HelixCI
                         helixInfo = myPartFeaturesAll.HelicalGearTooth
                         helixCollection = CreateHelixByPlaneObject(retOpenSketch, vRef, helixInfo.dblHelixDiameter, helixInfo.dblYc, 1, helixInfo.dblPlaneOffset,
@@ -160,6 +160,7 @@ Partial Module CadRoutines
                         If helixCollection.Count > 0 Then
                             myHelix = helixCollection(1)
                         Else
+                            RestoreStates(swApp, retOpenSketch)
                             Return 12
                         End If
 
@@ -182,6 +183,7 @@ Partial Module CadRoutines
                             ' result is Nothing if the sketch or helix is missing, and an empty
                             ' collection if the feature could not be made.
                             myCutEntities = InsertHelixCut(retOpenSketch, retNewSketch, myHelix, myPartFeaturesAll.HelicalGearTooth.CutName, True)
+                            If myCutEntities Is Nothing OrElse myCutEntities.Count = 0 Then myUnused = Nothing
 
                             If Not myCutEntities Is Nothing Then
                                 If (myCutEntities.Count > 0) Then
@@ -189,8 +191,8 @@ Partial Module CadRoutines
                                     If myPartFeaturesAll.Pattern.PatternType = EntitiesCI.PatternType.Circular Then
                                         Try
                                             ' myUnused starts as a new Object. So return 10 is
-                                            ' reached whenever the pattern was not attempted (a
-                                            ' non-circular pattern or no cut features) as well as
+                                            ' reached whenever the pattern was not attempted for a
+                                            ' non-circular pattern, as well as
                                             ' when the pattern call returns an object. Return 11
                                             ' means the pattern returned Nothing, threw, or the
                                             ' cut produced no features.
@@ -203,12 +205,14 @@ Partial Module CadRoutines
                                                                         myPartFeaturesAll.Pattern.blnGeoPattern, 0.1)
                                         Catch ex As Exception
 
+                                            RestoreStates(swApp, retOpenSketch)
                                             Return 11
                                         End Try
                                     End If
                                 End If
                             End If
 
+                            RestoreStates(swApp, retOpenSketch)
                             If Not myUnused Is Nothing Then
                                 Return 10
 
@@ -216,6 +220,7 @@ Partial Module CadRoutines
                             Return 11
 
                         End If
+                        RestoreStates(swApp, retOpenSketch)
                         Return 0
 
                     Else
