@@ -321,13 +321,13 @@ ErrReturn:
 
         Dim longError As Long
 
-        ' A zero distance gives a coincident mate. Any other value gives a parallel mate, with
+        ' A zero distance gives a coincident mate. Any other value gives a distance mate, with
         ' dblDistance passed as the offset.
         If dblDistance = 0 Then
             ' 0.5235987755983 equals pi/6 radians, which is 30 degrees.
             Return objAssy.AddMate2(swMateType_e.swMateCOINCIDENT, 0, False, 0, 0, 0, 1, 1, 0, 0.5235987755983, 0.5235987755983, longError)
         Else
-            Return objAssy.AddMate2(swMateType_e.swMatePARALLEL, 0, False, dblDistance, 0, 0, 1, 1, 0, 0.5235987755983, 0.5235987755983, longError)
+            Return objAssy.AddMate2(swMateType_e.swMateDISTANCE, 0, False, dblDistance, dblDistance, dblDistance, 1, 1, 0, 0.5235987755983, 0.5235987755983, longError)
         End If
 
     End Function
