@@ -278,7 +278,7 @@ Partial Module CadRoutines
 
         Pause(2000)
 
-        Dim objDoc As SldWorks.AssemblyDoc = objSW.ActiveDoc
+        Dim objDoc As Object = objSW.ActiveDoc
 
 
         ' Make sure that there is an assembly open in SolidWorks
@@ -307,6 +307,8 @@ Partial Module CadRoutines
 
 
         objAssyDoc = objSW.ActiveDoc
+
+        If objAssyDoc Is Nothing Then Exit Sub
 
         Dim SelMgr As SldWorks.SelectionMgr = objDoc.SelectionManager
 
@@ -395,10 +397,9 @@ Partial Module CadRoutines
 
         Do Until objNextFeature Is Nothing
 
-            ' Only the first 7 characters are compared with "Cavity" plus Index. So Index 1 to 9
-            ' can match, and Index 1 also matches Cavity12. Index 10 or more never matches and
-            ' gives Nothing.
-            If Left(objNextFeature.Name, 7) = "Cavity" & Index.ToString Then
+            ' Only as many leading characters as "Cavity" plus Index has are compared, so Index 1
+            ' also matches Cavity12.
+            If Left(objNextFeature.Name, Len("Cavity" & Index.ToString)) = "Cavity" & Index.ToString Then
 
                 Return objNextFeature
             End If
@@ -543,9 +544,9 @@ Partial Module CadRoutines
         ' Ties the cutter's front plane to the assembly axis Axis1.
         objMate = objAssyDoc.AddMate2(SwConst.swMateType_e.swMateCOINCIDENT, SwConst.swMateAlign_e.swMateAlignCLOSEST, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
 
-        ' Hob spin for this step is the wheel angle times teeth times threads. With 40 teeth, 1
+        ' Hob spin for this step is the wheel angle times teeth divided by threads. With 40 teeth, 1
         ' thread and a step of 0.0157 rad, the cutter turns 0.628 rad about its own axis.
-        Dim dblRotation As Double = dblAngleRadians * intTeeth * intThreads
+        Dim dblRotation As Double = dblAngleRadians * intTeeth / intThreads
 
         objAssyDoc.ClearSelection2(True)
         Boolstatus = swModel.Extension.SelectByID2(strRightPlanePart & "@" & strCutter & "-" & intInstance.ToString & "@InterimAssy", "PLANE", 0, 0, 0, False, 0, Nothing, 0)
