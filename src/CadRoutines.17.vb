@@ -383,13 +383,13 @@ Partial Module CadRoutines
         boolstatus = swModel.Extension.SelectByID2(strFrontPlaneAssy, "PLANE", 0, 0, 0, True, 0, Nothing, 0)
 
         ' Zero gives coincident, and a positive value gives a flipped distance mate of that
-        ' length. A negative value gives a distance mate of 0, so its magnitude is not carried.
+        ' length. A negative value gives an unflipped distance mate of its magnitude.
         If PlaneDistanceMeters = 0 Then
             swMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
         ElseIf PlaneDistanceMeters > 0 Then
             swMate = swAssy.AddMate2(5, 0, True, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, longstatus)
         Else
-            swMate = swAssy.AddMate2(5, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swMate = swAssy.AddMate2(5, 0, False, Abs(PlaneDistanceMeters), Abs(PlaneDistanceMeters), Abs(PlaneDistanceMeters), 1, 1, 0, 0, 0, longstatus)
         End If
         varMate2 = swMate
     End Sub
