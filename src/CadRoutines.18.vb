@@ -117,7 +117,7 @@ Partial Module CadRoutines
         result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart1, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
         result = swModel.Extension.SelectByID2(strPlane(objAssy, 1), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
         'ADDS THE MATE BTWN AXIS AND TOP PLANE
-        myMate = swAssy.AddMate2(5, 0, False, Math.Abs(YDistanceMeters), Math.Abs(YDistanceMeters), Math.Abs(YDistanceMeters), 1, 1, 0, 0, 0, intErrorCode)
+        myMate = swAssy.AddMate2(5, 0, YDistanceMeters < 0, Math.Abs(YDistanceMeters), Math.Abs(YDistanceMeters), Math.Abs(YDistanceMeters), 1, 1, 0, 0, 0, intErrorCode)
 
         'CLEARS THE SELECTION
         swAssy.ClearSelection2(True)
@@ -125,7 +125,7 @@ Partial Module CadRoutines
         'SELECTS THE FRONT PLANE
         result = swModel.Extension.SelectByID2(strFrontPlanePart + "@" + strPart1, "PLANE", 0, 0, 0, False, 0, Nothing, 0)
         result = swModel.Extension.SelectByID2(strPlane(objAssy, 3), "PLANE", 0, 0, 0, True, 0, Nothing, 0)
-        swAssy.AddMate2(5, 0, True, XDistanceMeters, XDistanceMeters, XDistanceMeters, 1, 1, 0, 0, 0, intErrorCode)
+        swAssy.AddMate2(5, 0, XDistanceMeters >= 0, Math.Abs(XDistanceMeters), Math.Abs(XDistanceMeters), Math.Abs(XDistanceMeters), 1, 1, 0, 0, 0, intErrorCode)
 
         'DESELECTS THE SELECTION
         swAssy.ClearSelection2(True)
@@ -230,7 +230,7 @@ Partial Module CadRoutines
         result = swModel.Extension.SelectByID2("Axis1" + "@" + strPart2, "AXIS", 0, 0, 0, True, 0, Nothing, 0)
 
         ''ADDS THE GEAR MATE BETWEEN THE TWO AXES
-        myMate = swAssy.AddMate2(10, -1, False, 0.001, 0#, 0#, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, intErrorCode)
+        myMate = swAssy.AddMate2(10, -1, blnFlipGearMate, 0.001, 0#, 0#, dblTeeth1 / 1000, dblTeeth2 / 1000, 0.001, 0.5235987755983, 0.5235987755983, intErrorCode)
 
     End Sub
 
@@ -315,7 +315,7 @@ Partial Module CadRoutines
         ElseIf PlaneDistanceMeters > 0 Then
             swAssy.AddMate2(5, 0, True, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
         Else
-            swAssy.AddMate2(5, 0, False, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+            swAssy.AddMate2(5, 0, False, Math.Abs(PlaneDistanceMeters), 0, 0, 1, 1, 0, 0, 0, intErrorCode)
         End If
 
         'DESELECTS THE SELECTION
