@@ -639,7 +639,7 @@ Partial Friend Module CadRoutines
                                                                    SplitPartCI.Pattern.Name, True, SplitPartCI.Pattern.dblPatternRadius * dblCADScale)
                         Catch ex As Exception
                         End Try
-                    ElseIf PartFeaturesALL.Pattern.PatternType = EntitiesCI.PatternType.Linear Then
+                    ElseIf SplitPartCI.Pattern.PatternType = EntitiesCI.PatternType.Linear Then
                         objCircularPattern = PatternLinearCI(objCAD, swPart, CType(myMates.Item(1), Object).Name,
                                                                myMates, CType(objCADAxis, Object).Name, objCADAxis, SplitPartCI.Pattern.TeethToPattern,
                                                                SplitPartCI.Pattern.RepeatIncrement * 0.0254, SplitPartCI.Pattern.Name)
@@ -699,7 +699,7 @@ Partial Friend Module CadRoutines
                                                                BoreCI.Pattern.Name, True, 0.1)
                     End If
                 End If
-                If Not PartFeaturesALL.AuxiliarySketch.SketchCI.Entities Is Nothing Then
+                If Not BoreCI.AuxiliarySketch.SketchCI.Entities Is Nothing Then
                     swSketchFeat = DrawSketch(swPart, BoreCI.AuxiliarySketch.SketchCI.Entities,
                               BoreCI.AuxiliarySketch.SketchCI.Plane, Nothing, Nothing,
                               BoreCI.AuxiliarySketch.SketchCI.SketchName, Nothing, dblCADScale, 0, False)
