@@ -243,8 +243,10 @@ Partial Module CadRoutines
         If PlaneDistanceMeters = 0 Then
             ' Align 1 here, against 0 in AddCadNoneMate, sets which way the part faces.
             swMateOk = SwAsm.AddMate3(0, 1, False, 0, 0, 0, 0, 0, 0, 0, 0, True, longstatus)
-        Else
+        ElseIf PlaneDistanceMeters > 0 Then
             SwAsm.AddMate(5, 0, False, PlaneDistanceMeters, 0)
+        Else
+            SwAsm.AddMate(5, 0, True, Abs(PlaneDistanceMeters), 0)
         End If
 
         SwAsm.ClearSelection2(True)
@@ -283,8 +285,10 @@ Partial Module CadRoutines
 
         If PlaneDistanceMeters = 0 Then
             swMateOk = SwAsm.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
-        Else
+        ElseIf PlaneDistanceMeters > 0 Then
             SwAsm.AddMate(5, 0, False, PlaneDistanceMeters, 0)
+        Else
+            SwAsm.AddMate(5, 0, True, Abs(PlaneDistanceMeters), 0)
         End If
 
         SwAsm.ClearSelection2(True)
