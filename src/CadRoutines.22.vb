@@ -239,9 +239,9 @@ Partial Module CadRoutines
                                     strText = Left(strText, strText.Length - 1)
                                 Loop
                                 swTextBox.Text(intX, 1) = strText
-                                ' The start is 18 + 12 = 30, so this field covers characters 30 to
-                                ' 41. The field read just above ends at character 30.
-                                strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength, PlanetAngleMaxLength)
+                                ' The start is 18 + 12 + 1 = 31, so this field covers characters 31 to
+                                ' 42. The field read just above ends at character 30.
+                                strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength + 1, PlanetAngleMaxLength)
                                 Do Until Right(strText, 1) <> " "
                                     strText = Left(strText, strText.Length - 1)
                                 Loop
