@@ -1277,7 +1277,7 @@ TestingCad = False
                         Dim Tole_Class As SplineInternal.enumTolerance_Class = [Enum].Parse(GetType(SplineInternal.enumTolerance_Class), strVal)
                         .Tolerance_Class = Tole_Class
                     ElseIf .Standard = SplineInherit.InternationalStandard.SAE Then
-                        Return ""
+
                     End If
 
                     'FACE WIDTH LENGTH
