@@ -613,8 +613,8 @@ Partial Module CadRoutines
 
     ''' <summary>
     ''' Entries 0–8 hold the rotation, 9–11 the translation and 12 the scale (1). Only
-    ''' sngShaftAngleRAD enters the rotation: at π/2, entries 3 and 8 become about 0 and entry 5
-    ''' becomes -1.
+    ''' sngShaftAngleRAD enters the rotation: at π/2, entries 3 and 8 become about 0 and entries 5
+    ''' and 6 become -1.
     ''' </summary>
     Function AddBevelToAssembly(myCad As Object, myAssy As Object, strName As String, strText As String, X As Double, Y As Double, Z As Double, sngRotationRAD As Single, sngShaftAngleRAD As Single, chrAxis As Char) As Object
         Dim add1 As Object = myAssy
@@ -631,7 +631,7 @@ Partial Module CadRoutines
         num26(3) = -Math.Cos(sngShaftAngleRAD)
         num26(4) = 0
         num26(5) = -Math.Sin(sngShaftAngleRAD)
-        num26(6) = 0
+        num26(6) = -Math.Sin(sngShaftAngleRAD)
         num26(7) = 0
         num26(8) = Math.Cos(sngShaftAngleRAD)
         ' Specifie le placement du Component
