@@ -261,7 +261,7 @@ Partial Module CadRoutines
     ' 0-1-2, 2-3-4 and 4-5-6.
     For i = 0 To db1.Length - 5 Step 4
       DrawDxfArcBy3Points(db1(i) * FlipX, db1(i + 1) * FlipY, db1(i + 2) * FlipX, db1(i + 3) * FlipY, db1(i + 4) * FlipX, db1(i + 5) * FlipY, Layer, intEntityNumber, mySW)
-      intEntityNumber = 1
+      intEntityNumber += 1S
     Next
     ' After the loop, i is one step past the last arc. With 6 points (12 values), arcs 0-1-2 and
     ' 2-3-4 are drawn and i ends at 8. Since 8 < 9, a line joins point 4 to point 5. With an odd
@@ -398,10 +398,9 @@ Partial Module CadRoutines
         If mySpline.Is2d And objOptions.Tooth_Creation = Options.enmToothCreation.With_Arcs Then
           objNewEntity = CreateSeriesofArcs(objPart, objSketch, mySpline.DB(), mUnits, mySpline.Construction, objOptions.Constrain_Involute_Sketch, RotateRad)
         Else
-          ' Only the first quarter of DB is copied. A DB of 40 values gives myNewArray = 9, and
-          ' uNew holds DB(0) to DB(9). When the length is not a multiple of four, CShort rounds
-          ' the quotient instead of truncating it.
-          Dim myNewArray As Int16 = CShort(mySpline.DB.Length / 4 - 1), uNew(myNewArray) As Double
+          ' All of DB is copied. A DB of 40 values gives myNewArray = 39, and
+          ' uNew holds DB(0) to DB(39).
+          Dim myNewArray As Int16 = CShort(mySpline.DB.Length - 1), uNew(myNewArray) As Double
           For i = 0 To myNewArray
             uNew(i) = mySpline.DB(i)
           Next
