@@ -212,8 +212,8 @@ Partial Module CadRoutines
 
         ' GetHashCode on an enum returns its integer value, which is passed as the plane index.
         bRet = SwAsm.SelectByID(strPlane(SwAsm, mPlane.GetHashCode), "PLANE", 0, 0, 0)
-        ' The second selection is the axis with the fixed name "Axis1", appended to the plane.
-        bRet1 = SwAsm.andSelectByID("Axis1", "AXIS", 0, 0, 0)
+        ' The second selection is the axis named by strAxis, appended to the plane.
+        bRet1 = SwAsm.andSelectByID(strAxis, "AXIS", 0, 0, 0)
 
         If DirSE = HelixDirection.Right_Hand Then
             ' Unlike CreatePlaneAtAngle, the angle here is used as given in radians, with no
@@ -379,7 +379,7 @@ Partial Module CadRoutines
             Case CadUnits.ciIN
 
                 If objComponent.Units = ciUnits.Inches Then
-                    Return 0.001
+                    Return 0.0254
 
                 Else
                     Return 0.001
