@@ -374,8 +374,8 @@ Partial Module CadRoutines
                         .dblHubDiameterSide(2) = GetLinearValueCustomInfo(blnFromFile, "mgSpurGearHubDiameter2", objCadPart)
                         .dblHubProjectionSide(2) = GetLinearValueCustomInfo(blnFromFile, "mgSpurGearHubProjection2", objCadPart)
                         .dblHubFilletSide(2) = GetLinearValueCustomInfo(blnFromFile, "mgSpurGearFillet2", objCadPart)
-                        DefaultGTX.objSpurGear1.dblBore(DefaultGTX.objSpurGear1) = GetLinearValueCustomInfo(blnFromFile, "mgBore", objCadPart)
-                        .dblBore(DefaultGTX.objSpurGear2) = GetLinearValueCustomInfo(blnFromFile, "Bore", objCadPart)
+                        DefaultGTX.objSpurGear1.dblBore(DefaultGTX.objSpurGear1) = GetLinearValueCustomInfo(blnFromFile, "Bore", objCadPart)
+                        .dblBore(DefaultGTX.objSpurGear2) = GetLinearValueCustomInfo(blnFromFile, "mgBore", objCadPart)
                     End With
                 End If
             ' Each product type judges units again from its own property and resets the scale, so
@@ -468,8 +468,8 @@ Partial Module CadRoutines
                         DefaultGTX.objBevel01.Spiral_Direction = Bevel.SpiralDirection.Left_hand
                         DefaultGTX.objBevel02.Spiral_Direction = Bevel.SpiralDirection.Right_Hand
                     Else
-                        DefaultGTX.objBevel01.Spiral_Direction = Bevel.SpiralDirection.Left_hand
-                        DefaultGTX.objBevel02.Spiral_Direction = Bevel.SpiralDirection.Right_Hand
+                        DefaultGTX.objBevel01.Spiral_Direction = Bevel.SpiralDirection.Right_Hand
+                        DefaultGTX.objBevel02.Spiral_Direction = Bevel.SpiralDirection.Left_hand
                     End If
                 Else
 
