@@ -188,7 +188,7 @@ Partial Public Class frmCadEditModelsGTX
         Dim mySelMgr As Object = myDoc.SelectionManager
         objCAD.ActiveDoc.ActiveView.FrameState = 1  ' 1 - Normal window
 
-        blnSelected = myDoc.Extension.SelectByID2(strPlaneName, "PLANE", 0, 0, 0, True, 0, Nothing, 1)
+        blnSelected = myDoc.Extension.SelectByID2(strPlaneName, "PLANE", 0, 0, 0, False, 0, Nothing, 1)
         ' If the plane is not found, nothing changes and an empty string is still returned.
         If blnSelected Then
             Dim swFeature As SldWorks.Feature = mySelMgr.GetSelectedObject5(1)
