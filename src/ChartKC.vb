@@ -102,25 +102,25 @@ Public Class ChartKC
                 Dim Points() As Point = New Point() {New Point(intX1, intY1 - Y1h), New Point(intX12, intY1 - Y1h), New Point(intX12, intY1 - Y2h), New Point(intX1, intY1 - Y2h)}
                 ' Hub bands span the left half from intX1 to intX12, and shaft bands span the
                 ' right half from intX12 to intX2.
-                Using PN As Pen = New Pen(Color.Blue, 1)
+                Using PN As Pen = New Pen(Color.Blue, 1), BR As New SolidBrush(Color.Blue)
                     GFX.DrawPolygon(PN, Points)
-                    GFX.FillPolygon(New SolidBrush(Color.Blue), Points)
+                    GFX.FillPolygon(BR, Points)
                 End Using
                 Points = New Point() {New Point(intX12, intY1 - Y3s), New Point(intX2, intY1 - Y3s), New Point(intX2, intY1 - Y2s), New Point(intX12, intY1 - Y2s)}
-                Using PN As Pen = New Pen(Color.Blue, 1)
+                Using PN As Pen = New Pen(Color.Blue, 1), BR As New SolidBrush(Color.Blue)
                     GFX.DrawPolygon(PN, Points)
-                    GFX.FillPolygon(New SolidBrush(Color.Blue), Points)
+                    GFX.FillPolygon(BR, Points)
                 End Using
                 Points = New Point() {New Point(intX1, intY1 - Y2h), New Point(intX12, intY1 - Y2h), New Point(intX12, intY1 - Y3h), New Point(intX1, intY1 - Y3h)}
-                Using PN As Pen = New Pen(Color.Blue, 1)
+                Using PN As Pen = New Pen(Color.Blue, 1), BR As New SolidBrush(Color.LightBlue)
                     GFX.DrawPolygon(PN, Points)
-                    GFX.FillPolygon(New SolidBrush(Color.LightBlue), Points)
+                    GFX.FillPolygon(BR, Points)
                 End Using
                 'shaft lines
                 Points = New Point() {New Point(intX12, intY1 - Y2s), New Point(intX2, intY1 - Y2s), New Point(intX2, intY1 - Y1s), New Point(intX12, intY1 - Y1s)}
-                Using PN As Pen = New Pen(Color.Blue, 1)
+                Using PN As Pen = New Pen(Color.Blue, 1), BR As New SolidBrush(Color.LightBlue)
                     GFX.DrawPolygon(PN, Points)
-                    GFX.FillPolygon(New SolidBrush(Color.LightBlue), Points)
+                    GFX.FillPolygon(BR, Points)
                 End Using
 
             End Using
