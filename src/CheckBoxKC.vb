@@ -118,6 +118,7 @@ Public Class CheckBoxKC
 
                 Dim brush3 As New SolidBrush(objOptions.Style.Color_Mouse_Over)
                 GFX.FillPolygon(brush3, drawPoints)
+                brush3.Dispose()
 
                 Dim fntStyle As New FontStyle
 
@@ -129,7 +130,7 @@ Public Class CheckBoxKC
                     fntStyle = FontStyle.Bold
                 End If
 
-                Using f As New Font(objOptions.Style.FontLabel.FontFamily.ToString, objOptions.Style.FontLabel.Size, fntStyle, GraphicsUnit.Pixel)
+                Using f As New Font(objOptions.Style.FontLabel.FontFamily, objOptions.Style.FontLabel.Size, fntStyle, GraphicsUnit.Pixel)
                     Using brush As New SolidBrush(objOptions.Style.Color_Font_TypicalLabel)
                         GFX.DrawString(Text, f, brush, Me.Left + Me.Height * 1.5, Me.Top - 1)
                     End Using
