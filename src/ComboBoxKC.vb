@@ -50,7 +50,9 @@ Public Class ComboBoxKC
                 ' There is no hover highlight while resizing.
                 If MSX > Left And MSX < Left + Width And MSY > Top And MSY < Top + Height And Resizing = False Then
 
-                    GFX.FillPolygon(New SolidBrush(objOptions.Style.Color_Mouse_Over), ButtonPoints)
+                    Using hoverBrush As New SolidBrush(objOptions.Style.Color_Mouse_Over)
+                        GFX.FillPolygon(hoverBrush, ButtonPoints)
+                    End Using
 
                     ' Only the box with this property name also shows the assembly name, 24 px
                     ' below its top, and only while hovered.
@@ -120,6 +122,7 @@ Public Class ComboBoxKC
 
                 '############## DRAW TRIANGLE ##################
                 bgBrush = New System.Drawing.Drawing2D.LinearGradientBrush(New Point(Left, Top), New Point(Left, Top + 18), Color.FromArgb(255, 177, 177, 177), Color.FromArgb(255, 66, 66, 66))
+                bgBrush.Dispose()
 
                 Using myBrush As New SolidBrush(Color.Black)
 
@@ -137,7 +140,7 @@ Public Class ComboBoxKC
 
                     End If
 
-                    Using myPen As New Pen(Color.Black, 1)
+                    Using myPen As New Pen(myBrush.Color, 1)
                         ' This is a V 8 px wide and 4 px tall, centred on the box's vertical
                         ' middle, with its tip 8 px in from the right edge.
                         GFX.DrawLine(myPen, New Point(Left + Width - 12, Top + Height / 2 - 2), New Point(Left + Width - 8, Top + Height / 2 + 2))
