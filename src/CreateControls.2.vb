@@ -514,6 +514,7 @@ Partial Module CreateControls
     Sub CreateControlsEllipticalExpAnnotate()
 
         'tabs
+        If colEllipticalExpAnnotate Is Nothing = False Then colEllipticalExpAnnotate.Clear()
         colEllipticalExpAnnotate.Add(myEllipticalTabCAD)
 
         Dim mypps As New PropertyGridKC
@@ -618,8 +619,10 @@ Partial Module CreateControls
     Sub CreateControlsEllipticalExpCAD()
 
         'tabs
+        If colEllipticalExpCAD Is Nothing = False Then colEllipticalExpCAD.Clear()
         colEllipticalExpCAD.Add(myEllipticalTabCAD)
         With myEllipticalTabCAD
+            .colTabs.Clear()
             Dim tabCreate As New TabKC
             tabCreate.Name = objOptions.Language.Create
             tabCreate.PropertyName = "Create"
