@@ -401,6 +401,7 @@ Partial Module CreateControls
         shh += hh
     End Sub
     Public Sub CreateControlsCycloidalExpAnnotate()
+        If Not colCycloidalExpAnnotate Is Nothing Then colCycloidalExpAnnotate.Clear()
         ' The same tab strip object goes into both collections, so the Create/Annotate tabs show
         ' on either page. Its tabs and size are set in CreateControlsCycloidalExpCAD.
         colCycloidalExpAnnotate.Add(myCycloidalTabCAD)
@@ -509,12 +510,14 @@ Partial Module CreateControls
 
     End Sub
     Public Sub CreateControlsCycloidalExpCAD()
+        If Not colCycloidalExpCAD Is Nothing Then colCycloidalExpCAD.Clear()
         colCycloidalExpCAD.Add(myCycloidalTabCAD)
 
         '---
         'Tabs
         '---
         With myCycloidalTabCAD
+            .colTabs.Clear()
             ' Tab text comes from the language setting, while PropertyName stays a fixed key.
             .colTabs.Add(New TabKC With {.Name = objOptions.Language.Create, .PropertyName = "Create"})
             .colTabs.Add(New TabKC With {.Name = objOptions.Language.Annotate, .PropertyName = "Annotate"})
