@@ -105,7 +105,7 @@ Module CreateControls
         colSpurExpSizingPitting.Add(lblModulus)
         With lblModulus
             .Text = objOptions.Language.E_Modulus_of_Elasticity
-            .PropertyName = "Web_Thickness"
+            .PropertyName = "E_Modulus_of_Elasticity"
             .Top = columnY + 3
             .Left = CShort(dblBlock3StartX - dblLabelSpacingX)
         End With
