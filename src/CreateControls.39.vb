@@ -442,7 +442,7 @@ Partial Module CreateControls
 
         colControlsForm.Add(FormFrameMS)
         With FormFrameMS
-            .Left = Form1.Width - 22
+            .Left = 0
             .Top = 4
             .Width = 16
             .Height = 16
