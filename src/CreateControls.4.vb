@@ -543,8 +543,7 @@ Partial Module CreateControls
             .Left = X - .Width
             .Top = columnY
             .Height = defaultHeight
-            .Components.Add(objSpurGear2)
-            .ForPinionGearBoth = PinionGearBoth.Gear
+            .Components.Add(objSplineEXT)
             .UniqueName = "SplineEXTDiameterMajor"
             .ArrowInCenter = True
             .MouseOverText = "Diameters"
