@@ -374,8 +374,9 @@ Partial Module CreateControls
 		colSplinesExpCAD.Add(mySplineTabCAD)
 
 		With mySplineTabCAD
-			' colTabs is not cleared first, so running this routine twice adds the four tabs
+			' colTabs is cleared first, so running this routine twice does not add the four tabs
 			' again.
+			.colTabs.Clear()
 			.colTabs.Add(New TabKC With {.Name = objOptions.Language.Create,
 				   .PropertyName = "Create"})
 			.colTabs.Add(New TabKC With {.Name = objOptions.Language.Annotate,
