@@ -195,7 +195,7 @@ Partial Module CreateControls
             For Each item In System.Enum.GetValues(GetType(Options.enmDecimalPlaces))
                 .Items.Add(item)
             Next
-            .Text = Default1.objOptions.Decimal_Places.ToString + ":"
+            .Text = Default1.objOptions.Decimal_Places.ToString
             .Components.Add(Default1.objOptions)
             .PropertyName = "Decimal_Places"
             .FontStyle = FontStyle.Regular
@@ -223,7 +223,7 @@ Partial Module CreateControls
             For Each item In System.Enum.GetValues(GetType(ciUnits))
                 .Items.Add(item)
             Next
-            .Text = Default1.objOptions.Default_Units.ToString + ":"
+            .Text = Default1.objOptions.Default_Units.ToString
             .Components.Add(Default1.objOptions)
             .PropertyName = "Default_Units"
             .FontStyle = FontStyle.Regular
@@ -522,7 +522,7 @@ Partial Module CreateControls
                 .Items.Add(item)
             Next
             ' Items(1) needs Options.SWVersion to have at least two members, or this line throws.
-            .Text = cboCADVersion.Items(1)
+            .Text = cboCADVersion.Items(1).ToString
             .Components.Add(Default1.objOptions)
             .PropertyName = "cboCADVersion"
             .FontStyle = FontStyle.Regular
