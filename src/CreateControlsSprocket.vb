@@ -452,6 +452,7 @@ Partial Module CreateControls
 	Public Sub CreateControlsSprocketsAnnotate()
 		' The same tab strip object also goes into the CAD collection, so the Create and Annotate
 		' tabs show in both views. CreateControlsSprocketsCAD sets its tabs and position.
+		colSprocketExpAnnotate.Clear()
 		colSprocketExpAnnotate.Add(mySprocketsTabCAD)
 		Dim objPropertyGrid As New PropertyGridKC
 		colSprocketExpAnnotate.Add(objPropertyGrid)
@@ -558,10 +559,12 @@ Partial Module CreateControls
 	''' constraint option, and the SOLIDWORKS and DXF buttons, all into colSprocketExpCAD.
 	''' </summary>
 	Public Sub CreateControlsSprocketsCAD()
+		colSprocketExpCAD.Clear()
 		colSprocketExpCAD.Add(mySprocketsTabCAD)
 		Dim columnX As Short
 		
 		With mySprocketsTabCAD
+            .colTabs.Clear()
             .colTabs.Add(New TabKC With {.Name = objOptions.Language.Create, .PropertyName = "Create"})
             .colTabs.Add(New TabKC With {.Name = objOptions.Language.Annotate, .PropertyName = "Annotate"})
             .UniqueName = "SprocketCAD"
