@@ -157,6 +157,7 @@ Module CreateModelsGTX
                     Dim dblDiPDefault As Double = objSpur.dblDiametralPitch
                     Dim dblPAngDefault As Double = objSpur.dblPressureAngle
                     Dim dblDefaultDIA As Double = objSpur.dblMajorDiameter
+                    Dim dblAddDefault As Double = objSpur.dblAddendum
                     Dim intGT As Spur.Standards = objSpur.Gear_Standard
                     Dim tempName As String = objSpur.strName
                     ' The suffix keeps the shrunk tooth's name distinct, so a rate of 0.005 gives
@@ -179,6 +180,8 @@ Module CreateModelsGTX
                     objSpur.Gear_Standard = intGT
                     objSpur.dblDiametralPitch = dblDiPDefault
                     objSpur.dblPressureAngle = dblPAngDefault
+                    objSpur.dblMajorDiameter = dblDefaultDIA
+                    objSpur.dblAddendum = dblAddDefault
                     objSpur.strName = tempName
                     objAP.strComponentName = objSpur.strName
                 Else
@@ -643,13 +646,13 @@ Module CreateModelsGTX
                     If objW.Create_Worm_and_or_Wheel = WormGearSet.CreateWormWheel.Both_models_and_assembly Or objW.Create_Worm_and_or_Wheel = WormGearSet.CreateWormWheel.Both_models_only Or objW.Create_Worm_and_or_Wheel = WormGearSet.CreateWormWheel.Worm_only Then
                         add = CadRoutines.AddComponentToAssembly(swApp, objCadAssy, strTemp, "Default", apS.dblX * mUnits, -apS.dblY * mUnits, -apS.dblZ * mUnits, 0, "Z"c)
                         If add Is Nothing Then MessageBox.Show(strTemp & "  add is nothing")
-                        Call CadRoutines.UnfixPartCad(objCadAssy, objC.strName & "_nut-1@" & strAssyName)
+                        Call CadRoutines.UnfixPartCad(objCadAssy, objC.strName & "_worm-1@" & strAssyName)
                     End If
                 ElseIf TypeOf (objC) Is ACMEScrewThreadSet Then
                     strTemp = strPath1 & objC.strName & "_nut" & strPartExtension
                     add = CadRoutines.AddComponentToAssembly(swApp, objCadAssy, strTemp, "Default", apS.dblX * mUnits, -apS.dblY * mUnits, -apS.dblZ * mUnits, apS.sngMateCompensateAngle, "Z"c)
                     If add Is Nothing Then MessageBox.Show(strTemp & "  add is nothing")
-                    Call CadRoutines.UnfixPartCad(objCadAssy, objC.strName & "_screw-1@" & strAssyName)
+                    Call CadRoutines.UnfixPartCad(objCadAssy, objC.strName & "_nut-1@" & strAssyName)
                     strTemp = strPath1 & objC.strName & "_screw" & strPartExtension
                     ' The screw, the lobes and the EXT part go in a quarter turn (pi/2) past their
                     ' partner's compensation angle.
@@ -888,7 +891,7 @@ Module CreateModelsGTX
                                         strTemp = (i1 + 1).ToString
                                         strTemp.Replace(" ", "")
                                         strTemp = "-" & strTemp & "@"
-                                        CadRoutines.AddCadSimpleGearMate(objCadAssy, objSpurSun.intNumberOfTeeth, objSpurP.intNumberOfTeeth, objC3.dblZ * mUnits, objSpurSun.strName, strTemp & strAssyName, objSpurP.strName, strTemp & strAssyName, False)
+                                        CadRoutines.AddCadSimpleGearMate(objCadAssy, objSpurRing.intNumberOfTeeth, objSpurP.intNumberOfTeeth, objC3.dblZ * mUnits, objSpurRing.strName, strTemp & strAssyName, objSpurP.strName, strTemp & strAssyName, True)
                                     End If
                                 End If
                             End If
