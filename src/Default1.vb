@@ -542,7 +542,7 @@ L0:
         Else
             '------------------------------------------------------------------------------------
             'Subtract
-            If InStr(StringInOut, "-") > 1 And InStr(StringInOut, "-") < StringInOut.Length Then
+            If InStrRev(StringInOut, "-") > 1 And InStrRev(StringInOut, "-") < StringInOut.Length Then
                 SimpleMathAdd(StringInOut, ExtractedValue, Places, Length_Units, Pass, MathType.Minus)
             Else
                 '------------------------------------------------------------------------------------
