@@ -30,6 +30,7 @@ Module DefaultGTX
             objFileReader = My.Computer.FileSystem.OpenTextFileReader(myFileName)
         Catch ex As Exception
             If objFileReader IsNot Nothing Then objFileReader.Close()
+            blnOpeningFile = False
             Return False
         End Try
 
@@ -43,7 +44,7 @@ Module DefaultGTX
         objFileReader.Close()
         ' Only the third line marks a legacy file; any other file skips conversion and goes
         ' straight to zoom and refresh.
-        If InStr(strArray(2), "ProductType") Then
+        If strArray.Length > 2 AndAlso InStr(strArray(2), "ProductType") > 0 Then
             If InStr(strArray(2), "Spur/Helical") Then
                 ConvertGearTraxFile.OpenLegacyGearTraxSpur(strArray, strFileName)
 
@@ -62,6 +63,7 @@ Module DefaultGTX
                 UpdateTABs()
             Else
                 MessageBox.Show("Only spur gear files can be converted.", "GearTrax", MessageBoxButtons.OK)
+                blnOpeningFile = False
                 Return False
             End If
         End If
