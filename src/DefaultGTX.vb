@@ -44,9 +44,9 @@ Partial Module DefaultGTX
         Try
             ' FileMode.Create replaces an existing options file from the start rather than
             ' appending to it.
-            Dim stream As New System.IO.FileStream(pthOptions, System.IO.FileMode.Create)
-            formatter.Serialize(stream, objOptions)
-            stream.Close()
+            Using stream As New System.IO.FileStream(pthOptions, System.IO.FileMode.Create)
+                formatter.Serialize(stream, objOptions)
+            End Using
         Catch exc As Exception
             ' Failures are only shown to the user and not rethrown, so callers carry on as if the
             ' save had worked.
