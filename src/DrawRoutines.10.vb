@@ -14,7 +14,7 @@ Partial Module DrawRoutines
     Public Function GetHexHeadAcrossFlats(ByVal sngScrewSize As Single, ByVal myInch As Single) As Single
         sngScrewSize = sngScrewSize / myInch
         Select Case sngScrewSize
-            Case 0.1875, 0.19 : Return 0.3125 * myInch
+            Case 0.1875, 0.19F : Return 0.3125 * myInch
             Case 0.25 : Return 0.4375 * myInch
             Case 0.3125 : Return 0.5 * myInch
             Case 0.375 : Return 0.5625 * myInch
@@ -36,7 +36,7 @@ Partial Module DrawRoutines
     Public Function GetHexHeadHeight(ByVal sngScrewSize As Single, ByVal myInch As Single) As Single
         sngScrewSize = sngScrewSize / myInch
         Select Case sngScrewSize
-            Case 0.1875, 0.19 : Return 0.12 * myInch
+            Case 0.1875, 0.19F : Return 0.12 * myInch
             Case 0.25 : Return 0.156 * myInch
             Case 0.3125 : Return 0.23 * myInch
             Case 0.375 : Return 0.295 * myInch
@@ -211,7 +211,7 @@ Partial Module DrawRoutines
         Dim dashValues() As Single = {4, 2, 4, 2}
         myPen.DashPattern = dashValues
         DrawCircle3dRev2(g, myPen, dblScrewSize, X, Y, Z, 0, sngShaftAngle, Xc, Yc, Zc, sngMateAngle * (PI / 180), sngEW, sngNS, 60, myScale, 0.25, pts)
-        DrawCylinderEdgesRev2(g, myPen, "X", dblScrewSize, X, Y, Z, dblScrewSize, X, Y, Z + dblScrewLength, Xc, Yc, Zc, sngShaftAngle, sngMateAngle, sngEW, sngNS, myScale)
+        DrawCylinderEdgesRev2(g, myPen, "Z", dblScrewSize, X, Y, Z, dblScrewSize, X, Y, Z + dblScrewLength, Xc, Yc, Zc, sngShaftAngle, sngMateAngle * (PI / 180), sngEW, sngNS, myScale)
         DrawCircle3dRev2(g, myPen, dblClearanceHoleDia, X, Y, Z, 0, sngShaftAngle, Xc, Yc, Zc, sngMateAngle * (PI / 180), sngEW, sngNS, 60, myScale, 0.25, pts)
         DrawCircle3dRev2(g, myPen, dblClearanceHoleDia, X, Y, Z + dblClearanceHoleDepth, 0, sngShaftAngle, Xc, Yc, Zc, sngMateAngle * (PI / 180), sngEW, sngNS, 60, myScale, 0.25, pts)
         DrawCylinderEdgesRev2(g, myPen, "X", dblClearanceHoleDia, X, Y, Z + dblClearanceHoleDepth, dblClearanceHoleDia, X, Y, Z, Xc, Yc, Zc, sngShaftAngle, sngMateAngle, sngEW, sngNS, myScale)
@@ -313,6 +313,7 @@ Partial Module DrawRoutines
             DrawCircle3dRev2(g, myPen4, Pd, 0, 0, Width1, 0, myShaftAngle, Xc, Yc, Zc, 0, sngEW, sngNS, 150, Scale, 0.25, pts)
             DrawCircle3dRev2(g, myPen4, Pd, 0, 0, Width2, 0, myShaftAngle, Xc, Yc, Zc, 0, sngEW, sngNS, 150, Scale, 0.25, pts)
         End If
+        myPen4.Dispose()
 
 
     End Sub
@@ -421,6 +422,7 @@ Partial Module DrawRoutines
                 Next
             End If
         End If
+        myPen4.Dispose()
     End Sub
     ''' <summary>
     ''' Pitch lines of a conical gear run along the cone from the outer pitch circle back toward the
