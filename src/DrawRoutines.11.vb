@@ -139,9 +139,6 @@ Partial Module DrawRoutines
                 pty = pty + Yc
 
                 ptz = ptz + Zc
-                ptx = ptx + Xc * 25.4 / in_mm
-                pty = pty + Yc * 25.4 / in_mm
-                ptz = ptz + Zc * 25.4 / in_mm
 
                 RotatePoint3d(ptx, pty, ptz, sngEW, sngNS, 1)
 
@@ -239,14 +236,18 @@ Partial Module DrawRoutines
         Dim iX As Single
         Dim iY As Single
         Dim SinZz, CosZz As Single
+        SinZz = CSng(Sin(EWd * PI / 180))
+        CosZz = CSng(Cos(EWd * PI / 180))
 
         x1 = CSng(X * CosZz - (gZc) * SinZz)
         Dim y1 As Single
         y1 = CSng(X * SinZz + gZc * CosZz)
         Dim SinZy, CosZy As Single
+        SinZy = CSng(Cos(NSd * PI / 180))
+        CosZy = CSng(-Sin(NSd * PI / 180))
 
-        y1 = CSng(Y * CosZy + SinZy * y1)
         iY = CSng(Y * SinZy - CosZy * y1)
+        y1 = CSng(Y * CosZy + SinZy * y1)
         iX = CSng(x1)
 
         ' Each call grows the array by one; Nothing starts a one-element array.
@@ -276,9 +277,8 @@ Partial Module DrawRoutines
         Dim ang As Short
 
         Dim runAngle As Double
-        ' The radius is measured from the origin, while the angles below are taken about (gXc,
-        ' gYc).
-        Dim MaxRadius As Single = CSng(Sqrt((Xs ^ 2) + (Ys ^ 2)))
+        ' The radius and the angles below are both taken about (gXc, gYc).
+        Dim MaxRadius As Single = CSng(Sqrt(((Xs - gXc) ^ 2) + ((Ys - gYc) ^ 2)))
 
         startAngle = CalculateLineAngle(gXc, gYc, Xs, Ys)
         endAngle = CalculateLineAngle(gXc, gYc, Xe, Ye)
@@ -589,7 +589,6 @@ Partial Module DrawRoutines
                 z1 = CSng(gZc)
 
                 RotatePoint3d(x1, y1, z1, sngEW, sngNS, 1)
-                gZc = CDbl(z1)
                 AddPoint(pts, x1, y1, Scale)
             Next
             If Not pts Is Nothing Then g.DrawCurve(myPen, pts, 0.25)
