@@ -403,7 +403,7 @@ Partial Module DrawRoutines
 
             dblCircleEcc = DefaultGTX.objAPSpurGear2(True)
             If Not Math.Round(dblCircleEcc, 3) = Math.Round(DefaultGTX.objSpurGear2.dblPitchDiameter, 3) Then
-                DrawCircle3dRev2(g, PenGrayDash, dblCircleEcc / DefaultGTX.objSpurGear2.Inch, 0, 0, 0, 0, CSng(DefaultGTX.objAPSpurGear2.dblSpurShaftAngle), DefaultGTX.objAPSpurGear2.dblX / DefaultGTX.objSpurGear2.Inch, DefaultGTX.objAPSpurGear2.dblY / DefaultGTX.objSpurGear2.Inch, DefaultGTX.objAPSpurGear2.dblZ / DefaultGTX.objSpurGear2.Inch, 0, sngEW, sngNS, 60, Scale, 0.25, pc_Circle3dVertice)
+                DrawCircle3dRev2(g, PenGrayDash, dblCircleEcc / DefaultGTX.objSpurGear2.Inch, 0, 0, 0, 0, CSng(DefaultGTX.objAPSpurGear2.dblSpurShaftAngle), DefaultGTX.objAPSpurGear2.dblX / DefaultGTX.objSpurGear2.Inch, -DefaultGTX.objAPSpurGear2.dblY / DefaultGTX.objSpurGear2.Inch, DefaultGTX.objAPSpurGear2.dblZ / DefaultGTX.objSpurGear2.Inch, 0, sngEW, sngNS, 60, Scale, 0.25, pc_Circle3dVertice)
             End If
 
         ElseIf blnExternalRack Then
