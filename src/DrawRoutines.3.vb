@@ -241,6 +241,7 @@ Partial Module DrawRoutines
         myLine = 10 / Scale
         DrawLine3dRev2(g, myPen, myLine / g.DpiX, 0, 0, -myLine / g.DpiX, 0, 0, 0, 0, xc, -yc, zc, sngEW, sngNS, 0, Scale, 1)
         DrawLine3dRev2(g, myPen, 0, myLine / g.DpiX, 0, 0, -myLine / g.DpiX, 0, 0, 0, xc, -yc, zc, sngEW, sngNS, 0, Scale, 1)
+        myPen.Dispose()
     End Sub
 
     Public Sub DrawCenterPoint3D(ByVal g As Graphics, ByVal x As Single, ByVal y As Single, ByVal z As Single, ByVal sngMateAngle As Single, ByVal sngEW As Single, ByVal sngNS As Single, ByVal Scale As Single)
@@ -254,6 +255,7 @@ Partial Module DrawRoutines
         DrawLine3d(g, myPen, x + 10 / g.DpiX, y, 0, x - 10 / g.DpiX, y, 0, 0, 0, z, sngMateAngle, sngEW, sngNS, 0, Scale, 1)
         DrawLine3d(g, myPen, x, y + 10 / g.DpiX, 0, x, y - 10 / g.DpiX, 0, 0, 0, z, sngMateAngle, sngEW, sngNS, 0, Scale, 1)
         DrawLine3d(g, myPen, x, y, 10 / g.DpiX, x, y, -10 / g.DpiX, 0, 0, z, sngMateAngle, sngEW, sngNS, 0, Scale, 1)
+        myPen.Dispose()
     End Sub
 
     Public Sub DrawLine3d(ByVal g As Graphics, ByVal myPen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double,
