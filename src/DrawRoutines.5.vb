@@ -229,7 +229,7 @@ Partial Module DrawRoutines
                 dblCB = (c.dblBacklash + dblExDist) / myAP.dblOperatingPitchDiameter(True)     'Use BACKLASH SIGN
             Else
                 If c.Gear_Standard = Spur.Standards.DIN_867 Then
-                    dblCB = (c.intDINUpperToothThicknessAllowance / 1000 / Math.Cos(c.dblHelicalAngle * Deg2Rad)) / 25.4 * c.Inch / c.dblPitchDiameter     'Use BACKLASH SIGN
+                    dblCB = -(c.intDINUpperToothThicknessAllowance / 1000 / Math.Cos(c.dblHelicalAngle * Deg2Rad)) / 25.4 * c.Inch / c.dblPitchDiameter     'Use BACKLASH SIGN
                 Else
                     dblCB = (c.dblBacklash / c.dblPitchDiameter)     'CB is a component of the tooth loop angle
                 End If
@@ -500,7 +500,7 @@ Partial Module DrawRoutines
 
             ' With no profile data nothing is drawn, including the closing lines, pitch line and
             ' rack body.
-            If m_DB Is Nothing Then Exit Sub
+            If m_DB Is Nothing Then penPL.Dispose() : Exit Sub
             sngX1 = CSng(m_DB(0))
             ' Each tooth spans -p/2 to +p/2 about its offset; as the offset grows by p, tooth i
             ' ends where tooth i + 1 starts, e.g. p = 0.5: tooth 0 ends at 0.25 and tooth 1 starts
