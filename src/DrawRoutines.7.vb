@@ -131,7 +131,7 @@ Partial Module DrawRoutines
 
 			'Draw keyseat (WIDTH 1)
 			DrawLine3dRev2(g, pen, X1, Y1, Width1, X3, Y3, Width1, sngZX, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
-			DrawLine3dRev2(g, pen, X3, Y3, Width1, X4, Y4, Width1, sngZY, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
+			DrawLine3dRev2(g, pen, X3, Y3, Width1, X4, Y4, Width1, sngZX, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
 			DrawLine3dRev2(g, pen, X4, Y4, Width1, X2, Y2, Width1, sngZX, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
 
 			'Draw front connecting lines
