@@ -260,10 +260,10 @@ Partial Module DrawRoutines
                 Next
             Else
                 'draw hub circles
-                DrawCircle3dRev2(g, penSL, dblHubBoreDia, dblX, dblY, dblZ, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
-                DrawCircle3dRev2(g, penSL, dblBushingID, dblX, dblY, dblZ - dblFilletDia, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
-                DrawCircle3dRev2(g, penSL, dblBoreDia, dblX, dblY, dblZ - dblDistance, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
-                DrawCircle3dRev2(g, penSL, dblSmallEndDia, dblX, dblY, dblZ - dblDistance + dblFilletDia, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
+                DrawCircle3dRev2(g, penSL, dblHubBoreDia, dblX, dblY, dblZ, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
+                DrawCircle3dRev2(g, penSL, dblBushingID, dblX, dblY, dblZ - dblFilletDia, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
+                DrawCircle3dRev2(g, penSL, dblBoreDia, dblX, dblY, dblZ - dblDistance, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
+                DrawCircle3dRev2(g, penSL, dblSmallEndDia, dblX, dblY, dblZ - dblDistance + dblFilletDia, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, sngScale1, 0.25, arrPnts)
             End If
 
             'draw hub bore cylinders
