@@ -18,7 +18,8 @@ Partial Module DrawRoutines
             MessageBox.Show("Public Sub DrawTaperBushing should be Public Sub DrawTaperBushingBevel")
             Exit Sub
         End If
-        ' This mutates the caller's Pen, so it stays at alpha 120 after this returns.
+        ' The caller's Pen is drawn at alpha 120 here and its colour is restored before returning.
+        Dim clrOriginalPen As Color = penSL.Color
         penSL.Color = Color.FromArgb(120, penSL.Color)
 
         Dim aryP1Frame() As PointF = Nothing
@@ -238,8 +239,8 @@ Partial Module DrawRoutines
             x4 = Sin(f4 + myAP.sngMateCompensateAngle) * sngBoltCircle
             y4 = Cos(f4 + myAP.sngMateCompensateAngle) * sngBoltCircle
             DrawTappedHoleRev2(g, penSL, intDirector, "Z", sngTapSize, sngTapDrill, sngTapDrillDepth, sngTapDepth, 2.059, x4, y4, _
-                               -(e), 0, 0, myAP.dblX, _
-                               myAP.dblY, myAP.dblZ, sngZDepth, 0, sngEW, sngNS, sngScale)
+                               -(e), 0, 0, x, _
+                               -y, z, sngZDepth, 0, sngEW, sngNS, sngScale)
 
             If S.Mounting_Split_Taper_Bushing >= Bushing.MountingStyle.B_Bushing_0_500_to_1_938_Bore Then
                 ' Screws point opposite to intDirector, back toward the flange.
@@ -249,6 +250,7 @@ Partial Module DrawRoutines
 
         Next
 
+        penSL.Color = clrOriginalPen
 
     End Sub
 
