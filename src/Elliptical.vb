@@ -221,6 +221,8 @@ Public Class Elliptical
 				Next
 			Next
 		End If
+		LightDashDotPen.Dispose()
+		PenDashDot.Dispose()
 	End Sub
 	<Browsable(False)> _
 	Public Property strNotes() As String
@@ -284,7 +286,7 @@ Public Class Elliptical
 		Dim dblLengthFind As Double = dblCirclePitch * intTooth + dblCirclePitch / 2
 
 		For x As Int16 = 0 To intPoints - 1
-			If dblLengthFind >= dblLengthSoFar(x) + dblCirclePitch / 2 And dblLengthFind <= dblLengthSoFar(x + 1) + dblCirclePitch / 2 Then
+			If dblLengthFind >= dblLengthSoFar(x) And dblLengthFind <= dblLengthSoFar(x + 1) Then
 				Dim dblCurveLength1 As Double = dblLengthSoFar(x)
 				Dim dblCurveLength2 As Double = dblLengthSoFar(x + 1)
 				Dim DELTA As Double = dblLengthFind - dblCurveLength1
@@ -1741,6 +1743,7 @@ Public Property intPoints() As Int16
 
 			' No closing lines are added when the last flank could not be built.
 			If Spline1.DB Is Nothing Then
+				GetMajorCurve(720, True, 0)
 				Return Nothing
 			End If
 
