@@ -817,7 +817,7 @@ Partial Public Class Form1
                 Else
                     Me.Width = intFormWidthSplineSpaceWidth(2)
                     btnSideRetractor.Left = intFormWidthSplineSpaceWidth(1) - 40
-                    colExpandedCollection = CopyCollection(colSplinesExpOptions)
+                    colExpandedCollection = CopyCollection(colSplinesExpWidths)
                     Me.IsExpanded = True
                 End If
             ' Both names share one case, but the toggle still compares only the name that was
