@@ -294,6 +294,7 @@ Partial Public Class Form1
                             Dim objSoapFormatter As New SoapFormatter(Nothing,
                                                                       New System.Runtime.Serialization.StreamingContext(
                                                                       System.Runtime.Serialization.StreamingContextStates.File))
+                            objSoapFormatter.Binder = New CompanyStandardsBinder()
                             Dim fs As System.IO.FileStream = Nothing
                             fs = New System.IO.FileStream(.FileName, FileMode.Open)
                             Try
@@ -356,5 +357,26 @@ Partial Public Class Form1
 
     End Sub
 
+
+    Private NotInheritable Class CompanyStandardsBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim t As Type = Type.GetType(typeName & ", " & assemblyName, False)
+            If t IsNot Nothing AndAlso IsAllowed(t) Then Return t
+            Throw New System.Runtime.Serialization.SerializationException("Unexpected type in file: " & typeName)
+        End Function
+
+        Private Shared Function IsAllowed(ByVal t As Type) As Boolean
+            Do While t.IsArray
+                t = t.GetElementType()
+            Loop
+            If t.Assembly Is GetType(CompanyStandards).Assembly Then Return True
+            If t.Assembly Is GetType(Microsoft.VisualBasic.Collection).Assembly Then Return True
+            If t.IsPrimitive OrElse t.IsEnum OrElse t Is GetType(String) OrElse t Is GetType(Object) OrElse
+               t Is GetType(Decimal) OrElse t Is GetType(DateTime) Then Return True
+            Return t Is GetType(System.Collections.ArrayList) OrElse t.Namespace = "System.Globalization"
+        End Function
+    End Class
 
 End Class
