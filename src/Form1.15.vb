@@ -626,7 +626,7 @@ Partial Public Class Form1
                                     If .intLowLimit <= myValue - .Increment Then
                                         myValue -= .Increment
                                         p.SetValue(objPlanetarySetup, myValue)
-                                        myNUD.intValue = myValue
+                                        myNUD.sngValue = myValue
                                     End If
                                 End If
                                 ' After a step the matching ValueChanged method is called so the
@@ -656,10 +656,9 @@ Partial Public Class Form1
 
 
             End If
-            ' Only the types from BeltPulley onward reach this repaint. The Spur, Bevel, Sprocket
-            ' and GearBelt branches end without it.
-            PIX.Refresh()
         End If
+        ' Every type reaches this repaint.
+        PIX.Refresh()
     End Sub
 
 
