@@ -229,7 +229,7 @@ Partial Public Class Form1
                                 ' ends it holds the last entry of Components, so the change
                                 ' handler below runs on that entry rather than the first.
                                 objPlanetarySetup = CType(objCtrl.Components(iSolo), PlanetarySetup)
-                                objProperty.SetValue(objPlanetarySetup, senderText)
+                                objProperty.SetValue(objPlanetarySetup, sngValue)
                             Next iSolo
                         End If
                     End If
