@@ -108,8 +108,8 @@ Partial Public Class Form1
 
                     For Each pi As System.Reflection.PropertyInfo In GetType(FormControls).GetProperties()
 
-                        If pi.Name = objCbo.PropertyName() Then
-                            Select Case objCbo.PropertyName
+                        If "cbo" & pi.Name = objCbo.PropertyName() Then
+                            Select Case pi.Name
                                 Case "GearTraxTabs"
 
                                     ' Enum.Parse raises ArgumentException when the text is not a
@@ -2185,7 +2185,7 @@ Partial Public Class Form1
 
                             Case "intClassFitJIS"
 
-                                Dim enumval As SplineExternal.enumTolerance_ClassJIS = [Enum].Parse(GetType(SplineExternal.enmSplineFitClassJIS), sender.text)
+                                Dim enumval As SplineExternal.enmSplineFitClassJIS = [Enum].Parse(GetType(SplineExternal.enmSplineFitClassJIS), sender.text)
 
                                 pi.SetValue(obj, enumval)
                                 objCbo.Text = enumval.ToString
@@ -2295,7 +2295,7 @@ Partial Public Class Form1
 
                             Case "Units"
 
-                                Dim enumval As SplineInternal.enumTolerance_Class = [Enum].Parse(GetType(SplineInternal.enumTolerance_Class), sender.text)
+                                Dim enumval As ciUnits = [Enum].Parse(GetType(ciUnits), sender.text)
 
                                 pi.SetValue(obj, enumval)
                                 objCbo.Text = enumval.ToString
