@@ -467,9 +467,10 @@ Partial Public Class Form1
         Dim FileName As String = Application.StartupPath & "\Documents\GearTraxHelp.chm"
         If IO.File.Exists(FileName) Then
             Try
-                ' A failed launch of the help file is swallowed, so the user sees nothing.
+                ' A failed launch of the help file is reported to the user.
                 System.Diagnostics.Process.Start(FileName)
             Catch ex As Exception
+                MessageBox.Show(ex.Message, "GearTrax", MessageBoxButtons.OK)
             End Try
         Else
             MessageBox.Show("The " & FileName & " could not be located.", "GearTrax", MessageBoxButtons.OK)
@@ -520,16 +521,19 @@ Partial Public Class Form1
                 ' The raster code is GDI's SRCCOPY, a straight copy of source pixels. Both device
                 ' contexts must be released before either Graphics object is used or disposed.
                 GDI32.BitBlt(destinationDeviceContext, 0, 0, Width, Height, sourceDeviceContext, 0, 0, &HCC0020)
-                ' The clone, not destinationBitmap itself, is kept in m_Image and sent to the
-                ' clipboard.
-                m_Image = CType(destinationBitmap.Clone(), Bitmap)
 
                 sourceGraphics.ReleaseHdc(sourceDeviceContext)
                 destinationGraphics.ReleaseHdc(destinationDeviceContext)
 
+                ' The clone, not destinationBitmap itself, is kept in m_Image and sent to the
+                ' clipboard.
+                If m_Image IsNot Nothing Then m_Image.Dispose()
+                m_Image = CType(destinationBitmap.Clone(), Bitmap)
+
                 sourceGraphics.Dispose()
                 destinationGraphics.Dispose()
             End Using
+            destinationBitmap.Dispose()
         End Using
 
     End Sub
