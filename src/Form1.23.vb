@@ -298,9 +298,9 @@ Partial Public Class Form1
                         Try
                             If DetermineIfFileExists(strImportFile) Then
                                 ConvertFile(strImportFile)
-                                Dim FS As New System.IO.FileStream(strImportFile, FileMode.Open)
-                                objOptions.Style = CType(SFO.Deserialize(FS), Style)
-                                FS.Close()
+                                Using FS As New System.IO.FileStream(strImportFile, FileMode.Open)
+                                    objOptions.Style = CType(SFO.Deserialize(FS), Style)
+                                End Using
                             Else
                                 MessageBox.Show("The color style file could not be located. " + strImportFile, "GearTrax", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
                             End If
@@ -383,9 +383,9 @@ Partial Public Class Form1
         Try
             If DetermineIfFileExists(strImportFile) Then
                 ConvertFile(strImportFile)
-                Dim FS As New System.IO.FileStream(strImportFile, FileMode.Open)
-                objOptions.Language = CType(SF.Deserialize(FS), LanguageGTX)
-                FS.Close()
+                Using FS As New System.IO.FileStream(strImportFile, FileMode.Open)
+                    objOptions.Language = CType(SF.Deserialize(FS), LanguageGTX)
+                End Using
 
                 'Change the control labels in the main form
                 ResetLabelTextALL()
@@ -411,6 +411,7 @@ Partial Public Class Form1
 
                 Dim SF As New SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
                 Try
+                    Directory.CreateDirectory(Path.GetDirectoryName(strPath))
                     Dim FS As New FileStream(strPath, FileMode.Create)
                     SF.Serialize(FS, objOptions.Language)
                     FS.Close()
