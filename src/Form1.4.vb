@@ -79,8 +79,8 @@ Partial Public Class Form1
                         End If
                     Next
                 ElseIf TypeOf objFirstComponent Is AssemblyGTX Then
-                    ' Only the first component is restored for an assembly. Any further components
-                    ' in the entry receive no value.
+                    ' The first component is restored, then the loop below restores any further
+                    ' components in the entry.
                     Dim objAssembly As AssemblyGTX = objChangeItem.Components.Item(1)
                     For Each currentProperty In GetType(AssemblyGTX).GetProperties
                         If currentProperty.Name = objChangeItem.strPropertyName Then
@@ -98,6 +98,16 @@ Partial Public Class Form1
                             Catch ex As Exception
                                 currentProperty.SetValue(objAssembly, Convert.ToInt32(objChangeItem.strPropertyValue))
                             End Try
+                            If objChangeItem.Components.Count > 1 Then
+                                For i As Short = 2 To objChangeItem.Components.Count
+                                    objAssembly = objChangeItem.Components.Item(i)
+                                    Try
+                                        currentProperty.SetValue(objAssembly, objChangeItem.strPropertyValue)
+                                    Catch ex As Exception
+                                        currentProperty.SetValue(objAssembly, Convert.ToInt32(objChangeItem.strPropertyValue))
+                                    End Try
+                                Next
+                            End If
                             colUndoSpur.Remove(colUndoSpur.Count)
                             ResetValues(colActive)
                             Exit Sub
@@ -407,10 +417,17 @@ Partial Public Class Form1
                                     ' component of any other type is skipped.
                                     If TypeOf objChangeItem.Components.Item(i) Is SplineExternal Then
                                         objSpline = objChangeItem.Components.Item(i)
-                                        ' External components after the first get the raw value
-                                        ' with no conversion fallback. A type mismatch here throws
-                                        ' out of Undo.
-                                        currentProperty.SetValue(objSpline, objChangeItem.strPropertyValue)
+                                        ' External components after the first use the same
+                                        ' conversion fallback as the first component.
+                                        Try
+                                            currentProperty.SetValue(objSpline, objChangeItem.strPropertyValue)
+                                        Catch ex As Exception
+                                            Try
+                                                currentProperty.SetValue(objSpline, Convert.ToDouble(objChangeItem.strPropertyValue))
+                                            Catch ex2 As Exception
+                                                currentProperty.SetValue(objSpline, Convert.ToInt16(objChangeItem.strPropertyValue))
+                                            End Try
+                                        End Try
                                     ElseIf TypeOf objChangeItem.Components.Item(i) Is SplineInternal Then
                                         Dim objInternalSpline As SplineInternal = objChangeItem.Components.Item(i)
                                         ' The PropertyInfo found on SplineExternal cannot be used
