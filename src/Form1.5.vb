@@ -430,7 +430,7 @@ Partial Public Class Form1
                                         Dim objReflectE As System.Reflection.PropertyInfo() = GetType(SplineExternal).GetProperties
                                         For Each objReflectItemE As System.Reflection.PropertyInfo In objReflectE
                                             If objReflectItemE.Name = objColItem.strPropertyName Then
-                                                objReflectItem.SetValue(selectedObjectS, objColItem.strPropertyValue)
+                                                objReflectItemE.SetValue(selectedObjectS, objColItem.strPropertyValue)
                                                 Exit For
                                             End If
                                         Next
