@@ -532,7 +532,7 @@ Partial Public Class Form1
                             End If
                         End If
 
-                        .Y1h = ieie
+                        .Y1h = ieie * dblAdjustmentFactor
                         .Y2h = 0
                         .Y3h = 0
                         ' these are normaly zero values,
@@ -572,7 +572,7 @@ Partial Public Class Form1
                             End If
                         End If
 
-                        .Y1h = ieie
+                        .Y1h = ieie * dblAdjustmentFactor
                         .Y2h = 0
                         .Y3h = 0
                         ' these are normaly zero values,
