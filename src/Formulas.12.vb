@@ -39,7 +39,7 @@ Partial Module Formulas
 
             Case Is >= 8
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_375DegreeJIS = 23.6
                     Case Is <= 7
                         GetDRE_375DegreeJIS = 22.4
@@ -57,7 +57,7 @@ Partial Module Formulas
 
             Case Is >= 6
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_375DegreeJIS = 18
                     Case Is <= 7
                         GetDRE_375DegreeJIS = 17
@@ -634,7 +634,7 @@ Partial Module Formulas
             ' run of spaces.
             Select Case Mid(strIn, intCount, 1)
                 Case "/"
-                    strOut = strOut & "\"
+                    strOut = strOut & "_"
                 Case ","
                     strOut = strOut & " "
                 Case "("
