@@ -1246,7 +1246,7 @@ Partial Module Formulas
                     Case 15
                         ReDim myRefDia(1)
                         myRefDia(0) = 82
-                        myRefDia(0) = 82
+                        myRefDia(1) = 85
                     Case 16
                         ReDim myRefDia(2)
                         myRefDia(0) = 85
