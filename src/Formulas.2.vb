@@ -78,7 +78,7 @@ Partial Module Formulas
     End Function
 
     Function Secant(X As Double) As Double
-        If X <> 0 Then Secant = 1 / Math.Cos(X) Else Secant = 0
+        If X <> 0 Then Secant = 1 / Math.Cos(X) Else Secant = 1
     End Function
 
     Public Function CSC(myRAD As Double) As Double
