@@ -45,7 +45,13 @@ Partial Module Formulas
 		'StartAngle is thus the angle needed to rotate the cutter to be on the heel
 		'It is also important to note that if the angle is zero then the cutter is slightly
 		'cutting on the outside diameter end and then must be increased to cover the very ends of the Fws
-		If StartAngle = 0 Then B.dblGeneratingDiameter = B.dblGeneratingDiameter * 2
+		If StartAngle = 0 Then
+			B.dblGeneratingDiameter = B.dblGeneratingDiameter * 2
+			Hex1 = (B.dblGeneratingDiameter) / 2
+			PointsZchange = ConeDistanceChange - (Hex1 * Math.Sin(B.dblSpiralAngle * RadConvert))
+			PointsXchange = -(Hex1 * Math.Cos(B.dblSpiralAngle * RadConvert))
+			StartAngle = ArcSin((PointsZchange - Hex2) / Hex1)
+		End If
 		'Use same calcs for the small end or toe
 		Hex2 = B.dblConeDistance - (B.dblFaceWidth * Default1.objOptions.sngFWFactor)
 		EndAngle = ArcSin((PointsZchange - Hex2) / Hex1)
@@ -146,7 +152,7 @@ Partial Module Formulas
 				spiralhand = -1
 			End If
 
-			If Xstart + Ystart = 0 Then Exit Function
+			If Xstart = 0 And Ystart = 0 Then Exit Function
 
 			' Elevation of the start point above the Offset plane; radii are scaled by Cos(Hex1)
 			' and Z is that radius times Tan(Hex1).
