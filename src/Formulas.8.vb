@@ -229,9 +229,9 @@ Partial Module Formulas
 
         n = 2
 
-        ' When intReturn is 3 or more, the return value is the new last row after compaction, not
+        ' When intReturn is 4 or more, the return value is the new last row after compaction, not
         ' the original row index.
-        If intReturn >= 3 Then
+        If intReturn >= 4 Then
             ' Double-to-Integer assignment rounds to even. intReturn = 60 gives 57/18 = 3.17, so
             ' the step is 3.
             intStep = (intReturn - 3) / 18
@@ -351,13 +351,13 @@ Partial Module Formulas
         Else
             'go here is vertical line
             Crap = Crap                 'get rid of warning stuff
-            IntersectionY = Y1
+            IntersectionX = x1
             If x4 - x3 <> 0 Then
                 m2 = (y4 - Y3) / (x4 - x3)
             Else
                 Exit Sub
             End If
-            IntersectionX = (b4 - b2) / m2
+            IntersectionY = Y3 + m2 * (x1 - x3)
             Exit Sub
         End If
 
@@ -368,9 +368,9 @@ Partial Module Formulas
         Else
             'this is if line 2 is vert
             Crap = Crap                 'warning stuff
-            IntersectionY = (b3 - b1) / (1 / m1)
+            IntersectionY = Y1 + m1 * (x3 - x1)
             b4 = Y3 - m2 * x3
-            IntersectionX = (b4 - b2) / m1
+            IntersectionX = x3
             Exit Sub
         End If
 
@@ -379,6 +379,8 @@ Partial Module Formulas
         ' range checks in CheckIntersection then reject.
         IntersectionY = (b3 - b1) / ((1 / m1) - (1 / m2))
         IntersectionX = (b4 - b2) / (m1 - m2)
+        If m1 = 0 Then IntersectionY = Y1
+        If m2 = 0 Then IntersectionY = Y3
 
     End Sub
 
@@ -402,13 +404,14 @@ Partial Module Formulas
         a = False
 
         ' An inclusive bounding-box test on both segments. A segment with equal X ends or equal Y
-        ' ends never passes.
+        ' ends passes only on an exact match.
         If x1 > x2 Then
             If IntX >= x2 And IntX <= x1 Then x = True
         ElseIf x1 < x2 Then
             If IntX <= x2 And IntX >= x1 Then x = True
         Else
-            'if line was vertical, then it wont
+            'if line was vertical, the intersection must lie on it
+            If IntX = x1 Then x = True
         End If
 
         If x = False Then Exit Sub
@@ -419,7 +422,8 @@ Partial Module Formulas
         ElseIf Y1 < Y2 Then
             If IntY <= Y2 And IntY >= Y1 Then y = True
         Else
-            'if line was horizontal, then it wont
+            'if line was horizontal, the intersection must lie on it
+            If IntY = Y1 Then y = True
         End If
 
         If y = False Then Exit Sub
@@ -429,7 +433,8 @@ Partial Module Formulas
         ElseIf x3 < x4 Then
             If IntX <= x4 And IntX >= x3 Then z = True
         Else
-            'if line was vertical, then it wont
+            'if line was vertical, the intersection must lie on it
+            If IntX = x3 Then z = True
         End If
 
         If z = False Then Exit Sub
@@ -440,7 +445,8 @@ Partial Module Formulas
         ElseIf Y3 < y4 Then
             If IntY <= y4 And IntY >= Y3 Then a = True
         Else
-            'if line was horizontal, then it wont
+            'if line was horizontal, the intersection must lie on it
+            If IntY = Y3 Then a = True
         End If
 
         If a = False Then Exit Sub
@@ -474,7 +480,7 @@ Partial Module Formulas
         ' Law of sines gives the sine of the angle opposite _b as sin(A) * _b / _a.
         theta = ArcSin(System.Math.Sin(A) / _a * _b)
 
-        Bangle = Math.PI - (A - theta)
+        Bangle = Math.PI - (A + theta)
         c = _a / System.Math.Sin(A) * System.Math.Sin(Bangle)
 
         ObliqueTriangleSolvec = c
