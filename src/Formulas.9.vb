@@ -535,20 +535,19 @@ Partial Module Formulas
 
         Dim Teeth1 As Integer = BetweenTeeth - 1
         GetSpanMeasurementsHelical = 0
-        ' The pitch diameter uses NormalDP, scaled to millimetres for Metric. ToothThickness must
-        ' be in that same unit, since RB1 divides it by Pitchdia.
-        Dim Pitchdia As Double = Teeth / NormalDP
+        ' The pitch diameter uses TransverseDP, scaled to millimetres for Metric. ToothThickness must
+        ' be the transverse thickness in that same unit, since RB1 divides it by Pitchdia.
+        Dim Pitchdia As Double = Teeth / TransverseDP
         If Units = ciUnits.Metric Then
             Pitchdia *= 25.4
         End If
-        Dim BaseDia As Double = Pitchdia * Cos(PAn * PI / 180)
-        Dim INVPHI As Double = INV(PAn * PI / 180)
+        Dim BaseDia As Double = Pitchdia * Cos(PAs * PI / 180)
+        Dim INVPHI As Double = INV(PAs * PI / 180)
         Dim RB1 As Double = BaseDia * (ToothThickness / Pitchdia + INVPHI)
         Dim TransverseBaseTooth As Double = BaseDia * PI / Teeth
         Dim Teeth2 As Integer = BetweenTeeth
-        ' The base pitch is divided by cos of the helix angle; at 30 degrees that multiplies it by
-        ' about 1.155.
-        Dim BaseHL As Double = TransverseBaseTooth / Cos(dblHelicalAngle * PI / 180)
+        ' The transverse base pitch is used as is; Cos(BetaB) below brings it to the normal plane.
+        Dim BaseHL As Double = TransverseBaseTooth
         Dim BaseLead As Double = PI / (NormalDP * Sin(dblHelicalAngle * PI / 180))
         ' BaseLead cancels out, because NormalDP * BaseLead = pi / sin(helix). The argument is
         ' therefore cos(PAn) * sin(helix). For PAn 20 and helix 30 that is 0.9397 * 0.5, about
