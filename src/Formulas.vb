@@ -5,7 +5,7 @@ Imports System.IO
 Partial Module Formulas
 #Region "Fields"
    ''' <summary>
-   ''' Set only by TimerEventProcessor to end the wait loop in Pause.
+   ''' Cleared by Pause and set by TimerEventProcessor to end the wait loop in Pause.
    ''' </summary>
    Public exitFlag As Boolean = False
 #Region "Add_New_Variables_Here"
@@ -368,7 +368,9 @@ Partial Module Formulas
    End Function
 
    Public Sub Pause(ByVal sngTime As Integer)
+      RemoveHandler DefaultGTX.objGearTeq.Timer1.Tick, AddressOf TimerEventProcessor
       AddHandler DefaultGTX.objGearTeq.Timer1.Tick, AddressOf TimerEventProcessor
+      exitFlag = False
       DefaultGTX.objGearTeq.Timer1.Interval = sngTime
       DefaultGTX.objGearTeq.Timer1.Start()
       ' The loop pumps messages so the Tick can run on this thread and set exitFlag. Other UI
