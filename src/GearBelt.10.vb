@@ -72,7 +72,7 @@ Partial Public Class GearBelt
 
                     Dim dblx2, dbly2 As Double
                     dblx2 = -dblToothPoints(0)
-                    dbly2 = dblToothPoints(0)
+                    dbly2 = dblToothPoints(1)
                     ' -360 / intNumberOfTeeth is one tooth pitch in degrees, e.g. 24 teeth gives
                     ' -15. The / operator divides in floating point, so zero teeth gives an
                     ' infinite angle rather than an exception.
@@ -81,7 +81,7 @@ Partial Public Class GearBelt
                     colEnt.Add(New ArcByCSECI)
                     objDBArc = colEnt(colEnt.Count)
                     With objDBArc
-                        .Xs = dblToothPoints(0) : .Ys = dblToothPoints(0)
+                        .Xs = dblToothPoints(0) : .Ys = dblToothPoints(1)
                         .Xe = dblx2 : .Ye = dbly2
                         .Xc = 0 : .Yc = 0
                         .Direction = 1
