@@ -903,9 +903,9 @@ Partial Public Class GearBelt
                         '                template section
                         Dim X As Double = -dbToothShape(1, 0)
                         Dim Y As Double = dbToothShape(1, 1)
-                        ' Rotates by −360/N with Direction = 1, the same pairing as the 30–39
+                        ' Rotates by +360/N with Direction = −1, the same pairing as the 40–44
                         ' branch.
-                        RotatePointDBL(X, Y, 0.0#, 0.0#, -360.0# / intNumberOfTeeth)
+                        RotatePointDBL(X, Y, 0.0#, 0.0#, 360.0# / intNumberOfTeeth)
 
                         colCurveInfo.Add(New ArcByCSECI)
                         objArc = CType(colCurveInfo.Item(colCurveInfo.Count), ArcByCSECI)
@@ -918,7 +918,7 @@ Partial Public Class GearBelt
 
                             .Xc = 0.0#
                             .Yc = 0.0#
-                            .Direction = 1
+                            .Direction = -1
                         End With
                     End If
                 Else ' iso tooth form
