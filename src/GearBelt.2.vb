@@ -232,7 +232,7 @@ Partial Public Class GearBelt
                         Case <= 0.625
                             Return 0.66 * Inch
                         Case Else
-                            Return 0.40778 * Inch
+                            Return 0.66 * Inch
                     End Select
 
 
