@@ -322,6 +322,8 @@ Partial Public Class GearBelt
                     Return -0.03937 * Inch
                 Case BeltPitch.T_10_Form_SE_DIN_7721, BeltPitch.T_10_Form_N_DIN_7721
                     Return -0.073228346 * Inch
+                Case BeltPitch.T_20_Form_SE_DIN_7721, BeltPitch.T_20_Form_N_DIN_7721
+                    Return -(3 / 25.4) * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_2mm
                     Return -0.0201666 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_3mm
@@ -336,7 +338,7 @@ Partial Public Class GearBelt
                     Return -0.0631 * Inch
                 Case BeltPitch.Gates_PolyChain_GT_14mm
                     Return -0.1101 * Inch
-                ' Pitches not listed here, T20 included, get −0.02 in.
+                ' Pitches not listed here get −0.02 in.
                 Case Else
                     Return -0.02 * Inch
             End Select
