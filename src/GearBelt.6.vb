@@ -151,7 +151,7 @@ Partial Public Class GearBelt
         ' lies on the radial line through the centre, so it sits on the outside diameter.
         Radius = 90 + (Math.Atan(C_ / A_) / RADIANS_PER_DEGREE)
 
-        For HA As Double = HalfAngle To Radius + 0.00001 Step (HalfAngle + Radius) / 20
+        For HA As Double = HalfAngle To Radius + 0.00001 Step (Radius - HalfAngle) / 20
             ReDim Preserve ToothArray(UBound(ToothArray) + 2)
             ToothArray(UBound(ToothArray) - 1) = A_ + (Math.Sin(HA * RADIANS_PER_DEGREE) * G_)
             ToothArray(UBound(ToothArray)) = C_ - (Math.Cos(HA * RADIANS_PER_DEGREE) * G_)
@@ -444,7 +444,7 @@ Partial Public Class GearBelt
         Radius = 90 + (Math.Atan(C_ / A_) / RADIANS_PER_DEGREE)
 
 
-        For HA As Double = HalfAngle To Radius + 0.00001 Step (HalfAngle + Radius) / 20
+        For HA As Double = HalfAngle To Radius + 0.00001 Step (Radius - HalfAngle) / 20
             ReDim Preserve TopArray(UBound(TopArray) + 2)
             TopArray(UBound(TopArray) - 1) = (A_ + (Math.Sin(HA * RADIANS_PER_DEGREE) * F))
             TopArray(UBound(TopArray)) = (C_ - (Math.Cos(HA * RADIANS_PER_DEGREE) * F))
