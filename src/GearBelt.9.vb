@@ -301,7 +301,7 @@ Partial Public Class GearBelt
                 Entries(1, 0) = dblPulleyWidth / 2 : Entries(1, 1) = 0
                 Entries(2, 0) = dblPulleyWidth / 2 : Entries(2, 1) = dblFlangeOD / 2
                 Entries(3, 0) = dblPulleyWidth / 2 - dblFlangeThickness + Condition : Entries(3, 1) = dblFlangeOD / 2
-                Entries(4, 0) = dblPulleyWidth / 2 - dblFlangeThickness : Entries(4, 1) = dblFlangeOD / 2 - 0.0005 * Inch
+                Entries(4, 0) = dblPulleyWidth / 2 - dblFlangeThickness : Entries(4, 1) = dblFlangeOD / 2 - Condition
                 Entries(5, 0) = dblPulleyWidth / 2 - dblFlangeThickness : Entries(5, 1) = dblBlankOD / 2 - 0.0005 * Inch
 
                 ThisCollection.Add(New LineCI)
