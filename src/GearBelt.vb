@@ -91,6 +91,7 @@ Partial Public Class GearBelt
             Return Me.m_intUnits
         End Get
         Set(value As ciUnits)
+            If Me.m_intUnits = value Then Exit Property
             Me.m_intUnits = value
             ' The field is written before SwitchUnits runs, so the guard there (Value <> Units)
             ' passes and the scaling goes ahead.
