@@ -91,6 +91,7 @@ Partial Public Class WormGearSet
         End If
         DrawWormTooth(WGS, myAP, G, myPen, sngEW, sngNS, Rotation, Scale)
         DrawWheelTooth(WGS, myAP, G, myPen, sngEW, sngNS, Rotation, Scale)
+        pPitchToolTip.Dispose()
     End Sub
 
     Sub DrawWormTooth(WGS As WormGearSet, myAP As AssyPosition, G As Graphics, myPen As Pen, sngEW As Single, sngNS As Single, Rotation As Single, Scale As Single)
