@@ -76,8 +76,8 @@ Partial Public Class Form1
             '        Fileopen Save to directory where part was loaded from. Or default directory if part is not saved 
             Try
                 ' File number 1 is released by FileClose in both the normal and the error path, so
-                ' a later FileOpen(1) does not fail. Errors are swallowed, and Notepad still opens
-                ' whatever was written before the failure.
+                ' a later FileOpen(1) does not fail. On an error the user is told and Notepad is
+                ' not opened.
                 FileOpen(1, strFileName, OpenMode.Output, OpenAccess.Default, OpenShare.Default, -1)
                 Dim tmpString As String
                 Dim strDelimeter As String = ", "
@@ -140,6 +140,8 @@ Partial Public Class Form1
                 FileClose(1)
             Catch exp As Exception
                 FileClose(1)
+                MessageBox.Show("The XYZ surface file " & strFileName & " could not be written. " & exp.Message, "GearTrax", MessageBoxButtons.OK)
+                Exit Sub
             End Try
             Dim strCommand As String
             ' The path is quoted so that folders with spaces reach Notepad as one argument.
