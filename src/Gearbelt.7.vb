@@ -388,7 +388,7 @@ Partial Public Class GearBelt
             sngIntervalAngle = ((2 * Math.PI) / GB.intNumberOfTeeth * I) / 0.017453292519943295 + Rotation / 0.017453292519943295
 
             DrawRoutines.DrawArc3dByCSE(G, myPen, "Z", Pts(7, 0), Pts(7, 1), _
-                      Pts(2, 0), Pts(2, 1), 0, 0, myAP.dblX, NY, myAP.dblZ, _
+                      Pts(1, 0), Pts(1, 1), 0, 0, myAP.dblX, NY, myAP.dblZ, _
                       sngEW, sngNS, sngIntervalAngle, 8, Scale / sngBelt, 1)
 
             ' Right corner arc about Pts(0), from the blank circle down to the bottom arc.
@@ -564,7 +564,7 @@ Partial Public Class GearBelt
                     End If
                 Next I
 
-                For I = 2 To 1 Step -1
+                For I = 3 To 1 Step -1
 
                     If Q(I, 0) <> Q(I - 1, 0) Then
                         DrawRoutines.DrawEdgesBetween2Circles(G, XY, "Z", Q(I, 1), _
