@@ -203,7 +203,7 @@ Partial Public Class LanguageGTX
         Public Property Tooth_Alignment() As String
         Get
             If m_strProperty(60) Is Nothing Then
-                Return Replace("Tooth_Alighment", "_", " ")
+                Return Replace("Tooth_Alignment", "_", " ")
             Else
                 Return m_strProperty(60)
             End If
