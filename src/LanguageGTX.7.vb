@@ -452,6 +452,7 @@ Partial Public Class LanguageGTX
             Try
                 If m_strProperty(334) Is Nothing Then Return Replace("Minimize", "_", " ")
             Catch ex As Exception
+                ReDim Preserve m_strProperty(505)
                 m_strProperty(334) = Replace("Minimize", "_", " ")
             End Try
 
