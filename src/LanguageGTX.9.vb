@@ -185,7 +185,7 @@ Partial Public Class LanguageGTX
     Public Property Planetary As String
         Get
             If m_strProperty(402) Is Nothing Then
-                Return "Planet".Replace("_", " ")
+                Return "Planetary".Replace("_", " ")
             Else
                 Return m_strProperty(402)
             End If
