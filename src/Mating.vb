@@ -29,6 +29,7 @@ Public MustInherit Class Mating
     ''' gets a time-based ID at construction.
     ''' </summary>
     Protected m_strInternalID As String = strInternalID
+    Private Shared m_lngLastInternalID As Long = 0
     Protected m_strPassWord As String
     Protected m_strMate() As String = {""}
     <NonSerialized>
@@ -140,12 +141,13 @@ Public MustInherit Class Mating
                 End If
             Next
 
-            ' Assembly positions are matched on the old name, so they must be updated before
-            ' strName changes.
-            For Each objPosition As AssyPosition In objAssemblyGearTeq.colAssyPositions
-                If objPosition.strComponentName = strName Then objPosition.strComponentName = Value
-            Next
+            ' Assembly positions are matched on the old name, so it is kept and they are given
+            ' the name as strName stores it.
+            Dim strOld As String = strName
             strName = Value
+            For Each objPosition As AssyPosition In objAssemblyGearTeq.colAssyPositions
+                If objPosition.strComponentName = strOld Then objPosition.strComponentName = strName
+            Next
         End Set
     End Property
 
@@ -476,10 +478,14 @@ Public MustInherit Class Mating
     Property strInternalID() As String
         Get
             If m_strInternalID Is Nothing Then
-                ' This counts tenths of a second since the start of the year. For example, day 100
-                ' at 12:30:45.678 gives 86,400,000 + 432,000 + 18,000 + 450 + 7 = 86,850,457. Str
-                ' adds a leading space, and the count restarts each year.
-                m_strInternalID = Str(System.DateTime.Now.DayOfYear * 864000 + System.DateTime.Now.TimeOfDay.Hours * 36000 + System.DateTime.Now.TimeOfDay.Minutes * 600 + System.DateTime.Now.TimeOfDay.Seconds * 10 + Round(System.DateTime.Now.TimeOfDay.Milliseconds / 100, 0))
+                ' This counts tenths of a second, with the year included so the count does not
+                ' restart each year. An ID not above the last one issued is raised to one above
+                ' it. Str adds a leading space.
+                Dim dtNow As DateTime = System.DateTime.Now
+                Dim lngID As Long = dtNow.Year * 316224000L + dtNow.DayOfYear * 864000L + dtNow.Hour * 36000L + dtNow.Minute * 600L + dtNow.Second * 10L + dtNow.Millisecond \ 100
+                If lngID <= m_lngLastInternalID Then lngID = m_lngLastInternalID + 1
+                m_lngLastInternalID = lngID
+                m_strInternalID = Str(lngID)
             End If
             Return m_strInternalID
         End Get
