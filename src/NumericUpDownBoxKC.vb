@@ -43,7 +43,9 @@ Public Class NumericUpDownBoxKC
 
             If (KCTools.MSX > Left And KCTools.MSX < Left + Width And _
                   KCTools.MSY > Top And KCTools.MSY < Top + Height) And Not KCTools.Resizing Then
-                GFX.FillPolygon(New Drawing.SolidBrush(objOptions.Style.Color_Mouse_Over), ptText)
+                Using moBrush As New Drawing.SolidBrush(objOptions.Style.Color_Mouse_Over)
+                    GFX.FillPolygon(moBrush, ptText)
+                End Using
             Else
                 Using lgb As New Drawing.Drawing2D.LinearGradientBrush( _
            New Drawing.Point(0, Top), _
@@ -72,7 +74,7 @@ Public Class NumericUpDownBoxKC
                     GFX.DrawString( _
                      strValue, _
                      fntTextbox, _
-                     Drawing.Brushes.Black, _
+                     TextBrush, _
                      rectText, sf)
                 End Using
             End Using
