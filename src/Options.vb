@@ -88,7 +88,7 @@ Imports System.ComponentModel
         Set(ByVal value As String)
             ' Val reads the leading number and ignores trailing text, so "1500 teeth" gives 1500
             ' and text without a number gives 0.
-            Dim tmp As Short = Val(value)
+            Dim tmp As Double = Math.Round(Val(value))
             ' Only counts from 1000 to 10000 inclusive are kept. Anything else leaves the previous
             ' count in place without an error.
             If tmp > 999 And tmp < 10001 Then
