@@ -218,7 +218,7 @@ Public Class PlanetarySetup
                     ' Infinity or NaN here, not an exception.
                     sngRingAngle = sngRing + (sngPlanet2 / sngPlanet1) * sngSun
                 Case Options.PlanetMode.Figure_8.GetHashCode
-                    sngRingAngle = sngRing + (sngPlanet2 / sngPlanet1) * sngSun
+                    sngRingAngle = sngRing + (sngPlanet1 / sngPlanet2) * sngSun
                 Case Options.PlanetMode.Figure_9.GetHashCode To Options.PlanetMode.Figure_12.GetHashCode
                     sngRingAngle = sngSun + sngRing
                 Case Options.PlanetMode.Figure_30.GetHashCode
@@ -393,7 +393,7 @@ Public Class PlanetarySetup
             Select Case True
                 Case True = radSun.Checked
                     ' Figures up to Figure_8 keep Sun + Planet1 + Planet2 + RingPlus = Ring.
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 - sngPlanet2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 - sngPlanet2
                 Case True = radPlanet1.Checked
                     sngPlanet1 = sngRing + sngRingPlus - sngSun - sngPlanet2
                 Case True = radPlanet2.Checked
@@ -404,9 +404,9 @@ Public Class PlanetarySetup
         ElseIf m_intFigure <= Options.PlanetMode.Figure_12.GetHashCode Then
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 * 2
                 Case True = radPlanet1.Checked
-                    sngPlanet1 = sngRing + sngRingPlus - sngSun
+                    sngPlanet1 = (sngRing - sngRingPlus - sngSun) / 2
                 Case True = radPlanet2.Checked
                     sngPlanet2 = sngRing + sngRingPlus - sngSun
                 Case True = radRing.Checked
