@@ -123,7 +123,7 @@ Public Class RadioButtonKC
                     fntStyle = FontStyle.Bold
                 End If
 
-                Using f As New Font(objOptions.Style.FontLabel.FontFamily.ToString, objOptions.Style.FontLabel.Size, fntStyle, GraphicsUnit.Pixel)
+                Using f As New Font(objOptions.Style.FontLabel.FontFamily, objOptions.Style.FontLabel.Size, fntStyle, GraphicsUnit.Pixel)
                     Using brush As New SolidBrush(objOptions.Style.Color_Font_TypicalLabel)
                         ' Hover text starts at 1.5 times Height and one pixel higher than the 1.2
                         ' times Height used otherwise. For Height 16 that is Left+24 against
