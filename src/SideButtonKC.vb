@@ -48,7 +48,9 @@ Public Class SideButtonKC:Inherits GearTrax.BasicInherit
 					End Using
 
 					If MSX > Left And MSX < Left + Width And MSY > Top And MSY < Top + Height And Resizing = False Then
-						GFX.FillPolygon(New SolidBrush(objOptions.Style.Color_Mouse_Over), ButtonPoints)
+						Using hoverBrush As New SolidBrush(objOptions.Style.Color_Mouse_Over)
+							GFX.FillPolygon(hoverBrush, ButtonPoints)
+						End Using
 					Else
 						' Both gradient colours are the same, so this fill is uniform.
 						Using bgBrush As New System.Drawing.Drawing2D.LinearGradientBrush(New Point(Left + Width, Top), New Point(Left, Top), objOptions.Style.Color_Mouse_Over, objOptions.Style.Color_Mouse_Over)
@@ -108,7 +110,9 @@ Public Class SideButtonKC:Inherits GearTrax.BasicInherit
 																		   New Point(Left - TextMS2.Width - 10, Top + Height)}
 
 
-										GFX.FillPolygon(New SolidBrush(objOptions.Style.Color_Mouse_Over), NewButtonPoints)
+										Using hoverBrush As New SolidBrush(objOptions.Style.Color_Mouse_Over)
+											GFX.FillPolygon(hoverBrush, NewButtonPoints)
+										End Using
 
 										Using labelBrush As New SolidBrush(objOptions.Style.Color_Font_Textbox)
 											GFX.DrawString(MouseOverText, NegativeLabelFont, labelBrush, Left - TextMS2.Width - 5, Top + (Height - TextMS2.Height) * 0.5, LabelFormat)
@@ -118,7 +122,9 @@ Public Class SideButtonKC:Inherits GearTrax.BasicInherit
 
 							Else
 
-								GFX.FillPolygon(New SolidBrush(objOptions.Style.Color_Mouse_Over), ButtonPoints)
+								Using hoverBrush As New SolidBrush(objOptions.Style.Color_Mouse_Over)
+									GFX.FillPolygon(hoverBrush, ButtonPoints)
+								End Using
 
 								Using myPen As New Pen(objOptions.Style.Color_Textbox_Border, 1)
 									GFX.DrawPolygon(myPen, ButtonPoints)
