@@ -99,7 +99,9 @@ Public Class SliderKC
     apt(1) = New Point(intXMax, CType(Top + Height * 0.47, Int32))
     apt(2) = New Point(intXMax, CType(Top + Height * 0.53, Int32))
     apt(3) = New Point(intXMin, CType(Top + Height * 0.53, Int32))
-    GFX.FillPolygon(New SolidBrush(Color.WhiteSmoke), apt)
+    Using N As New SolidBrush(Color.WhiteSmoke)
+      GFX.FillPolygon(N, apt)
+    End Using
 
     Using Pn As New Pen(Color.Black, 1)
 
@@ -120,7 +122,7 @@ Public Class SliderKC
 
     ' Subtracting Height * 0.125 centres a thumb Height * 0.25 wide on the value. With a track of
     ' 20 to 200, Value 50 and Height 40, the centre is 110 and the thumb's left edge is 105.
-    intX = CType(intXMin + ((intXMax - intXMin) * Me.Value) / 100, Int16)
+    intX = CType(intXMin + (CInt(intXMax - intXMin) * Me.Value) / 100, Int16)
     intX = CType(intX - Me.Height * 0.125, Int16)
 
     ' The oval thumb returns early so the rectangular thumb below is not drawn as well.
@@ -128,7 +130,9 @@ Public Class SliderKC
       Dim SngWid As Int16 = CType(Height * 0.25, Int16)
       Dim SngHit As Int16 = CType(Height * 0.6, Int16)
       Dim SngTop As Int16 = CType(Top + Height * 0.2, Int16)
-      GFX.FillEllipse(New SolidBrush(Color.Maroon), intX, SngTop, SngWid, SngHit)
+      Using N As New SolidBrush(Color.Maroon)
+        GFX.FillEllipse(N, intX, SngTop, SngWid, SngHit)
+      End Using
       Return
     End If
 
@@ -136,7 +140,9 @@ Public Class SliderKC
     apt(1) = New Point(CType(intX + Width * 0.05, Int32), CType(Top + Height * 0.25, Int32))
     apt(2) = New Point(CType(intX + Width * 0.05, Int32), CType(Top + Height * 0.75, Int32))
     apt(3) = New Point(intX, CType(Top + Height * 0.75, Int32))
-    GFX.FillPolygon(New SolidBrush(Me.SliderColor), apt)
+    Using N As New SolidBrush(Me.SliderColor)
+      GFX.FillPolygon(N, apt)
+    End Using
 
   End Sub
 
