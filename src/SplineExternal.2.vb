@@ -480,7 +480,7 @@ Partial Public Class SplineExternal
                 End Select
                 Return Round(dblCj * Inch, 5)
             ElseIf Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
-                Return GetToothThicknessReductionModule(dblPitchDiameter, intClassFitANSI)
+                Return GetToothThicknessReductionModule((dblPitchDiameter * 25.4 / Inch), intClassFitANSI)
             ElseIf Standard = InternationalStandard.DIN_5480 Then
                 ' dblCj is only assigned in the B92.1 branch, so DIN 5480 returns 0 here.
                 Return dblCj
@@ -641,6 +641,9 @@ Partial Public Class SplineExternal
             End If
         End Get
         Set(ByVal Value As Boolean)
+            If m_intStream.Length < 12 Then
+                ReDim Preserve m_intStream(11)
+            End If
             If Value = True Then
                 m_intStream(11) = 0
             Else
