@@ -180,6 +180,8 @@ Partial Public Class SplineExternal
                 If Me.Tolerance_Class = enumTolerance_Class.No_Class Then
                     If Me.Standard = InternationalStandard.ANSI_Diametral_B92_1_1996 Then
                         Me.dblFilletCoef = Me.dblDiametralPitch * (Value / Inch)
+                    ElseIf Me.Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Or Me.Standard = InternationalStandard.ISO_4156_1_2021 Then
+                        Me.dblFilletCoef = Value * (25.4 / Inch) / dblModule
                     Else
                         Me.dblFilletCoef = Value / dblModule
                     End If
