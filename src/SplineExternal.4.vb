@@ -221,7 +221,7 @@ Partial Public Class SplineExternal
             ' For DIN_5480 the minimum effective thickness is always 0, whatever has been set.
             If Standard = SplineInherit.InternationalStandard.DIN_5480 Then
                 Return 0
-            ElseIf Standard = SplineInherit.InternationalStandard.DIN_5480 Then
+            ElseIf Standard = SplineInherit.InternationalStandard.DIN_5482 Then
                 m_dblMinEffectiveToothThickness = dblMinActualToothThickness
             ElseIf Standard = SplineInherit.InternationalStandard.JIS_B_1603 Then
                 ' With No_Class the last stored or set value is returned unchanged. The same rule
@@ -229,7 +229,7 @@ Partial Public Class SplineExternal
                 If Tolerance_Class_JIS = enumTolerance_ClassJIS.No_Class Then
                     Return m_dblMinEffectiveToothThickness
                 Else
-                    m_dblMinEffectiveToothThickness = dblMinActualToothThickness + Me(intClassToleranceJIS)
+                    m_dblMinEffectiveToothThickness = dblMinActualToothThickness + Me(intClassToleranceJIS) * (Inch / 25.4)
                 End If
             ElseIf Standard = SplineInherit.InternationalStandard.ISO_4156_1_2021 Then
                 If Tolerance_Class_ISO_4156 = enumTolerance_Class_ISO.No_Class Then
@@ -240,7 +240,7 @@ Partial Public Class SplineExternal
                     m_dblMinEffectiveToothThickness = dblMinActualToothThickness + Me(Tolerance_Class_ISO_4156) / 1000
                 End If
             Else
-                ' Standards that reach here but are neither ANSI standard (DIN_5482, SAE) get no
+                ' Standards that reach here but are neither ANSI standard (SAE) get no
                 ' computation and return the stored field.
                 If Tolerance_Class = enumTolerance_Class.No_Class Then
                     Return m_dblMinEffectiveToothThickness
@@ -293,7 +293,7 @@ Partial Public Class SplineExternal
                     If Tolerance_Class_JIS = enumTolerance_ClassJIS.No_Class Then
                         Return m_dblMaxEffectiveToothThickness
                     Else
-                        m_dblMaxEffectiveToothThickness = ((PI / 2) * dblModule) - GetToothThicknessReductionModule(dblPitchDiameter, intClassFitJIS)
+                        m_dblMaxEffectiveToothThickness = ((PI / 2) * dblModule) - GetToothThicknessReductionModule(dblPitchDiameter * 25.4 / Inch, intClassFitJIS)
                         ' The Inch/25.4 scaling is applied before the radii correction is added,
                         ' so dblAddendumModification is added in output units.
                         m_dblMaxEffectiveToothThickness = m_dblMaxEffectiveToothThickness * Inch / 25.4
@@ -316,7 +316,7 @@ Partial Public Class SplineExternal
                                 If intFit = 2 Then
                                     dblBC = Me.dblMinEffectiveClearance
 #Disable Warning BC42016 'Implicit conversion from 'Double' to 'Short
-                                    m_dblMaxEffectiveToothThickness = (Pi / (2 * dblDiametralPitch) - dblBC) * Inch
+                                    m_dblMaxEffectiveToothThickness = (Pi / (2 * dblDiametralPitch) - dblBC / Inch) * Inch
                                 Else
 #Disable Warning BC42016 'Implicit conversion from 'Double' to 'Short
                                     m_dblMaxEffectiveToothThickness = (Pi / (2 * dblDiametralPitch)) * Inch
@@ -336,7 +336,7 @@ Partial Public Class SplineExternal
                         Dim dblToothRadiicorrection As Double = 2 * dblAddendumModification * Tan(dblPressureAngle * (PI / 180))
                         ' Here the correction is summed before the Inch/25.4 scaling, so it is
                         ' scaled with the rest.
-                        m_dblMaxEffectiveToothThickness = (PI / 2) * dblModule - GetToothThicknessReductionModule(dblPitchDiameter, intClassFitANSI) + dblToothRadiicorrection
+                        m_dblMaxEffectiveToothThickness = (PI / 2) * dblModule - GetToothThicknessReductionModule(dblPitchDiameter * 25.4 / Inch, intClassFitANSI) + dblToothRadiicorrection
                         m_dblMaxEffectiveToothThickness = m_dblMaxEffectiveToothThickness * Inch / 25.4
                     End If
                 End If
@@ -409,13 +409,13 @@ Partial Public Class SplineExternal
                 ' else gives 0.002.
                 If Tolerance_Class <> enumTolerance_Class.No_Class Then
                     If intNumberOfTeeth = 16 Then
-                        ' This reads the backing field, not the property, so it depends on
-                        ' whatever dblMaxActualToothThickness last stored.
-                        m_dblMinActualToothThickness = m_dblMaxActualToothThickness - 0.003
+                        ' This reads the dblMaxActualToothThickness property, so the maximum is
+                        ' recomputed first.
+                        m_dblMinActualToothThickness = dblMaxActualToothThickness - 0.003
                     ElseIf dblDiameterNominalSAE >= 2 Then
-                        m_dblMinActualToothThickness = m_dblMaxActualToothThickness - 0.003
+                        m_dblMinActualToothThickness = dblMaxActualToothThickness - 0.003
                     Else
-                        m_dblMinActualToothThickness = m_dblMaxActualToothThickness - 0.002
+                        m_dblMinActualToothThickness = dblMaxActualToothThickness - 0.002
                     End If
                 End If
             End If
