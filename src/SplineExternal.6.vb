@@ -641,9 +641,9 @@ Partial Public Class SplineExternal
                             dblMajDiaInch = dblModule * (intNumberOfTeeth + 0.8)
                     End Select
 
-                    ' Stored as computed, without the Inch / 25.4 factor or the addendum
+                    ' Converted with Inch / 25.4, without the addendum
                     ' modification used in the B92.2M and JIS branches.
-                    m_dblMajorDiameterMax = dblMajDiaInch
+                    m_dblMajorDiameterMax = dblMajDiaInch * Inch / 25.4
                 End If
             ElseIf Standard = InternationalStandard.SAE Then
                 If Tolerance_Class = enumTolerance_Class.No_Class Then
@@ -679,7 +679,7 @@ Partial Public Class SplineExternal
                 If Tolerance_Class = enumTolerance_Class.No_Class Then
                 Else
                     ' Index 7 is fixed and does not follow the selected class.
-                    Dim dblTMA As Double = dblTotalToleranceModule(7) * 0.001  '4.2b Class 5
+                    Dim dblTMA As Double = dblTotalToleranceModule(7) * 0.001 * Inch / 25.4  '4.2b Class 5
                     ' Dividing by tan of the pressure angle turns the tolerance into a diameter
                     ' change. Example at 30 degrees: 0.05 becomes about 0.0866.
                     m_dblMinorDiameterMinExternal = dblMinorDiameterMax - dblTMA / Tan(dblPressureAngle * (PI / 180))
