@@ -132,12 +132,11 @@ Partial Public Class SplineExternal
 
             ElseIf Standard = InternationalStandard.JIS_B_1603 Then
 
-                ' The pitch diameter is passed without mm conversion here. The finished diameter
-                ' is scaled by Inch / 25.4 afterwards.
-                Dim dblWidthReduction As Double = GetToothThicknessReductionModule(dblPitchDiameter, 7)
+                ' The pitch diameter is put into mm for the thickness reduction lookup, as in the
+                ' B92.2M branch. The finished diameter is already in the current units.
+                Dim dblWidthReduction As Double = GetToothThicknessReductionModule(dblPitchDiameter * 25.4 / Inch, 7)
                 FormDiameter = Math.Pow(0.5 * dblBaseDiameter, 2) + Math.Pow(0.5 * dblPitchDiameter * Math.Sin(dblPressureAngle * (Math.PI / 180)) - ((dblHs * Inch / 25.4 + (0.5 * dblWidthReduction / Math.Tan(dblPressureAngle * (Math.PI / 180)))) / Math.Sin(dblPressureAngle * (Math.PI / 180))), 2)
                 FormDiameter = 2 * (Math.Sqrt(FormDiameter))
-                FormDiameter = FormDiameter * Inch / 25.4
             ElseIf Standard = InternationalStandard.ISO_4156_1_2021 Then
 
                 ' ISO 4156 passes the pitch diameter unconverted and applies no scaling to the
