@@ -141,7 +141,7 @@ Partial Public Class SplineExternal : Inherits SplineInherit
             myLine.DimX(0) = myLine.Xe * 0.5
             myLine.DimY(0) = myLine.Ye * 0.5
             myLine(1) = EntitiesCI.DimensionOrient.FreeLengthVertical
-            myLine.DimensionName(1) = "BoreSide2"
+            myLine.DimensionName(1) = "BoreSide3"
             myLine.DimX(1) = myLine.Xe * 2
             myLine.DimY(1) = myLine.Ye * 0.5
 
