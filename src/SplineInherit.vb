@@ -577,10 +577,10 @@ Public Property Teeth_To_Pattern() As TeethToPattern
 
         Select Case iClass
             Case 4
-                ' The first band is d < 3, so d = 3 exactly falls in the <= 6 row.
-                ' GetDiameterReductionModule uses <= 3 instead.
+                ' The first band is d <= 3, so d = 3 exactly falls in the first row.
+                ' GetDiameterReductionModule uses the same <= 3 band.
                 Select Case d
-                    Case Is < 3 : dblT = 20
+                    Case Is <= 3 : dblT = 20
                     Case Is <= 6 : dblT = 30
                     Case Is <= 10 : dblT = 40
                     Case Is <= 18 : dblT = 50
@@ -600,7 +600,7 @@ Public Property Teeth_To_Pattern() As TeethToPattern
 
             Case 5
                 Select Case d
-                    Case Is < 3 : dblT = 14
+                    Case Is <= 3 : dblT = 14
                     Case Is <= 6 : dblT = 20
                     Case Is <= 10 : dblT = 25
                     Case Is <= 18 : dblT = 32
@@ -620,7 +620,7 @@ Public Property Teeth_To_Pattern() As TeethToPattern
 
             Case 6
                 Select Case d
-                    Case Is < 3 : dblT = 6
+                    Case Is <= 3 : dblT = 6
                     Case Is <= 6 : dblT = 10
                     Case Is <= 10 : dblT = 13
                     Case Is <= 18 : dblT = 16
@@ -800,7 +800,7 @@ Public Property Teeth_To_Pattern() As TeethToPattern
                             Case Is <= 1000 : dblF = 417
                         End Select
                     ' These rows repeat GetToothThicknessReductionModule's table for the same
-                    ' class, except that d = 3 is included in the first band here.
+                    ' class.
                     Case Else
                         Select Case d
                             Case Is <= 3 : dblF = 20
