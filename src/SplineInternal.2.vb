@@ -572,6 +572,7 @@ Partial Public Class SplineInternal
                 Dim dblTemp As Double
                 Dim blnOK As Boolean
                 Call ExtractLinearValue(value, dblTemp, 4, LengthUnits, blnOK)
+                If blnOK = False Then Exit Property
                 ' The entered diameter is snapped to the sizes allowed for the tooth count. Any
                 ' size not listed falls back to 0.75 (4, 6 or 10 teeth) or 2 (16 teeth). Other
                 ' tooth counts leave the value unchanged.
