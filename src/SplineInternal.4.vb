@@ -184,9 +184,9 @@ Partial Public Class SplineInternal
     <ComponentModel.Browsable(False)>
     Public ReadOnly Property dblISOiE() As Double
         Get
-            ' Applies the same cube-root form to dblBasicToothThickness as returned. A thickness
-            ' of 3.1416 gives about 0.662.
-            Return 0.45 * dblBasicToothThickness ^ (1 / 3) + 0.001 * dblBasicToothThickness
+            ' Applies the same cube-root form to dblBasicToothThickness in millimetres. A thickness
+            ' of 3.1416 mm gives about 0.662.
+            Return 0.45 * (dblBasicToothThickness * 25.4 / Inch) ^ (1 / 3) + 0.001 * (dblBasicToothThickness * 25.4 / Inch)
         End Get
     End Property
 
@@ -479,7 +479,7 @@ Partial Public Class SplineInternal
                 A = 0.000007 * N + 0.0011 'from 12.1 to 20
             ElseIf DP < 48.1 Then
                 A = 0.000007 * N + 0.0011 'from 20.1 to 48
-            ElseIf DP < 80.16 Then
+            ElseIf DP < 80.1 Then
                 A = 0.000006 * N + 0.0009 'from 48.1 to 80
             ElseIf DP < 128.1 Then
                 A = 0.000005 * N + 0.0009 'from 80.1 to 128
@@ -643,6 +643,8 @@ Partial Public Class SplineInternal
                         ' This is the inverse of the diametral getter. A 0.034 inch radius at
                         ' pitch 10 gives a coefficient of 0.34.
                         dblFilletCoef = dblDiametralPitch * (Value / Inch)
+                    ElseIf Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Or Standard = InternationalStandard.ISO_4156_1_2021 Then
+                        dblFilletCoef = Value * (25.4 / Inch) / dblModule
                     Else
                         dblFilletCoef = Value / dblModule
                     End If
@@ -848,8 +850,8 @@ Partial Public Class SplineInternal
     Public ReadOnly Property dblPinDiameterGoNoGo() As Double
         Get
             If Standard = InternationalStandard.ANSI_Diametral_B92_1_1996 Then
-                ' 1.92/P is in inches without Inch scaling. Pitch 10 gives 0.192.
-                Return 1.92 / dblDiametralPitch 'American/inches
+                ' 1.92/P is in inches and is scaled to system units. Pitch 10 gives 0.192 inch.
+                Return 1.92 / dblDiametralPitch * Inch 'American/inches
             ElseIf Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                 ' The module standard takes its pin size from the external spline object in
                 ' DefaultGTX. Other standards give 0.
