@@ -101,10 +101,9 @@ Partial Class SplineInternal
             ElseIf Standard = SplineInherit.InternationalStandard.DIN_5482 Then
                 If Deviation <> enmTolerance_Position.No_Class Then
                     Dim t_e As Double = GetDimensionalTolerance_TE_mm(dblDINReferenceDiameter, dblModule, Tolerance_Grade)
-                    ' For DIN_5482 this depends on the minimum width, which for DIN is computed
-                    ' from dblDinBasicSpaceWidth and dblDINAeiE and never reads this property, so
-                    ' there is no recursion.
-                    m_dblMaxActualSpaceWidth = dblMinActualSpaceWidth + dblDINAee
+                    ' For DIN_5482 this is built from dblDinBasicSpaceWidth and dblDINAee, the
+                    ' same way as the DIN_5480 maximum above.
+                    m_dblMaxActualSpaceWidth = dblDinBasicSpaceWidth + dblDINAee
                 End If
             ElseIf Standard = SplineInherit.InternationalStandard.JIS_B_1603 Then
                 ' max_ Actual_Spacewidth = Basic_Spacewidth + Total_Tolerance * (Inch/25.4) - fillet_
@@ -195,16 +194,15 @@ Partial Class SplineInternal
             ElseIf Standard = SplineInherit.InternationalStandard.SAE Then
                 If Tolerance_Class <> enumTolerance_Class.No_Class Then
                     If intNumberOfTeeth = 16 Then
-                        ' SAE reads the backing field m_dblMaxActualSpaceWidth, not the property,
-                        ' so this result depends on dblMaxActualSpaceWidth having been read
-                        ' beforehand. With a 16-tooth spline it is always 0.003 below that stored
+                        ' SAE reads the maximum through the property dblMaxActualSpaceWidth, so it
+                        ' is recomputed first. With a 16-tooth spline it is always 0.003 below that
                         ' maximum.
-                        m_dblMinActualSpaceWidth = m_dblMaxActualSpaceWidth - 0.003
+                        m_dblMinActualSpaceWidth = dblMaxActualSpaceWidth - 0.003
                     Else
                         If dblDiameterNominalSAE >= 2 Then
-                            m_dblMinActualSpaceWidth = m_dblMaxActualSpaceWidth - 0.003
+                            m_dblMinActualSpaceWidth = dblMaxActualSpaceWidth - 0.003
                         Else
-                            m_dblMinActualSpaceWidth = m_dblMaxActualSpaceWidth - 0.002
+                            m_dblMinActualSpaceWidth = dblMaxActualSpaceWidth - 0.002
                         End If
                     End If
                 End If
@@ -231,7 +229,6 @@ Partial Class SplineInternal
                 If Tolerance_Class <> enumTolerance_Class.No_Class Then
                     m_dblMaxEffectiveSpaceWidth = dblMinEffectiveSpaceWidth + dblMachineTolerance(Tolerance_Class)
                     X = 2 * dblAddendumModification * Math.Tan(dblPressureAngle * Pii / 180)
-                    m_dblMaxEffectiveSpaceWidth -= X
                 End If
             ElseIf Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                 ' max_Effectivespacewidth = max_Actualspacewidth - effective_variation * ( Inch / 25.4 )
