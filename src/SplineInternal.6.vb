@@ -340,6 +340,8 @@ Partial Public Class SplineInternal
                     Else
                         dblFormDiameter = dblFormDiameter * Inch
                     End If
+                Else
+                    dblFormDiameter = dblFormDiameter * Inch
                 End If
                 ''''' ISO 4156-1:2021
             ElseIf Standard = InternationalStandard.ISO_4156_1_2021 Then
@@ -675,7 +677,7 @@ Partial Public Class SplineInternal
                     DiaOverTooth = (((0.5 * dblBaseDiameter) ^ 2) + ((0.5 * dblPitchDiameter * Math.Sin(dblPressureAngle * (Math.PI / 180)) - (dblHs + 0.0 / Math.Tan(dblPressureAngle * (Math.PI / 180))) / Math.Sin(dblPressureAngle * (Math.PI / 180))) ^ 2))
                     DiaOverTooth = 2 * Math.Sqrt(DiaOverTooth)
 
-                    m_dblMinorDiameterMin = DiaOverTooth + (2 * dblFormClearance)
+                    m_dblMinorDiameterMin = DiaOverTooth + (2 * (dblFormClearance * Inch / 25.4))
                 End If
 
 
