@@ -500,7 +500,6 @@ Partial Public Class SplineInternal
                     If Me.Tolerance_Class_JIS <> SplineInternal.enumTolerance_ClassJIS.No_Class Then
                         Dim dblMAB As Double = Me.dblTotalToleranceModule(7) * 0.001 * (Inch / 25.4)
                         m_dblMajorDiameterMax = Me.dblMajorDiameterMin + (dblMAB / Math.Tan(Me.dblPressureAngle * (Math.PI / 180)))
-                        m_dblMajorDiameterMax -= dblAddendumModification * 2
                     End If
 
                 Case SplineInherit.InternationalStandard.ISO_4156_1_2021
