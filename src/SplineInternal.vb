@@ -281,6 +281,7 @@ Partial Public Class SplineInternal
         End If
 
         DrawArc3dByCSE(G, p0, "Z", dblToothA, dblToothB, dblToothEndA, dblToothEndB, 0, 0, myCX, myCY, myCZ, sngEW - dblPitchAngle, sngNS, 0, 5, ci / SI.Inch, 1)
+        p0.Dispose() : p1.Dispose() : p3.Dispose() : p4.Dispose()
     End Sub
     Public Sub SwitchUnits(ByVal Value As ciUnits)
         ' Conversion runs only when Value equals the current Units. Inch = 1 gives a factor of
@@ -361,15 +362,15 @@ Partial Public Class SplineInternal
                 m_dblAddModCoef = 0
             End If
             ' The standard is stored before the unit check because the Units getter and setter
-            ' both read Standard. For standards the getter already forces to metric, the Inches
-            ' test is false and no conversion runs.
+            ' both read Standard. The test reads the stored units field, which still holds the
+            ' previous units, so conversion runs when they differ.
             m_strStandard = Value
             If Value = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Or Value = SplineInherit.InternationalStandard.ISO_4156_1_2021 Or Value = SplineInherit.InternationalStandard.DIN_5480 Or Value = SplineInherit.InternationalStandard.DIN_5482 Or Value = SplineInherit.InternationalStandard.JIS_B_1603 Then
-                If Units = ciUnits.Inches Then
+                If m_intUnits = ciUnits.Inches Then
                     Units = ciUnits.Metric
                 End If
             ElseIf Value = SplineInherit.InternationalStandard.SAE Then
-                If Units = ciUnits.Metric Then
+                If m_intUnits = ciUnits.Metric Then
                     Units = ciUnits.Inches
                 End If
             End If
@@ -580,6 +581,7 @@ Partial Public Class SplineInternal
             End If
         End Get
         Set(ByVal Value As String)
+            If blnLocked = False Then
             Try
                 Dim value2 As Double
                 Dim blnFound As Boolean
@@ -601,6 +603,7 @@ Partial Public Class SplineInternal
             Catch ex As Exception
                 MessageBox.Show(ex.Message)
             End Try
+            End If
         End Set
     End Property
     <System.ComponentModel.Category("c Pitch")> _
