@@ -708,8 +708,8 @@ Partial Public Class Sprocket
             objArc.Direction = -1
             objArc.DimensionOrient(0) = EntitiesCI.DimensionOrient.Diameter
             objArc.DimensionName(0) = "SCToothR1"
-            objArc.DimX(0) = objLine.Ye / 2
-            objArc.DimY(0) = objLine.Xe * 2
+            objArc.DimX(0) = objArc.Ye / 2
+            objArc.DimY(0) = objArc.Xe * 2
             '=======================================================================
             ' RADIAL line from toothtip radius  to tooth root fillet radius area
             '=======================================================================
