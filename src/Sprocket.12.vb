@@ -322,7 +322,7 @@ Public Class AnnotationSprocket
             AnnotationString += (Default1.CadCase("Chain Number:".PadRight(intPadding)) & strHeader & """Chain Number""" & vbCrLf)
         End If
         If Roller_Diameter = True Then
-            AnnotationString += ("Diameter Roller:".PadRight(intPadding) & strHeader & """Diameter Roller""" & vbCrLf)
+            AnnotationString += (Default1.CadCase("Diameter Roller:".PadRight(intPadding)) & strHeader & """Diameter Roller""" & vbCrLf)
         End If
         If Sprocket_Width = True Then
             AnnotationString += (Default1.CadCase("Sprocket Width:".PadRight(intPadding)) & strHeader & """Sprocket Width""" & vbCrLf)
