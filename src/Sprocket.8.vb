@@ -304,6 +304,7 @@ Partial Public Class Sprocket
         DrawLine3dRev2(G, myCutPen, 0, 0, -dblZ / 0.8, 0, 0, dblZ / 0.8, 0.0!, 0.0!, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0.0!, Scale / sngInch, 1)
 
         myCutPen.Dispose()
+        myPen2.Dispose()
     End Sub
     ''' <summary>
     ''' Draws one DIN tooth gap per tooth. Each row of dblArray is a point: column 1 is the radial
@@ -492,6 +493,7 @@ Partial Public Class Sprocket
         DrawLine3dRev2(G, myCutPen, 0, 0, -dblZ / 0.8, 0, 0, dblZ / 0.8, 0.0!, 0.0!, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0.0!, Scale / sngInch, 1)
 #End If
         myCutPen.Dispose()
+        myPen2.Dispose()
     End Sub
 
     ''' <summary>
@@ -597,9 +599,10 @@ Partial Public Class Sprocket
         If s.intNumberOfStrands > 1 Then dblTemp = s(s.intSeries) * (s.intNumberOfStrands - 1) Else dblTemp = 0
 
         'Draw Pitch Lines
-        DrawLine3dRev2(G, myCutPen, 0, 0, -dblZ / 0.8, 0, 0, dblZ / 0.8, 0.0!, 0.0!, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0.0!, Scale, 1)
+        DrawLine3dRev2(G, myCutPen, 0, 0, -dblZ / 0.8, 0, 0, dblZ / 0.8, 0.0!, 0.0!, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0.0!, Scale / sngInch, 1)
 
 #End If
         myCutPen.Dispose()
+        myPen2.Dispose()
     End Sub
 End Class
