@@ -99,6 +99,7 @@ Partial Class Sprocket
         DrawLine3dRev2(G, myPen1, 0, 0, -w / 0.8, 0, 0, w / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale, 1)
 
         myPen1.Dispose()
+        myPen2.Dispose()
 
     End Sub
     ''' <summary>
@@ -138,6 +139,7 @@ Partial Class Sprocket
         DrawLine3dRev2(G, myPen1, 0, 0, -w / 0.8, 0, 0, w / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale, 1)
 
         myPen1.Dispose()
+        myPen3.Dispose()
 
     End Sub
     Private Sub GetASME_B29_10_15_Points(ByRef pnt1 As PointF, ByRef pnt2 As PointF, ByRef pnt3 As PointF, ByRef pnt4 As PointF,
