@@ -616,9 +616,9 @@ Partial Public Class Spur
                 mateCircularToothThickness As Double, mateToothHalfAngle As Double,
                 spaceWidthHalfAngle As Double,
                 gageRadius As Double, xGearRadius As Double
-            ' The mate pitch diameter comes from DefaultGTX.objSpurGear2's tooth count and this
+            ' The mate pitch diameter comes from myMateNumberofTeeth and this
             ' gear's diametral pitch, in Inch units.
-            pitchdiaWOutCoefMate = DefaultGTX.objSpurGear2.intNumberOfTeeth / dblDiametralPitch * Inch
+            pitchdiaWOutCoefMate = myMateNumberofTeeth / dblDiametralPitch * Inch
             involutePressure = Inv(dblPressureAngle * deg2rad)
             involuteMeshPressure = Inv(workingPA * deg2rad)
             pitchadjustmentcoef = Cos((workingPA - dblPressureAngle) * deg2rad) ^ 2 _
