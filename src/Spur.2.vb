@@ -272,6 +272,7 @@ Partial Public Class Spur
             ElseIf C.External_Internal_Rack = ExternalInternalRack.Face Then
                 DrawSpurCyclinder3d(G, C, myAP, penCylinderLine15pcTransparent, penCylinderLine15pcTransparent, "Z", sngEW, sngNS, Scale)
             End If
+            penCylinderLine15pcTransparent.Dispose()
 
             'DRAW HUB
             If C.External_Internal_Rack = ExternalInternalRack.External Then
