@@ -62,7 +62,7 @@ Partial Public Class Spur
                 Case Standards.Custom_Coefficients
                     ExtractSimpleValue(value, Value2, 6, Valid)
                     If Valid Then
-                        If m_dblFilletCoef <> Value2 Then IsDirty = True
+                        If dblToothThicknessCoef <> Value2 Then IsDirty = True
                         ' The bounds are exclusive. An out-of-range entry resets the coefficient
                         ' to PI / 2 (about 1.5708).
                         If Value2 > 0.5 And Value2 < 3 Then
@@ -469,7 +469,7 @@ Partial Public Class Spur
             Dim Value2 As Double, Valid As Boolean
             ExtractSimpleValue(value, Value2, 4, Valid)
             ' Only counts below 2100 are stored, and the text is rounded to an Integer.
-            If Value2 < 2100 Then intFaceGearMateTeeth = CInt(Value2)
+            If Valid AndAlso Value2 < 2100 Then intFaceGearMateTeeth = CInt(Value2)
         End Set
     End Property
 
@@ -487,7 +487,7 @@ Partial Public Class Spur
             Dim Value2 As Double, Valid As Boolean
             ExtractSimpleValue(value, Value2, 4, Valid)
             ' Only values below 2 are stored. There is no lower limit.
-            If Value2 < 2 Then dblAddModCoefFaceGearMate = Value2
+            If Valid AndAlso Value2 < 2 Then dblAddModCoefFaceGearMate = Value2
         End Set
     End Property
     <Browsable(False)> _
