@@ -150,7 +150,7 @@ Partial Public Class Spur
     System.ComponentModel.Description("Fillet Radius defines the radius on the tip of the cutter, which forms a trochoidal curve tangent to the tooth root.")>
     Public Property Fillet_Radius As String
         Get
-            If DefaultGTX.objSpurGear2.Gear_Standard = Standards.Cycloidal Then
+            If Gear_Standard = Standards.Cycloidal Then
                 Return "N/A"
             Else
                 Return Format(dblFilletRadius, strDecimals & LengthUnits)
@@ -492,12 +492,12 @@ Partial Public Class Spur
                     ' outside edge of the tooth.  This gives us the arc tooth thickness at the dblChordalToothReferenceCircle.
                     Dim pAngleAtChordalToothReferenceCircle As Double
                     pAngleAtChordalToothReferenceCircle = Math.Atan(dblChordalToothReferenceCircle * Math.Tan(dblHelicalAngle * (Math.PI / 180)) / dblPitchDiameter)
-                    p_ArcToothThickness = (180 / Math.PI) * (dblToothThickness * (Math.Cos(pAngleAtChordalToothReferenceCircle) ^ 2) / dblChordalToothReferenceCircle) * 2
+                    p_ArcToothThickness = (180 / Math.PI) * (p_ArcToothThicknessAtChordalCircularDiamater * (Math.Cos(pAngleAtChordalToothReferenceCircle) ^ 2) / dblChordalToothReferenceCircle) * 2
                 Else
                     p_ArcToothThickness = 0
                 End If
             Else
-                p_ArcToothThickness = (180 / Math.PI) * (dblToothThickness / dblChordalToothReferenceCircle) * 2
+                p_ArcToothThickness = (180 / Math.PI) * (p_ArcToothThicknessAtChordalCircularDiamater / dblChordalToothReferenceCircle) * 2
             End If
             ' Despite its name, this holds the full angle in degrees, (180/π)·2s/D. After
             ' conversion to radians it is halved inside Cos. For example, with D 2.0, s 0.157 and
