@@ -782,9 +782,9 @@ Partial Public Class Spur
 
         Set(value As Integer)
 
-            ' Only 0 to 10000 is stored; other values are dropped without notice. The series
+            ' Only −10000 to 10000 is stored; other values are dropped without notice. The series
             ' tables never read the stored value.
-            If value >= 0 And value <= 10000 Then
+            If value >= -10000 And value <= 10000 Then
                 If m_intStream(2) = value = False Then IsDirty = True
                 m_intStream(2) = value
             End If
