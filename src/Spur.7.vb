@@ -471,7 +471,7 @@ Partial Public Class Spur
                 ' At pitch 20 the subtracted term is zero, so this branch matches the next one
                 ' there.
                 Fic = 15 * ((20.2 / dblNormalPitch) ^ (0.24 * dblNormalPitch ^ -0.15) * 1.16 ^ (10 - dblA) * 1.4 ^ (8 - intAGMA_Class)) _
-                - 0.075 * (20 - dblNormalPitch) * (20 - intNumberOfTeeth) / dblNormalPitch
+                - 0.075 * (20 - dblNormalPitch) * (20 - intNumberOfTeethVitrual) / dblNormalPitch
             ElseIf intNumberOfTeethVitrual <= 20.2 And dblNormalPitch < 20 Then
                 Fic = 15 * ((20.2 / dblNormalPitch) ^ (0.24 * dblNormalPitch ^ -0.15) * 1.16 ^ (10 - dblA) * 1.4 ^ (8 - intAGMA_Class))
             ElseIf intNumberOfTeethVitrual > 20.2 Then
