@@ -990,7 +990,11 @@ Partial Public Class Spur
             If Gear_Standard = Standards.DIN_867 Then
                 ' For DIN the minimum is stored as a tolerance in micrometres, rounded by CInt.
                 ' For example, a normal thickness of 2.000 mm and a minimum of 1.950 mm store 50.
-                intDINToothThicknessTolerance = CInt((dblToothThicknessNormal - Value) * 1000)
+                If Units = ciUnits.Metric Then
+                    intDINToothThicknessTolerance = CInt((dblToothThicknessNormal - Value) * 1000)
+                Else
+                    intDINToothThicknessTolerance = CInt((dblToothThicknessNormal - Value) * 1000 * 25.4)
+                End If
             Else
                 ' For every non-DIN standard the value goes to slot 6, but the getter reads slot 6
                 ' only for Free_Form or AGMA none.
