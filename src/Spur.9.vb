@@ -537,7 +537,7 @@ Partial Public Class Spur
     Public Property blnSplineAsBore As Boolean
         Get
             ' The array is grown to 24 entries before index 20 is read.
-            If m_intStream.Length < 20 Then
+            If m_intStream.Length < 21 Then
                 ReDim Preserve m_intStream(23)
             End If
             If m_intStream(20) > 0 Then Return True Else Return False
@@ -755,7 +755,11 @@ Partial Public Class Spur
             ' 1.75 give dedendum 0.125.
             If Gear_Standard = Standards.Free_Form Then
 
-                Me.dblDedendum = (dblPitchDiameter - Value) / 2
+                If External_Internal_Rack = ExternalInternalRack.Internal Then
+                    Me.dblAddendum = (dblPitchDiameter - Value) / 2
+                Else
+                    Me.dblDedendum = (dblPitchDiameter - Value) / 2
+                End If
             End If
         End Set
     End Property
@@ -940,7 +944,7 @@ Partial Public Class Spur
                     Return 0.455
                 Case Is <= 0.53
                     Return 0.53
-                Case Is <= 0.62
+                Case Is <= 0.6
                     Return 0.6
                 Case Is <= 0.725
                     Return 0.725
