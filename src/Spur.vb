@@ -620,7 +620,7 @@ Partial Public Class Spur
         Get
             ' k must be at least 1. With k = 1 the root term is zero. With k = 0 the root argument
             ' is negative and the result is NaN whenever the module band is non-zero.
-            Return dblISO_Rounding(dblISO_AccuracyGrading(dblISO_SinglePitchDeviation_um + 1.6 * Math.Sqrt((intNumOfSuccessivePitchesISO - 1) * dblISO_ModuleNormalRange)))
+            Return dblISO_Rounding(dblISO_AccuracyGrading(0.3 * (dblISO_ModuleNormalRange + 0.4 * Math.Sqrt(dblISO_RefDiaRange)) + 4 + 1.6 * Math.Sqrt((intNumOfSuccessivePitchesISO - 1) * dblISO_ModuleNormalRange)))
         End Get
     End Property
 
