@@ -103,7 +103,7 @@ Public Class TabsKC
                                     ' The selected label uses a font 2 px larger and sits at Top +
                                     ' 5 rather than Top + 3.
                                     Using fnt2 As Font = New Font(objOptions.Style.FontTextbox.FontFamily, objOptions.Style.FontTextbox.Size + 2, objOptions.Style.FontTextbox.Style, GraphicsUnit.Pixel)
-                                        Dim sz2 As SizeF = GFX.MeasureString(path_2.Name, fnt)
+                                        Dim sz2 As SizeF = GFX.MeasureString(path_2.Name, fnt2)
                                         'Midpoint minus half the width
                                         Dim sz3 As Int16 = sz2.Width / 2
 
