@@ -41,7 +41,9 @@ Public Class TextBoxKC
 
                 If (KCTools.MSX > Left And KCTools.MSX < Left + Width And _
                       KCTools.MSY > Top And KCTools.MSY < Top + Height) And Not KCTools.Resizing Then
-                    GFX.FillPolygon(New Drawing.SolidBrush(objOptions.Style.Color_Mouse_Over), ptText)
+                    Using mob As New Drawing.SolidBrush(objOptions.Style.Color_Mouse_Over)
+                        GFX.FillPolygon(mob, ptText)
+                    End Using
 
                     ' Hovering either first-side hub field sets blnBevelMounting, and hovering any
                     ' other editable box clears it. Moving the pointer off leaves the last value.
@@ -76,9 +78,13 @@ Public Class TextBoxKC
             If (KCTools.MSX > Left And KCTools.MSX < Left + Width And _
              KCTools.MSY > Top And KCTools.MSY < Top + Height) And Not KCTools.Resizing Then
 
-                GFX.FillPolygon(New Drawing.SolidBrush(objOptions.Style.Color_Mouse_Over), ptText)
+                Using mob As New Drawing.SolidBrush(objOptions.Style.Color_Mouse_Over)
+                    GFX.FillPolygon(mob, ptText)
+                End Using
             Else
-                GFX.FillPolygon(New Drawing.SolidBrush(BackColor), ptText)
+                Using bcb As New Drawing.SolidBrush(BackColor)
+                    GFX.FillPolygon(bcb, ptText)
+                End Using
             End If
         End If
 
