@@ -898,6 +898,8 @@ Module Tolerance
                         ' Internal space width s = d * (inv(phi) + Dp' / db - inv(alpha)).
                         dblN628 = dblN98 * (dblN1021 + dblN818 - dblN1019)
                         dblN1029 = dblN628 * Math.Cos(dblN96 * Math.PI / 180)
+                        ' Normal tooth thickness: transverse circular pitch pi * d / z minus the space width.
+                        dblN1028 = (Math.PI * dblN98 / dblN97 - dblN628) * Math.Cos(dblN96 * Math.PI / 180)
 
                         If dblN628 > 0 Then
 
@@ -922,6 +924,11 @@ Module Tolerance
                     End If
 
                     Dim strbtn As System.Windows.Forms.DialogResult
+
+                    If strMsg <> "" Then
+                        MsgBox(strMsg, MsgBoxStyle.Information)
+                        Exit Sub
+                    End If
 
                     strbtn = oForm.ShowDialog()
 
@@ -1116,8 +1123,9 @@ Module Tolerance
                     Next dblN616
 
                     ' The crossing lies between dblXX - Z and dblXX, so the finer pass starts one
-                    ' coarse step back. While no crossing has been found, dblXX is still 0 and the
-                    ' next pass starts below zero.
+                    ' coarse step back. If no crossing has been found, dblXX is still 0 and the
+                    ' search ends.
+                    If dblXX = 0 Then Exit Do
                     dblX = dblXX - Z
 
                     'Advance the process but reduce the step
@@ -1217,6 +1225,7 @@ Module Tolerance
 
                     'WHILE UU MAY BE IRRATIONAL THE READING OVER PINS MAY ACTUALLY EXIST
                     strMsg = "GearTrax was not able to compute the information specified. " & Format(dblXX, "##0.00000")
+                    MsgBox(strMsg, MsgBoxStyle.Information)
 
                     Exit Sub
 
