@@ -82,9 +82,9 @@ Public Class ToolBarsKC
                     End If
                 End If
 
-                ' 0 draws no active highlight, and values of 21 or more are ignored.
+                ' 0 draws no active highlight, and values above 21 are ignored.
                 If ActiveButton > 0 Then
-                    If ActiveButton < 21 Then
+                    If ActiveButton <= 21 Then
                         Using objBrush As New SolidBrush(objOptions.Style.Color_Mouse_Over)
                             ' The active fill is not inset, and it covers any hover fill in the
                             ' same slot.
@@ -324,10 +324,10 @@ Public Class ToolBarsKC
 
                 POSX = POSX + Spacing
                 Using objPenF As New Pen(Brushes.Black, 1)
-                    GFX.DrawEllipse(objPenF, POSX - 1, POSY - 1, Square - 2, Square + 2)
                     Using objBrush As LinearGradientBrush = New LinearGradientBrush(New Point(POSX, POSY), New Point(POSX + Square, POSY + Square), objOptions.Style.Color_Main_Screen_Upper, objOptions.Style.Color_Main_Screen_Lower)
                         GFX.FillEllipse(objBrush, POSX - 1, POSY - 1, Square - 2, Square + 2)
                     End Using
+                    GFX.DrawEllipse(objPenF, POSX - 1, POSY - 1, Square - 2, Square + 2)
                     ' The ellipse spans POSX - 1 to POSX + Square - 3. With Square 10 its centre
                     ' is POSX + 3, and subtracting 2 puts the vertical line through that centre.
                     Dim X As Short = (POSX + POSX + Square) / 2 - 2
@@ -366,10 +366,10 @@ Public Class ToolBarsKC
 
                 POSX = POSX + Spacing
                 Using objPenF As New Pen(Brushes.Black, 1)
-                    GFX.DrawEllipse(objPenF, POSX, POSY, Square, Square)
                     Using objBrush As LinearGradientBrush = New LinearGradientBrush(New Point(POSX, POSY), New Point(POSX + Square, POSY + Square), objOptions.Style.Color_Main_Screen_Upper, objOptions.Style.Color_Main_Screen_Lower)
                         GFX.FillEllipse(objBrush, POSX, POSY, Square, Square)
                     End Using
+                    GFX.DrawEllipse(objPenF, POSX, POSY, Square, Square)
 
                     Dim REC As New Rectangle(New Point(POSX - 3, POSY - 3), New Size(Square + 6, Square + 6))
                     ' GDI+ measures angles clockwise from the positive x axis. The two arcs are
