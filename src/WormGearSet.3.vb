@@ -538,7 +538,7 @@ Partial Public Class WormGearSet
                     arc.Direction = -1
                     arc.constrain(0) = EntitiesCI.DimensionOrient.Diameter : arc.DimensionName(0) = "ThroatDiameter"
                     arc.constrain(1) = EntitiesCI.DimensionOrient.Vertical : arc.DimensionPartner(1) = 1 : arc.DimensionName(1) = "ThroatDistance"
-                    Line.DimX(0) = Sketch(4, 0) / 2 : Line.DimY(0) = Sketch(4, 1) / 2
+                    arc.DimX(0) = Sketch(4, 0) / 2 : arc.DimY(0) = Sketch(4, 1) / 2
 
                     colEntities.Add(New LineCI)
                     Line = colEntities.Item(colEntities.Count)
