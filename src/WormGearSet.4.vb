@@ -130,7 +130,7 @@ Partial Public Class WormGearSet
             If Me.Direction_Gear = Direction.Left_hand Then GearHand = -1
 
             ' Rescale all lock values
-            For i = 1 To myGearRoot.Length - 2 Step 2
+            For i = 1 To myGearRoot.Length - 1 Step 2
                 ' Only the odd entries are divided by the cosine of the worm helix angle, the
                 ' radial ones stay as built; at 5 degrees 0.1 becomes about 0.10038.
                 myGearRoot(i + 0) = myGearRoot(i + 0) / System.Math.Cos(dblWormHelixAngle * (PI / 180))
@@ -157,7 +157,7 @@ Partial Public Class WormGearSet
             ArrayPreCorrection(0, 0) = SplineArray1(0)
             ArrayPreCorrection(0, 1) = SplineArray1(1)
             ArrayPreCorrection(0, 2) = SplineArray1(2)
-            ArrayPreCorrection(1, 0) = XXX * GearHand
+            ArrayPreCorrection(1, 0) = XXX
             ArrayPreCorrection(1, 1) = -Me.dblCenterDistance
             ArrayPreCorrection(1, 2) = 0
             indexsplineArray = SplineArray1.Length - 3
