@@ -620,7 +620,7 @@ Partial Public Class WormGearSet
             'We do not want to change the system entries here at all, TTH, SF or BL...
             dblModule = tmpModule - (tmpModule * 0.01)
             Recalculate = True
-            dblWormPitchDiameter = (vYOrigin - dblPitchDiameter) * 2
+            dblWormPitchDiameter = (vYOrigin - dblPitchDiameter / 2) * 2
             Recalculate = True
 
             'Now lets get the Lead for our offsets...
@@ -641,7 +641,7 @@ Partial Public Class WormGearSet
             'Now change it to the Bigger side...
             dblModule = tmpModule + (tmpModule * 0.01)
             Recalculate = True
-            dblWormPitchDiameter = (vYOrigin - dblPitchDiameter) * 2
+            dblWormPitchDiameter = (vYOrigin - dblPitchDiameter / 2) * 2
             Recalculate = True
 
             'Now lets get the Lead for our offsets...
