@@ -423,7 +423,7 @@ Partial Public Class WormGearSet
             Return Me.m_intStream(13)
         End Get
         Set(value As Integer)
-            If Me.m_intStream.Length < 11 Then ReDim Preserve Me.m_intStream(13)
+            If Me.m_intStream.Length < 14 Then ReDim Preserve Me.m_intStream(13)
             ' Values outside 1..4 are ignored.
             If value > 0 And value < 5 Then Me.m_intStream(13) = value
         End Set
@@ -652,7 +652,7 @@ Partial Public Class WormGearSet
             If blnLocked = True Then Exit Property
             Dim dblValue As Double
             Dim blnReturn As Boolean
-            Call ExtractLinearValue(value, dblValue, 4, LengthUnits, blnReturn)
+            Call ExtractDegreeValue(value, dblValue, 4, blnReturn)
             If blnReturn = True Then Me.dblWormHelixAngle = dblValue
         End Set
     End Property
