@@ -147,7 +147,7 @@ Public Class Bevel
         ' were scaled first, 3.0 would be compared with 12.7 × 2.9999 and dropped.
         Me.dblFaceWidth = Me.dblFaceWidth * Factor
         m_blnSwitchingUnits = False
-        Me.dblBacklash = Me.dblBacklash * Factor
+        m_dblBacklash = m_dblBacklash * Factor
         Me.dblWeb = Me.dblWeb * Factor
         Me.dblCrowntoBack = Me.dblCrowntoBack * Factor
         Me.dblAddendum = Me.dblAddendum * Factor
@@ -318,6 +318,7 @@ Public Class Bevel
             sngx1 = sngx2
             sngy1 = sngy2
         Next k
+        penTeeth.Dispose()
 
     End Sub
 
@@ -395,7 +396,7 @@ Public Class Bevel
                 If Me.Manufacturing_Method = ManuFacturingMethod.Gleason Then
                     MessageBox.Show("The addendum coefficient can not be changed unless the Non-standard manufacturing method is specied.", "GearTrax")
                 Else
-                    Me.dblAddendumCoef = Value
+                    Me.dblAddendumCoef = Temp
                 End If
                 Recalculate = True
             End If
@@ -531,7 +532,7 @@ Public Class Bevel
             ' gives 10.16.
             If blnOK = True Then
                 Recalculate = True
-                dblDiametralPitch = 25.4 / Value
+                dblDiametralPitch = 25.4 / Temp
                 SetAllMateDPs(Me)
             End If
         End Set
@@ -1774,7 +1775,7 @@ Public Class Bevel
         Get
             Dim dblWebSide1 As Double
             ' With a hub diameter, the hub radius plus fillet is kept clear of the web.
-            If Me.dblHubDiameterSide(1) > 0 And Me.dblHubDiameterSide(1) > 0 Then dblWebSide1 = Me.dblHubDiameterSide(1) / 2 + Me.dblHubFilletSide(1) Else dblWebSide1 = 0
+            If Me.dblHubDiameterSide(1) > 0 And Me.dblHubProjectionSide(1) > 0 Then dblWebSide1 = Me.dblHubDiameterSide(1) / 2 + Me.dblHubFilletSide(1) Else dblWebSide1 = 0
 
             Return dblFaceToBack - dblWebSide1
 
@@ -2384,9 +2385,10 @@ Public Class Bevel
                 Me.dblFaceAngle = Temp
                 Recalculate = True
             Else
-                ' Unparsable input stores 0 in the field itself. The automatic calculation in
-                ' dblFaceAngle runs only when 0 passes through that setter.
-                Me.m_dblFaceAngle = 0
+                ' Unparsable input passes 0 through the dblFaceAngle setter, which then
+                ' calculates the automatic value.
+                Me.dblFaceAngle = 0
+                Recalculate = True
             End If
         End Set
     End Property
@@ -2623,7 +2625,7 @@ Public Class Bevel
             ExtractLinearValue(value, Temp, 4, LengthUnits, blnOK)
             If Me.Manufacturing_Method = ManuFacturingMethod.Non_standard Or Me.Manufacturing_Method = ManuFacturingMethod.Free_Form Then
                 If blnOK = True Then
-                    Me.dblToothThickness = (Temp) * (((dblConeDistance + (dblFaceWidth / 2)) / dblConeDistance))
+                    Me.dblToothThickness = (Temp) * ((dblConeDistance / (dblConeDistance - (dblFaceWidth / 2))))
                 End If
             End If
         End Set
