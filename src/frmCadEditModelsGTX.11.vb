@@ -144,12 +144,12 @@ Partial Public Class frmCadEditModelsGTX
 
             strReturn = Me.UpdateSplineExternalBase(mySplineEXT, strSketchNameRevolve)
             ' Only the tooth sketch depends on the base step returning "". The extrusion, pattern
-            ' and auxiliary steps always run, and the value returned is that of the
-            ' auxiliary-sketch step.
+            ' and auxiliary steps always run, and their messages are added to the earlier ones,
+            ' so "" is returned only when every step succeeds.
             If strReturn = "" Then strReturn = Me.UpdateSplineToothSketch(mySplineEXT, strToothSketchNameWithTooth, True)
-            strReturn = Me.UpdateSplineToothExtrusion(mySplineEXT, strToothExtrudeCutName)
-            strReturn = Me.UpdatePatternALL(mySplineEXT, strPattern)
-            strReturn = Me.UpdateAllAuxiliarySketch(mySplineEXT, strAuxSketches)
+            strReturn &= Me.UpdateSplineToothExtrusion(mySplineEXT, strToothExtrudeCutName)
+            strReturn &= Me.UpdatePatternALL(mySplineEXT, strPattern)
+            strReturn &= Me.UpdateAllAuxiliarySketch(mySplineEXT, strAuxSketches)
         Else
             strReturn = Me.UpdateSplineExternalBase(mySplineEXT, "SketchRevolve" & strName)
 
@@ -160,9 +160,9 @@ Partial Public Class frmCadEditModelsGTX
                 strReturn = Me.UpdateSplineToothSketch(mySplineEXT, strSketchNameWithTooth, True)
             End If
 
-            strReturn = Me.UpdateSplineToothExtrusion(mySplineEXT, "ToothExtrudeCutSplineEXT")
-            strReturn = Me.UpdatePatternALL(mySplineEXT, "SplineEXT")
-            strReturn = Me.UpdateAllAuxiliarySketch(mySplineEXT, "SplineEXT")
+            strReturn &= Me.UpdateSplineToothExtrusion(mySplineEXT, "ToothExtrudeCutSplineEXT")
+            strReturn &= Me.UpdatePatternALL(mySplineEXT, "SplineEXT")
+            strReturn &= Me.UpdateAllAuxiliarySketch(mySplineEXT, "SplineEXT")
         End If
 
         ' Runs in both modes, after all feature updates.
@@ -222,8 +222,8 @@ Partial Public Class frmCadEditModelsGTX
         Return ""
     End Function
     ''' <summary>
-    ''' Empties the named sketch and redraws the tooth entities into it. Returns "" when the sketch
-    ''' cannot be opened.
+    ''' Empties the named sketch and redraws the tooth entities into it. Returns "" on success and a
+    ''' message when the sketch cannot be opened.
     ''' </summary>
     Public Function UpdateSplineToothSketch(objPartCI As Object, strPartName As String, blnExternal As Boolean) As String
         Dim objSketch As Sketch
@@ -257,7 +257,7 @@ Partial Public Class frmCadEditModelsGTX
         End If
         objSketchManager.InsertSketch(0)
         objSketch = objModDoc.GetActiveSketch2
-        If objSketch Is Nothing Then Return ""
+        If objSketch Is Nothing Then Return "Could not locate " & strPartName
 
         ' Collect all the sketch segments.
         Dim colSketchEntity As New Collection
@@ -302,7 +302,7 @@ Partial Public Class frmCadEditModelsGTX
             End If
         End If
         frmGearTrax.colGearsRedo()
-        Return True
+        Return ""
     End Function
     Public Function UpdateSplineToothExtrusion(objPartCI As Object, strSketchName As String) As String
         ' Half the face width. The non-legacy cut sets D1 and D2 each to this half. With face
