@@ -96,7 +96,7 @@ Partial Public Class frmCadEditModelsGTX
 
             ' A part with more than one configuration is scanned by configuration name. A part
             ' with one or no configuration takes the legacy path and reads part-level properties.
-            If vCNames.length > 1 Then
+            If vCNames Is Nothing OrElse vCNames.length > 1 Then
                 If vCNames IsNot Nothing Then
                     ' Only the first configuration with a matching name and a known ProductType is
                     ' used; Exit For stops the scan there. A matching name with an unknown
@@ -133,6 +133,7 @@ Partial Public Class frmCadEditModelsGTX
                                         tabEdit.TabPages(1).Enabled = True
                                         tabEdit.SelectedIndex = 1
 
+                                        If objAssemblyGearTeq IsNot myBevelEditAssy Then
                                         ' Save the current position before replacing it.
                                         ' FormClosing puts this value back.
                                         myAPHold = objActivePosition
@@ -156,6 +157,7 @@ Partial Public Class frmCadEditModelsGTX
 
                                         colGears.Add(myBevelEdit01, , , )
                                         colGears.Add(myBevelEdit02, , , )
+                                        End If
 
 
                                         ' Runs only after both gears are in the assembly and in
