@@ -43,7 +43,7 @@ Partial Public Class frmCadEditModelsGTX
                 Next
                 cboSplineINTTolClassOrGradeRevised.Text = mySplineINT.Tolerance_Class.ToString
                 cboSplineINTTolFitOrDeviationRevised.Items.Add("H")
-                cboSplineINTTolFitOrDeviationRevised.SelectedText = "H"
+                cboSplineINTTolFitOrDeviationRevised.Text = "H"
                 cboSplineINTTolFitOrDeviationRevised.Enabled = False
                 lblINTFitClass_Deviation.Text = "Fit Class"
                 lblINTTolClass_TolGrade.Text = "Tolerance Class"
@@ -68,7 +68,7 @@ Partial Public Class frmCadEditModelsGTX
                 Next
                 cboSplineINTTolClassOrGradeRevised.SelectedItem = mySplineINT.Tolerance_Class_JIS
                 cboSplineINTTolFitOrDeviationRevised.Items.Add("H")
-                cboSplineINTTolFitOrDeviationRevised.SelectedText = "H"
+                cboSplineINTTolFitOrDeviationRevised.Text = "H"
                 cboSplineINTTolFitOrDeviationRevised.Enabled = False
                 lblINTFitClass_Deviation.Text = "Fit Class"
                 lblINTTolClass_TolGrade.Text = "Tolerance Class"
