@@ -27,9 +27,9 @@ Partial Public Class frmCadEditModelsGTX
             objCadEditPart.CustomInfo("GearBaseSketchName") = "Gear-BaseSketch"
             objCadEditPart.CustomInfo("PitchData") = mySpurRevising.Pitch_Diametral
             objCadEditPart.CustomInfo("ToothProportions") = mySpurRevising.Gear_Standard
-            ' The pattern count appears on both sides of the slash, e.g. 24 gives "Tooth Pattern,
-            ' 24/24".
-            objCadEditPart.CustomInfo("ToothPattern") = "Tooth Pattern, " & mySpurRevising.intTeethToPattern.ToString & "/" & mySpurRevising.intTeethToPattern.ToString
+            ' The pattern count is followed by the total tooth count, e.g. 24 of 48 gives "Tooth
+            ' Pattern, 24/48".
+            objCadEditPart.CustomInfo("ToothPattern") = "Tooth Pattern, " & mySpurRevising.intTeethToPattern.ToString & "/" & mySpurRevising.intNumberOfTeeth.ToString
             objCadEditPart.CustomInfo("GearFaceWidth") = mySpurRevising.Face_Width
             'Custom_Tab - Custom_Properties
             objCadEditPart.CustomInfo("InternalOD") = mySpurRevising.Blank_OD_of_Internal_Gear
