@@ -55,12 +55,14 @@ Partial Public Class frmCadEditModelsGTX
                 Dim vReturned As String
                 Dim vEnumStandard As SplineInherit.InternationalStandard
                 vReturned = strCustomInfo(Part, vConfigName, False, "Standard")
-                ' There is no empty check here. Enum.Parse throws ArgumentException for an empty
-                ' or unknown name, and the exception leaves this method before the text boxes are
-                ' refreshed. The match is case-sensitive, and a numeric string is accepted as the
-                ' underlying value.
-                vEnumStandard = System.Enum.Parse(GetType(SplineInherit.InternationalStandard), vReturned)
-                .Standard = vEnumStandard
+                ' An empty value is skipped, which leaves .Standard as it was. Enum.Parse throws
+                ' ArgumentException for an unknown name, and the exception leaves this method
+                ' before the text boxes are refreshed. The match is case-sensitive, and a numeric
+                ' string is accepted as the underlying value.
+                If vReturned <> "" Then
+                    vEnumStandard = System.Enum.Parse(GetType(SplineInherit.InternationalStandard), vReturned)
+                    .Standard = vEnumStandard
+                End If
 
                 .Pitch_Diametral = strCustomInfo(Part, vConfigName, False, "Diametral Pitch")
 
