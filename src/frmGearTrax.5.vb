@@ -28,6 +28,8 @@ Partial Public Class frmGearTrax
         ' one.
         Static sngBitmapTopLeftX, sngBitmapTopLeftY As Single
         Static sngBitmapBottomRightX, sngBitmapBottomRightY As Single
+        ' Static, so the part of a rotate step lost to rounding carries into the next event.
+        Static sngRotateRestNS, sngRotateRestEW As Single
         Dim picScreenPosition, picScreenMousePosition As Point
         Dim sngComponentOriginX, sngComponentOriginY As Single
         Dim sngLineDistance As Single = Nothing
@@ -178,12 +180,14 @@ Partial Public Class frmGearTrax
         End If
 
         '* If the form was shifted then
-        If tlsRotateTheViewCheckState = System.Windows.Forms.CheckState.Checked And blnLMouseDown Or blnMMouseDown Then
+        If tlsRotateTheViewCheckState = System.Windows.Forms.CheckState.Checked And blnLMouseDown Or blnMMouseDown And tlsPanCheckState <> System.Windows.Forms.CheckState.Checked Then
 
             ' Drag distance divided by Mouse_Drag_Speed and then rounded to whole values. Example:
             ' a 40 pixel drag at speed 4 turns the view by 10.
-            sngNS(intComponent) = sngNS(intComponent) + (sngMouseDownY - eventArgs.Y) / objOptions.Mouse_Drag_Speed
-            sngEW(intComponent) = sngEW(intComponent) - (sngMouseDownX - eventArgs.X) / objOptions.Mouse_Drag_Speed
+            sngNS(intComponent) = sngNS(intComponent) + sngRotateRestNS + (sngMouseDownY - eventArgs.Y) / objOptions.Mouse_Drag_Speed
+            sngEW(intComponent) = sngEW(intComponent) + sngRotateRestEW - (sngMouseDownX - eventArgs.X) / objOptions.Mouse_Drag_Speed
+            sngRotateRestNS = sngNS(intComponent) - CSng(System.Math.Round(sngNS(intComponent), 0))
+            sngRotateRestEW = sngEW(intComponent) - CSng(System.Math.Round(sngEW(intComponent), 0))
             sngNS(intComponent) = CSng(System.Math.Round(sngNS(intComponent), 0))
             sngEW(intComponent) = CSng(System.Math.Round(sngEW(intComponent), 0))
 
@@ -291,8 +295,8 @@ Partial Public Class frmGearTrax
             End If 'done zoom area
             If tlsZoomInOutCheckState = System.Windows.Forms.CheckState.Checked And blnLMouseDown Then 'If zooming in then
                 sngPreviousDiameter = cI(intComponent)
-                l = CSng(Math.Sqrt(((-objActivePosition.dblX + sngMouseDownX) ^ 2) + ((-objActivePosition.dblX + sngMouseDownY) ^ 2)))
-                w = CSng(Math.Sqrt(((-objActivePosition.dblX + eventArgs.X) ^ 2) + ((-objActivePosition.dblX + eventArgs.Y) ^ 2)))
+                l = CSng(Math.Sqrt(((-objActivePosition.dblX + sngMouseDownX) ^ 2) + ((-objActivePosition.dblY + sngMouseDownY) ^ 2)))
+                w = CSng(Math.Sqrt(((-objActivePosition.dblX + eventArgs.X) ^ 2) + ((-objActivePosition.dblY + eventArgs.Y) ^ 2)))
                 ' The ratio of the anchor's distance to the pointer's distance. Example: l=100 and
                 ' w=125 give cI*0.8. The result is clamped to 0.001..1000.
                 cI(intComponent) *= (l / w) * 1
