@@ -361,7 +361,7 @@ Private Sub ToolBarAction(iI As ToolBarButtonsKC)
 			objAPSpurGear2.sngMateAngle = 0
 
 		Case ToolBarButtonsKC.Pause
-			blnStop = True
+			If blnActive Then blnStop = True
 		Case ToolBarButtonsKC.Step_Back
 			'Step Backward
 			If Not blnActive Then
@@ -369,8 +369,8 @@ Private Sub ToolBarAction(iI As ToolBarButtonsKC)
 				' Step Back passes the menu's check state and Step Forward passes its negation, so
 				' the menu swaps both directions.
 				VCRIndex(Form1.mnuToolsReverseAnimationDirection.Checked)
+				blnActive = False
 			End If
-			blnActive = False
 		Case ToolBarButtonsKC.Play_Reverse
 			'Play Reverse
 			If Not blnActive Then
@@ -387,8 +387,8 @@ Private Sub ToolBarAction(iI As ToolBarButtonsKC)
 				Next i
 				' Cleared after the loop so the next play starts running.
 				blnStop = False
+				blnActive = False
 			End If
-			blnActive = False
 		Case ToolBarButtonsKC.Play_Foward
 			'Play Forward
 			If Not blnActive Then
@@ -400,15 +400,15 @@ Private Sub ToolBarAction(iI As ToolBarButtonsKC)
 					Application.DoEvents()
 				Next i
 				blnStop = False
+				blnActive = False
 			End If
-			blnActive = False
 		Case ToolBarButtonsKC.Step_Forward
 			'Step Forward
 			If Not blnActive Then
 				blnActive = True
 				VCRIndex(Not Form1.mnuToolsReverseAnimationDirection.Checked)
+				blnActive = False
 			End If
-			blnActive = False
 	End Select
 
 	If Not picScreen Is Nothing Then picScreen.Refresh()
@@ -559,10 +559,9 @@ private sub picScreen_MouseWheel(sender As object, e As System.Windows.Forms.Mou
 	Dim pSP As Point = picScreen.Location
 	Dim pPS As Point = Me.Location
 
-	' Converts the screen mouse position to picture coordinates using the form and picture box
-	' locations plus fixed 9 and 32 pixel offsets.
-	Dim MouseX As Integer = pMP.X - pPS.X - pSP.X - 9
-	Dim MouseY As Integer = pMP.Y - pPS.Y - pSP.Y - 32
+	' Converts the screen mouse position to picture coordinates.
+	Dim MouseX As Integer = picScreen.PointToClient(pMP).X
+	Dim MouseY As Integer = picScreen.PointToClient(pMP).Y
 
 	' The bounds are strict, so MouseX and MouseY are never zero in the divisions below. With the
 	' pointer outside the picture the wheel does nothing at all.
