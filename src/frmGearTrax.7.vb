@@ -66,7 +66,7 @@ Partial Public Class frmGearTrax
                         PFAGear = objBevel02.PartCAD(objAPBevel02, False)
                         skeGear = objBevel02.PartCAD(objAPBevel02, False).SketchRevolveBase.SketchCI
 
-                        CadRoutines.DrawDXFSketch(skeGear, objBevel02.strName, objBevel01.Units, 1, 1)
+                        CadRoutines.DrawDXFSketch(skeGear, objBevel02.strName, objBevel02.Units, 1, 1)
                     End If
                 End If
 
@@ -142,7 +142,7 @@ Partial Public Class frmGearTrax
                             PFA = objGearBelt01.PartCAD(objAPGearBelt01, True)
                             ske = PFA.SketchRevolveBase.SketchCI
 
-                            CadRoutines.DrawDXFSketchSimple(ske, objGearBelt01.strName & "Revolve")
+                            CadRoutines.DrawDXFSketchSimple(ske, objGearBelt01.strName & "RevolveBasic")
                         End If
                         If frm.chkGear.Checked Then
                             ' Pulley teeth always pass True for arcs, so the arcs/points choice in
@@ -299,6 +299,7 @@ Partial Public Class frmGearTrax
                     End If
                 End If
         End Select
+        frm.Dispose()
         ' This is reached after every case, including a cancelled dialog, so the flag never stays
         ' set after a normal return.
         blnCreatingModel = False
