@@ -97,17 +97,17 @@ Partial Public Class frmGearTrax
         If objOptions.Tether_Graphics_Form = False Then
 
             If OverLeftEdgeGFX And OverTopEdgeGFX = True Then
-                Me.picScreen.Cursor = Cursors.SizeNWSE
+                Me.picScreen2.Cursor = Cursors.SizeNWSE
             ElseIf OverRightEdgeGFX And OverTopEdgeGFX = True Then
-                Me.picScreen.Cursor = Cursors.SizeNESW
+                Me.picScreen2.Cursor = Cursors.SizeNESW
             ElseIf OverLeftEdgeGFX = True Then
-                Me.picScreen.Cursor = Cursors.SizeWE
+                Me.picScreen2.Cursor = Cursors.SizeWE
             ElseIf OverRightEdgeGFX = True Then
-                Me.picScreen.Cursor = Cursors.SizeWE
+                Me.picScreen2.Cursor = Cursors.SizeWE
             ElseIf OverTopEdgeGFX = True Then
-                Me.picScreen.Cursor = Cursors.SizeNS
+                Me.picScreen2.Cursor = Cursors.SizeNS
             Else
-                Me.picScreen.Cursor = Cursors.Arrow
+                Me.picScreen2.Cursor = Cursors.Arrow
             End If
         End If
 
