@@ -177,7 +177,7 @@ Partial Module Formulas
             ' Example: M = 9 is at least 8 and below 10, so it uses this band and not the 10 band.
             Case Is >= 8
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_30DegreeModule = 21.2
                     Case Is <= 8
                         GetDRE_30DegreeModule = 19
@@ -190,7 +190,7 @@ Partial Module Formulas
                 End Select
             Case Is >= 6
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_30DegreeModule = 16
                     Case Is <= 7
                         GetDRE_30DegreeModule = 15
@@ -408,7 +408,7 @@ Partial Module Formulas
                 End Select
             Case Is >= 8
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_30DegreeJIS = 22.4
                     Case Is <= 7
                         GetDRE_30DegreeJIS = 21.2
@@ -423,7 +423,7 @@ Partial Module Formulas
                 End Select
             Case Is >= 6
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_30DegreeJIS = 17
                     Case Is <= 7
                         GetDRE_30DegreeJIS = 16
@@ -660,7 +660,7 @@ Partial Module Formulas
                 End Select
             Case Is >= 8
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_375DegreeModule = 23.6
                     Case Is <= 8
                         GetDRE_375DegreeModule = 21.2
@@ -677,7 +677,7 @@ Partial Module Formulas
             ' 87 limit and returns 13.2, and N = 88 returns 12.5.
             Case Is >= 6
                 Select Case N
-                    Case Is = 6
+                    Case Is <= 6
                         GetDRE_375DegreeModule = 17
                     Case Is <= 8
                         GetDRE_375DegreeModule = 16
