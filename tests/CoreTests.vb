@@ -102,6 +102,21 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub Formulas_CrossingOfAVerticalOrHorizontalSegment_AndTheThirdSide()
+        Dim x, y As Double, blnFound As Boolean
+        ' The diagonal (0,0)-(2,2) crosses x = 1 and y = 1 at (1,1), whichever segment comes first.
+        For Each seg As Double() In {New Double() {1, 0, 1, 2, 0, 0, 2, 2}, New Double() {0, 0, 2, 2, 1, 0, 1, 2}, New Double() {0, 1, 2, 1, 0, 0, 2, 2}, New Double() {0, 0, 2, 2, 0, 1, 2, 1}}
+            Formulas.GetIntersection(seg(0), seg(1), seg(2), seg(3), seg(4), seg(5), seg(6), seg(7), x, y)
+            Formulas.CheckIntersection(seg(0), seg(1), seg(2), seg(3), seg(4), seg(5), seg(6), seg(7), x, y, blnFound)
+            Assert.True(blnFound)
+            Assert.Equal(1, x, 9)
+            Assert.Equal(1, y, 9)
+        Next
+        ' Two sides of 1 with 60 degrees opposite one of them: the third side is 1 too.
+        Assert.Equal(1, Formulas.ObliqueTriangleSolvec(Math.PI / 3, 1, 1), 9)
+    End Sub
+
+    <Fact>
     Public Sub AssemblyGTX_Figure1_CarrierDrivesTheSunAtOnePlusSunOverPlanet()
         ' Figure 1: ring fixed, the planet carrier drives, the sun follows at 1 + Ns/Np.
         Dim objSun As New Spur("TestSun") With {.intNumberOfTeeth = 20}

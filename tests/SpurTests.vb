@@ -109,4 +109,18 @@ Public Class SpurTests
         Assert.Equal(6.35, s.dblHubProjectionSide(2), 4)
     End Sub
 
+    <Fact>
+    Public Sub IsoCumulativePitchDeviation_GradesTheGrade5ValueOnce()
+        Dim s As New Spur("SpurTestIso")
+        s.Units = ciUnits.Inches
+        s.intNumberOfTeeth = 18 ' 10 diametral pitch: module 2.54, reference diameter 45.72 mm
+        s.Accuracy_Grade_ISO = Spur.ISO1328.Q_7
+        s.intNumOfSuccessivePitchesISO = 3
+        ' ISO 1328-1: at grade 5 fpt = 0.3 (m + 0.4 sqrt d) + 4 and fpk = fpt + 1.6 sqrt((k - 1) m),
+        ' with m and d the band means sqrt(2 * 3.5) and sqrt(20 * 50); each grade step is sqrt 2.
+        Dim m As Double = Math.Sqrt(7), d As Double = Math.Sqrt(1000)
+        Assert.Equal(11, s.dblISO_SinglePitchDeviation_um)
+        Assert.Equal(Math.Round(2 * (0.3 * (m + 0.4 * Math.Sqrt(d)) + 4 + 1.6 * Math.Sqrt(2 * m))), s.dblISO_CumulativePitchDeviation_um)
+    End Sub
+
 End Class

@@ -76,6 +76,13 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub DinReferenceDiameters_Module5_15Teeth_Are82And85()
+        ' 85 x 5 takes 15 teeth (x = +0.45) as well as 16 (x = -0.05), as 75 x 5 takes 13 and 14.
+        Assert.Equal(0.45, Formulas.dblDINShaftAddModCoef(5, 85, 15), 6)
+        Assert.Equal({82, 85}, Formulas.dblDINRefDiaByTeeth(5, 15))
+    End Sub
+
+    <Fact>
     Public Sub DinSplinePair_35x2x16_Dimensions()
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         se.Standard = SplineInherit.InternationalStandard.DIN_5480
