@@ -214,7 +214,7 @@ Partial Module DrawRoutines
         DrawCylinderEdgesRev2(g, myPen, "Z", dblScrewSize, X, Y, Z, dblScrewSize, X, Y, Z + dblScrewLength, Xc, Yc, Zc, sngShaftAngle, sngMateAngle * (PI / 180), sngEW, sngNS, myScale)
         DrawCircle3dRev2(g, myPen, dblClearanceHoleDia, X, Y, Z, 0, sngShaftAngle, Xc, Yc, Zc, sngMateAngle * (PI / 180), sngEW, sngNS, 60, myScale, 0.25, pts)
         DrawCircle3dRev2(g, myPen, dblClearanceHoleDia, X, Y, Z + dblClearanceHoleDepth, 0, sngShaftAngle, Xc, Yc, Zc, sngMateAngle * (PI / 180), sngEW, sngNS, 60, myScale, 0.25, pts)
-        DrawCylinderEdgesRev2(g, myPen, "X", dblClearanceHoleDia, X, Y, Z + dblClearanceHoleDepth, dblClearanceHoleDia, X, Y, Z, Xc, Yc, Zc, sngShaftAngle, sngMateAngle, sngEW, sngNS, myScale)
+        DrawCylinderEdgesRev2(g, myPen, "Z", dblClearanceHoleDia, X, Y, Z + dblClearanceHoleDepth, dblClearanceHoleDia, X, Y, Z, Xc, Yc, Zc, sngShaftAngle, sngMateAngle * (PI / 180), sngEW, sngNS, myScale)
         '-------------
         'DEPTH LINES
         'Lines Always Parallel To YZ Plane
