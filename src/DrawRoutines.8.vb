@@ -95,32 +95,32 @@ Partial Module DrawRoutines
                 DrawCircle3dRev2(g, penSL, dblOuterDia, dblX, dblY, dblZ - (dblFilletDia) * dblDir, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
 
                 'draw cylinder at bushing O.D.
-                DrawCylinderEdgesRev2(g, penSL, "X", dblOuterDia - dblFilletDia * 2, dblX, dblY, dblZ, dblOuterDia, dblX, dblY, dblZ - (dblFilletDia) * dblDir, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblOuterDia - dblFilletDia * 2, dblX, dblY, dblZ, dblOuterDia, dblX, dblY, dblZ - (dblFilletDia) * dblDir, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
 
                 'draws bushing O.D. on flange side
                 DrawCircle3dRev2(g, penSL, dblOuterDia, dblX, dblY, dblZ - dblFlangeThickness + (dblFilletDia) * dblDir, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
 
                 'draws bushing cylinder on flange side
-                DrawCylinderEdgesRev2(g, penSL, "X", dblOuterDia, dblX, dblY, dblZ - (dblFilletDia) * dblDir, dblOuterDia, dblX, dblY, dblZ - dblFlangeThickness + (dblFilletDia) * dblDir, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblOuterDia, dblX, dblY, dblZ - (dblFilletDia) * dblDir, dblOuterDia, dblX, dblY, dblZ - dblFlangeThickness + (dblFilletDia) * dblDir, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
 
                 'draws bushing fillet on flange side
                 DrawCircle3dRev2(g, penSL, dblOuterDia - dblFilletDia * 2, dblX, dblY, dblZ - dblFlangeThickness, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
 
                 'draws fillet cylinder on flange side
-                DrawCylinderEdgesRev2(g, penSL, "X", dblOuterDia, dblX, dblY, dblZ - dblFlangeThickness + (dblFilletDia) * dblDir, dblOuterDia - dblFilletDia * 2, dblX, dblY, dblZ - dblFlangeThickness, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblOuterDia, dblX, dblY, dblZ - dblFlangeThickness + (dblFilletDia) * dblDir, dblOuterDia - dblFilletDia * 2, dblX, dblY, dblZ - dblFlangeThickness, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
 
                 'draw root dia ID cylinder
                 DrawCircle3dRev2(g, penSL, dblBushingRootDia, dblX, dblY, dblZ - dblFlangeThickness, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
                 ' The root-diameter bore runs from the back of the flange through the signed
                 ' undercut width.
                 DrawCircle3dRev2(g, penSL, dblBushingRootDia, dblX, dblY, dblZ - dblFlangeThickness - dblProjection, 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
-                DrawCylinderEdgesRev2(g, penSL, "X", dblBushingRootDia, dblX, dblY, dblZ - dblFlangeThickness, dblBushingRootDia, dblX, dblY, dblZ - dblFlangeThickness - dblProjection, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblBushingRootDia, dblX, dblY, dblZ - dblFlangeThickness, dblBushingRootDia, dblX, dblY, dblZ - dblFlangeThickness - dblProjection, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
             End If
             'draw ID at bushing but on the undercut side
             If dblDir = 1 Then
                 DrawCircle3dRev2(g, penSL, dblBushingID, dblX, dblY, dblZ - (dblProjection) - .Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
                 DrawCircle3dRev2(g, penSL, dblSmallEndDia, dblX, dblY, dblZ - (dblLength), 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
-                DrawCylinderEdgesRev2(g, penSL, "X", dblBushingID, dblX, dblY, dblZ - (dblProjection) - .Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), dblSmallEndDia, dblX, dblY, dblZ - (dblLength), myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblBushingID, dblX, dblY, dblZ - (dblProjection) - .Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), dblSmallEndDia, dblX, dblY, dblZ - (dblLength), myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
 
                 'draw standard bushing bore
                 DrawBoreRev2(g, penSL, "X", .dblBore(B), .dblBoreChamfer, CSng(dblZ - (dblLength)), CSng(dblZ), .Keyway, .dblKeyWidth(.Keyway, .dblBore(B), .Inch), .dblKeyHeight(.Keyway, .dblBore(B), .Inch), myAP.sngMateCompensateAngle, 0, 0, 0, 0, 0, myAP.dblX, myAP.dblY, myAP.dblZ, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle, sngEW, sngNS, sngScale1)
@@ -132,7 +132,7 @@ Partial Module DrawRoutines
                 ' opposite order, with the shaft angle not negated.
                 DrawCircle3dRev2(g, penSL, dblBushingID, dblX, dblY, dblZ - (dblProjection) + .Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
                 DrawCircle3dRev2(g, penSL, dblSmallEndDia, dblX, dblY, dblZ - (dblLength), 0, sngShaftAngle, myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * PI / 180, sngEW, sngNS, 60, Scale, 0.25, arrPnts)
-                DrawCylinderEdgesRev2(g, penSL, "X", dblBushingID, dblX, dblY, dblZ - (dblProjection) + .Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), dblSmallEndDia, dblX, dblY, dblZ - (dblLength), myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblBushingID, dblX, dblY, dblZ - (dblProjection) + .Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), dblSmallEndDia, dblX, dblY, dblZ - (dblLength), myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
 
                 'draw standard bushing bore
                 DrawBoreRev2(g, penSL, "X", .dblBore(B), .dblBoreChamfer, CSng(dblZ), CSng(dblZ - (dblLength)), .Keyway, .dblKeyWidth(.Keyway, .dblBore(B), .Inch), .dblKeyHeight(.Keyway, .dblBore(B), .Inch), myAP.sngMateCompensateAngle, 0, 0, 0, 0, 0, myAP.dblX, myAP.dblY, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle, sngEW, sngNS, sngScale1)
@@ -268,13 +268,13 @@ Partial Module DrawRoutines
 
             'draw hub bore cylinders
             If dblDir = 1 Then
-                DrawCylinderEdgesRev2(g, penSL, "X", dblHubBoreDia, dblX, dblY, .dblApextoBack - dblFilletDia, dblBushingID, dblX, dblY, .dblApextoBack - dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
-                DrawCylinderEdgesRev2(g, penSL, "X", dblBoreDia, dblX, dblY, .dblApexToFace, dblSmallEndDia, dblX, dblY, .dblApexToFace + dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
-                DrawCylinderEdgesRev2(g, penSL, "X", dblSmallEndDia, dblX, dblY, .dblApexToFace + dblFilletDia, dblBushingID, dblX, dblY, .dblApextoBack - dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblHubBoreDia, dblX, dblY, .dblApextoBack - dblFilletDia, dblBushingID, dblX, dblY, .dblApextoBack - dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblBoreDia, dblX, dblY, .dblApexToFace, dblSmallEndDia, dblX, dblY, .dblApexToFace + dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblSmallEndDia, dblX, dblY, .dblApexToFace + dblFilletDia, dblBushingID, dblX, dblY, .dblApextoBack - dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
             Else
-                DrawCylinderEdgesRev2(g, penSL, "X", dblHubBoreDia, dblX, dblY, .dblApexToFace, dblBushingID, dblX, dblY, .dblApexToFace + dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
-                DrawCylinderEdgesRev2(g, penSL, "X", dblBoreDia, dblX, dblY, .dblMountingDistance, dblSmallEndDia, dblX, dblY, .dblMountingDistance - dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
-                DrawCylinderEdgesRev2(g, penSL, "X", dblSmallEndDia, dblX, dblY, .dblMountingDistance - dblFilletDia, dblBushingID, dblX, dblY, .dblApexToFace + dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblHubBoreDia, dblX, dblY, .dblApexToFace, dblBushingID, dblX, dblY, .dblApexToFace + dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblBoreDia, dblX, dblY, .dblMountingDistance, dblSmallEndDia, dblX, dblY, .dblMountingDistance - dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
+                DrawCylinderEdgesRev2(g, penSL, "X", dblSmallEndDia, dblX, dblY, .dblMountingDistance - dblFilletDia, dblBushingID, dblX, dblY, .dblApexToFace + dblFilletDia, myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * PI / 180, sngEW, sngNS, Scale)
             End If
 
             'draw tapped holes diameters cut out of hub, from hub toward center
