@@ -28,8 +28,8 @@ Partial Module DrawRoutines
         Dim dblLowerHubDia As Double
         Dim dblHubBoreDia As Double
 
-        ' This sets alpha to 120 on the pen the caller passed in. The pen stays translucent after
-        ' this sub returns.
+        ' The caller's Pen is drawn at alpha 120 here and its colour is restored before returning.
+        Dim clrOriginalPen As Color = penSL.Color
         penSL.Color = Color.FromArgb(120, penSL.Color)
 
         dblX = myAP.dblX
@@ -326,6 +326,7 @@ Partial Module DrawRoutines
             Next
         End With
 
+        penSL.Color = clrOriginalPen
 
     End Sub
 
