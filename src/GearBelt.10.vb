@@ -73,10 +73,10 @@ Partial Public Class GearBelt
                     Dim dblx2, dbly2 As Double
                     dblx2 = -dblToothPoints(0)
                     dbly2 = dblToothPoints(1)
-                    ' -360 / intNumberOfTeeth is one tooth pitch in degrees, e.g. 24 teeth gives
-                    ' -15. The / operator divides in floating point, so zero teeth gives an
+                    ' 360 / intNumberOfTeeth is one tooth pitch in degrees, e.g. 24 teeth gives
+                    ' 15. The / operator divides in floating point, so zero teeth gives an
                     ' infinite angle rather than an exception.
-                    DrawRoutines.RotatePointDBL(dblx2, dbly2, 0, 0, -360 / intNumberOfTeeth)
+                    DrawRoutines.RotatePointDBL(dblx2, dbly2, 0, 0, 360 / intNumberOfTeeth)
 
                     colEnt.Add(New ArcByCSECI)
                     objDBArc = colEnt(colEnt.Count)
@@ -84,7 +84,7 @@ Partial Public Class GearBelt
                         .Xs = dblToothPoints(0) : .Ys = dblToothPoints(1)
                         .Xe = dblx2 : .Ye = dbly2
                         .Xc = 0 : .Yc = 0
-                        .Direction = 1
+                        .Direction = -1
                     End With
 
                 End If
@@ -237,9 +237,9 @@ Partial Public Class GearBelt
                     dbly2 = udtToothPoints(1, 1)
                     ' Mirroring point 1 and rotating about the origin keeps its distance from the
                     ' origin. Point 1 lies on the blank OD circle, so this arc about (0, 0) runs
-                    ' along the OD. This branch and the 10 to 19 branch pair +360/N with Direction
-                    ' -1, while the others pair -360/N with Direction 1; the sign and the
-                    ' direction are changed together.
+                    ' along the OD. Where point 1 lies at positive X, as here, the rotation is
+                    ' +360/N with Direction -1; where it lies at negative X it is -360/N with
+                    ' Direction 1. The sign and the direction are changed together.
                     DrawRoutines.RotatePointDBL(dblx2, dbly2, 0, 0, 360 / intNumberOfTeeth)
 
                     colEnt.Add(New ArcByCSECI)
@@ -813,7 +813,7 @@ Partial Public Class GearBelt
                         Dim dblx2, dbly2 As Double
                         dblx2 = -udtToothPoints(1, 0)
                         dbly2 = udtToothPoints(1, 1)
-                        DrawRoutines.RotatePointDBL(dblx2, dbly2, 0, 0, -360 / intNumberOfTeeth)
+                        DrawRoutines.RotatePointDBL(dblx2, dbly2, 0, 0, 360 / intNumberOfTeeth)
 
                         colEnt.Add(New ArcByCSECI)
                         objDBArc = colEnt(colEnt.Count)
@@ -821,7 +821,7 @@ Partial Public Class GearBelt
                             .Xs = udtToothPoints(1, 0) : .Ys = udtToothPoints(1, 1)
                             .Xe = dblx2 : .Ye = dbly2
                             .Xc = 0 : .Yc = 0
-                            .Direction = 1
+                            .Direction = -1
                         End With
 
                     End If
