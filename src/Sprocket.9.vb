@@ -96,7 +96,7 @@ Partial Class Sprocket
         s.dblSprocketThickness = w + offset1
         s.dblCutDepth = s.dblSprocketThickness
         ' Dash-dot centre axis reaching w / 0.8 = 1.25 w each side, past both faces.
-        DrawLine3dRev2(G, myPen1, 0, 0, -w / 0.8, 0, 0, w / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale, 1)
+        DrawLine3dRev2(G, myPen1, 0, 0, -w / 0.8, 0, 0, w / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / myLoc1, 1)
 
         myPen1.Dispose()
         myPen2.Dispose()
@@ -136,7 +136,7 @@ Partial Class Sprocket
         s.dblSprocketThickness = w
         s.dblCutDepth = s.dblSprocketThickness
 
-        DrawLine3dRev2(G, myPen1, 0, 0, -w / 0.8, 0, 0, w / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale, 1)
+        DrawLine3dRev2(G, myPen1, 0, 0, -w / 0.8, 0, 0, w / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / myLoc1, 1)
 
         myPen1.Dispose()
         myPen3.Dispose()
