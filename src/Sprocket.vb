@@ -356,6 +356,7 @@ Imports GearTrax.OrderedPropertyGrid
 			Return m_intUnits
 		End Get
 		Set(ByVal Value As ciUnits)
+			If m_intUnits = Value Then Exit Property
 			m_intUnits = Value
 			SwitchUnits(m_intUnits)
 		End Set
