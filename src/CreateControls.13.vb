@@ -9,6 +9,7 @@ Partial Module CreateControls
     Public Sub CreateControlsSprocketsHub()
 
         'Controls for Export Hub Dialog
+        colSprocketExpHub.Clear()
         Dim intWidth, intX1, intX2 As Short
 
         Dim labHubMountingExp As New LabelKC
