@@ -149,4 +149,16 @@ Public Class CoreTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ACME_ThreeStartThread_TakesTheAllowancesOfItsPitch()
+        Dim objACME As New ACMEScrewThreadSet("ACME01")
+        objACME.dblPitch = 0.2
+        objACME.dblPitchDiameter = 1.0
+        objACME.intStarts = 3
+        ' Pitch 0.2 is 5 threads per inch whatever the starts, so the 0.02 allowances apply.
+        Assert.Equal(5.0, objACME.dblThreadsPerInch, 6)
+        Assert.Equal(1.02, objACME.dblMajorDiameterMinInt, 6)
+        Assert.Equal(0.78, objACME.dblMinorDiameterMaxExt, 6)
+    End Sub
+
 End Class

@@ -152,4 +152,32 @@ Public Class SprocketBeltTests
         Assert.True(DrawnPixels(Sub(g, p, ap) BeltPulley.DrawPulley(v, ap, g, p, 0, 0, 0, 1)) > 1000)
     End Sub
 
+    <Fact>
+    Public Sub VBeltPulley_PolyVOdEntry_AndABComboBetween68And7()
+        Dim v As New BeltPulley("Pulley01")
+        v.Units = ciUnits.Inches
+        v.Belt_Section = BeltPulley.BeltType.K_PolyV_Pulley
+        ' A Poly-V OD lies inside the pitch diameter, so the OD entered is the OD shown.
+        v.Pulley_OD = "2.961"
+        Assert.Equal(2.961, v.dblPulleyOD, 6)
+        Assert.Equal(2.961 + 2 * v.DIN7867_DepthStart, v.dblPitchDiameter, 6)
+        v.Belt_Section = BeltPulley.BeltType.AB_Combo_Pulley
+        v.dblPitchDiameter = 6.9
+        Assert.Equal(0.625, v.Wpulley, 6)
+        Assert.Equal(38.0, v.sGrooveAngle, 6)
+    End Sub
+
+    <Fact>
+    Public Sub ReselectingTheSameUnit_KeepsTheHubSizes()
+        Dim b As New GearBelt("GearBelt01")
+        b.Units = ciUnits.Inches
+        b.dblHubProjectionSide(GearBelt.Percent.Gear_Side) = 1.0
+        b.Units = ciUnits.Inches
+        Assert.Equal(1.0, b.dblHubProjectionSide(1), 6)
+        Dim s = NewSprocket()
+        s.dblHubProjectionSide(1) = 1.0
+        s.Units = ciUnits.Inches
+        Assert.Equal(1.0, s.dblHubProjectionSide(1), 6)
+    End Sub
+
 End Class
