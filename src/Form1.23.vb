@@ -265,9 +265,9 @@ Partial Public Class Form1
             If DR = Windows.Forms.DialogResult.OK Then
                 Dim SF As New SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
                 Try
-                    Dim FS As New FileStream(frmGearTrax.SaveFileDialog1.FileName, FileMode.Create)
-                    SF.Serialize(FS, objOptions.Style)
-                    FS.Close()
+                    Using FS As New FileStream(frmGearTrax.SaveFileDialog1.FileName, FileMode.Create)
+                        SF.Serialize(FS, objOptions.Style)
+                    End Using
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "GearTrax")
                 End Try
@@ -333,9 +333,9 @@ Partial Public Class Form1
 
         Dim SF As New SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
         Try
-            Dim FS As New FileStream(strImportFile, FileMode.Create)
-            SF.Serialize(FS, objOptions.Language)
-            FS.Close()
+            Using FS As New FileStream(strImportFile, FileMode.Create)
+                SF.Serialize(FS, objOptions.Language)
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, "GearTrax")
         End Try
@@ -412,9 +412,9 @@ Partial Public Class Form1
                 Dim SF As New SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
                 Try
                     Directory.CreateDirectory(Path.GetDirectoryName(strPath))
-                    Dim FS As New FileStream(strPath, FileMode.Create)
-                    SF.Serialize(FS, objOptions.Language)
-                    FS.Close()
+                    Using FS As New FileStream(strPath, FileMode.Create)
+                        SF.Serialize(FS, objOptions.Language)
+                    End Using
                     MessageBox.Show(strPath + " has been saved.", "GearTrax", MessageBoxButtons.OK)
                 Catch ex As Exception
                     MessageBox.Show(ex.Message, "GearTrax")
