@@ -161,4 +161,13 @@ Public Class CoreTests
         Assert.Equal(0.78, objACME.dblMinorDiameterMaxExt, 6)
     End Sub
 
+    <Fact>
+    Public Sub LengthEntry_NegativeNumberMinusANumber_IsSubtracted()
+        Dim strEntry As String = "-5-3"
+        Dim dblValue As Double, blnPass As Boolean
+        Default1.ExtractLinearValue(strEntry, dblValue, 3, "in", blnPass)
+        Assert.True(blnPass)
+        Assert.Equal(-8.0, dblValue, 9)
+    End Sub
+
 End Class

@@ -118,4 +118,23 @@ Public Class WormSplineTests
         Assert.Equal(m, back.dblModule, 6)
     End Sub
 
+    <Fact>
+    Public Sub AnsiMetricSplineChart_OverOneHundredMicrons_ScalesTheHubBarLikeTheShaftBar()
+        TestProgram.Start()
+        Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
+        For Each s As Object In {se, si}
+            s.Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989
+            s.Number_of_teeth = 40
+            s.dblDiametralPitch = 25.4 / 10
+        Next
+        ' Module 10, 40 teeth: both total tolerances are about 133 um, so the chart scales by 100 / 133.
+        Dim c As New ChartKC
+        c.Components.Add(se) : c.Components.Add(si)
+        Dim col As New Collection
+        col.Add(c)
+        Global.GearTrax.My.MyProject.Forms.Form1.ResetValue(col)
+        Assert.Equal(-100.0, CDbl(c.Y3s), 6)
+        Assert.Equal(100.0, CDbl(c.Y1h), 6)
+    End Sub
+
 End Class
