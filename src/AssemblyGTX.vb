@@ -780,7 +780,7 @@ Public Class AssemblyGTX
 
                 Case Options.PlanetMode.Figure_2 ' ratio of assembly gearing
                     ' fixed sun, planet arm is driver, ring is follower
-                    If apRing Is Nothing Or apPlanet_1 Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apPlanet_1 Is Nothing OrElse apRing.objComponent Is Nothing OrElse apPlanet_1.objComponent Is Nothing Then Return 0
 
                     ' Example: ring 60 and planet 20 give 1 - 60/20 = -2.
                     Return 1 - apRing.objComponent.intNumberOfTeeth / apPlanet_1.objComponent.intNumberOfTeeth
@@ -789,7 +789,7 @@ Public Class AssemblyGTX
                     ' ring case that is fixed is driven by an external gear set
                     ' fixed ring is driven by compound planets as driver and driving sun as follower
                     '1 + (T_Planet_1 * T_Ring) / (T_Planet_2 * T_Sun)
-                    If apRing Is Nothing Or apSun Is Nothing Or apPlanet_1 Is Nothing Or apPlanet_2 Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apPlanet_1 Is Nothing OrElse apPlanet_2 Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing OrElse apPlanet_1.objComponent Is Nothing OrElse apPlanet_2.objComponent Is Nothing Then Return 0
 
                     ' Example: planet 1 has 18 teeth, ring 72, planet 2 24 and sun 36. That gives
                     ' 1 + (18*72)/(24*36) = 1 + 1296/864 = 2.5.
@@ -800,7 +800,7 @@ Public Class AssemblyGTX
                     'fixed sun is driven by the driven external gear set where planet1 is attached to planet carrier,
                     'planet 2 rotates with planet 1 meshing with driving ring gear.
                     '1 + (T_Planet_2 * T_Sun) / (T_Planet_1 * T_Ring)
-                    If apRing Is Nothing Or apSun Is Nothing Or apPlanet_1 Is Nothing Or apPlanet_2 Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apPlanet_1 Is Nothing OrElse apPlanet_2 Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing OrElse apPlanet_1.objComponent Is Nothing OrElse apPlanet_2.objComponent Is Nothing Then Return 0
 
                     Return 1 + (apPlanet_2.objComponent.intNumberOfTeeth * apSun.objComponent.intNumberOfTeeth) / (apPlanet_1.objComponent.intNumberOfTeeth * apRing.objComponent.intNumberOfTeeth)
 
@@ -810,7 +810,7 @@ Public Class AssemblyGTX
                     'planet 2 rotates with planet 1 meshing with ring gear is the driver.
 
                     '1 + (T_Planet_1 * T_Ring) / (T_Planet_2 * T_Sun)
-                    If apRing Is Nothing Or apSun Is Nothing Or apPlanet_1 Is Nothing Or apPlanet_2 Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apPlanet_1 Is Nothing OrElse apPlanet_2 Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing OrElse apPlanet_1.objComponent Is Nothing OrElse apPlanet_2.objComponent Is Nothing Then Return 0
 
                     Return 1 + (apPlanet_1.objComponent.intNumberOfTeeth * apRing.objComponent.intNumberOfTeeth) / (apPlanet_2.objComponent.intNumberOfTeeth * apSun.objComponent.intNumberOfTeeth)
                 Case Options.PlanetMode.Figure_8 ' ratio of assembly gearing
@@ -818,42 +818,42 @@ Public Class AssemblyGTX
                     'fixed ring is driven by the driving gear set where planet1 is attached to planet carrier,
                     'planet 2 rotates with planet 1 meshing with sun gear is the driven.
                     '1 + (T_Planet_1 * T_Sun) / (T_Planet_2 * T_Ring)
-                    If apRing Is Nothing Or apSun Is Nothing Or apPlanet_1 Is Nothing Or apPlanet_2 Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apPlanet_1 Is Nothing OrElse apPlanet_2 Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing OrElse apPlanet_1.objComponent Is Nothing OrElse apPlanet_2.objComponent Is Nothing Then Return 0
 
                     Return 1 + (apPlanet_1.objComponent.intNumberOfTeeth * apSun.objComponent.intNumberOfTeeth) / (apPlanet_2.objComponent.intNumberOfTeeth * apRing.objComponent.intNumberOfTeeth)
 
                 Case Options.PlanetMode.Figure_9 ' ratio of assembly gearing
                     ' fixed sun, ring is driven, planet arm is follower
                     '1 + (Sun/Ring)
-                    If apRing Is Nothing Or apSun Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing Then Return 0
 
                     Return 1 + apSun.objComponent.intNumberOfTeeth / apRing.objComponent.intNumberOfTeeth
 
                 Case Options.PlanetMode.Figure_10 ' ratio of assembly gearing
                     ' fixed sun, ring is driver, planet arm is follower
                     '1 + (Ring/Sun)
-                    If apRing Is Nothing Or apSun Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing Then Return 0
 
                     Return 1 + apRing.objComponent.intNumberOfTeeth / apSun.objComponent.intNumberOfTeeth
 
                 Case Options.PlanetMode.Figure_11 ' ratio of assembly gearing
                     ' fixed ring, sun is driver, planet arm is follower
                     '1 + (Sun / Ring)
-                    If apRing Is Nothing Or apSun Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing Then Return 0
 
                     Return 1 + apSun.objComponent.intNumberOfTeeth / apRing.objComponent.intNumberOfTeeth
 
                 Case Options.PlanetMode.Figure_12 'ratio of assembly gearing
                     'fixed ring, sun is follower, planet arm is driver
                     '1 + Ring/Sun
-                    If apRing Is Nothing Or apSun Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apSun Is Nothing OrElse apRing.objComponent Is Nothing OrElse apSun.objComponent Is Nothing Then Return 0
 
                     Return 1 + apRing.objComponent.intNumberOfTeeth / apSun.objComponent.intNumberOfTeeth
 
                 Case Options.PlanetMode.Figure_30 ' ratio of assembly gearing
                     ' planet carrier case that is fixed is a driver and driving planet with fixed ring, sun is follower
 
-                    If apRing Is Nothing Or apPlanet_1 Is Nothing Then Return 0
+                    If apRing Is Nothing OrElse apPlanet_1 Is Nothing OrElse apRing.objComponent Is Nothing OrElse apPlanet_1.objComponent Is Nothing Then Return 0
 
                     ' Example: planet 20 and ring 80 give 20/(80-20) = 0.3333. Equal ring and
                     ' planet counts divide by zero and give Infinity.
