@@ -395,9 +395,9 @@ Public Class PlanetarySetup
                     ' Figures up to Figure_8 keep Sun + Planet1 + Planet2 + RingPlus = Ring.
                     sngSun = sngRing - sngRingPlus - sngPlanet1 - sngPlanet2
                 Case True = radPlanet1.Checked
-                    sngPlanet1 = sngRing + sngRingPlus - sngSun - sngPlanet2
+                    sngPlanet1 = sngRing - sngRingPlus - sngSun - sngPlanet2
                 Case True = radPlanet2.Checked
-                    sngPlanet2 = sngRing + sngRingPlus - sngSun - sngPlanet1
+                    sngPlanet2 = sngRing - sngRingPlus - sngSun - sngPlanet1
                 Case True = radRing.Checked
                     sngRing = sngRingPlus + sngSun + sngPlanet1 + sngPlanet2
             End Select
@@ -423,11 +423,11 @@ Public Class PlanetarySetup
         ElseIf m_intFigure <= Options.PlanetMode.Figure_8.GetHashCode Then
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 - sngPlanet2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 - sngPlanet2
                 Case True = radPlanet1.Checked
-                    sngPlanet1 = sngRing + sngRingPlus - sngSun - sngPlanet2
+                    sngPlanet1 = sngRing - sngRingPlus - sngSun - sngPlanet2
                 Case True = radPlanet2.Checked
-                    sngPlanet2 = sngRing + sngRingPlus - sngSun - sngPlanet1
+                    sngPlanet2 = sngRing - sngRingPlus - sngSun - sngPlanet1
                 Case True = radRing.Checked
                     sngRing = sngRingPlus + sngSun + sngPlanet1 + sngPlanet2
             End Select
@@ -437,11 +437,11 @@ Public Class PlanetarySetup
             If radPlanet2.Checked Then radPlanet1.Checked = True
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 * 2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 * 2
                 Case True = radPlanet1.Checked
-                    ' An odd Ring + RingPlus - Sun gives a half tooth, for example (74 - 25)/2 =
+                    ' An odd Ring - RingPlus - Sun gives a half tooth, for example (74 - 25)/2 =
                     ' 24.5.
-                    sngPlanet1 = (sngRing + sngRingPlus - sngSun) / 2
+                    sngPlanet1 = (sngRing - sngRingPlus - sngSun) / 2
                 Case True = radRing.Checked
                     sngRing = sngRingPlus + sngSun + sngPlanet1 * 2
             End Select
@@ -454,11 +454,11 @@ Public Class PlanetarySetup
         ElseIf m_intFigure <= Options.PlanetMode.Figure_8.GetHashCode Then
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 - sngPlanet2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 - sngPlanet2
                 Case True = radPlanet1.Checked
-                    sngPlanet1 = sngRing + sngRingPlus - sngSun - sngPlanet2
+                    sngPlanet1 = sngRing - sngRingPlus - sngSun - sngPlanet2
                 Case True = radPlanet2.Checked
-                    sngPlanet2 = sngRing + sngRingPlus - sngSun - sngPlanet1
+                    sngPlanet2 = sngRing - sngRingPlus - sngSun - sngPlanet1
                 Case True = radRing.Checked
                     sngRing = sngRingPlus + sngSun + sngPlanet1 + sngPlanet2
             End Select
@@ -466,9 +466,9 @@ Public Class PlanetarySetup
             If radPlanet2.Checked Then radPlanet1.Checked = True
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 * 2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 * 2
                 Case True = radPlanet1.Checked
-                    sngPlanet1 = (sngRing + sngRingPlus - sngSun) / 2
+                    sngPlanet1 = (sngRing - sngRingPlus - sngSun) / 2
                 Case True = radRing.Checked
                     sngRing = sngRingPlus + sngSun + sngPlanet1 * 2
             End Select
@@ -481,11 +481,11 @@ Public Class PlanetarySetup
         ElseIf m_intFigure <= Options.PlanetMode.Figure_8.GetHashCode Then
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 - sngPlanet2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 - sngPlanet2
                 Case True = radPlanet1.Checked
-                    sngPlanet1 = sngRing + sngRingPlus - sngSun - sngPlanet2
+                    sngPlanet1 = sngRing - sngRingPlus - sngSun - sngPlanet2
                 Case True = radPlanet2.Checked
-                    sngPlanet2 = sngRing + sngRingPlus - sngSun - sngPlanet1
+                    sngPlanet2 = sngRing - sngRingPlus - sngSun - sngPlanet1
                 Case True = radRing.Checked
                     sngRing = sngRingPlus + sngSun + sngPlanet1 + sngPlanet2
             End Select
@@ -505,11 +505,11 @@ Public Class PlanetarySetup
         ElseIf m_intFigure <= Options.PlanetMode.Figure_8.GetHashCode Then
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 - sngPlanet2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 - sngPlanet2
                 Case True = radPlanet1.Checked
-                    sngPlanet1 = sngRing + sngRingPlus - sngSun - sngPlanet2
+                    sngPlanet1 = sngRing - sngRingPlus - sngSun - sngPlanet2
                 Case True = radPlanet2.Checked
-                    sngPlanet2 = sngRing + sngRingPlus - sngSun - sngPlanet1
+                    sngPlanet2 = sngRing - sngRingPlus - sngSun - sngPlanet1
                 Case True = radRing.Checked
                     sngRing = sngRingPlus + sngSun + sngPlanet1 + sngPlanet2
             End Select
@@ -517,7 +517,7 @@ Public Class PlanetarySetup
             If radPlanet2.Checked Then radPlanet1.Checked = True
             Select Case True
                 Case True = radSun.Checked
-                    sngSun = sngRing + sngRingPlus - sngPlanet1 * 2
+                    sngSun = sngRing - sngRingPlus - sngPlanet1 * 2
                 Case True = radPlanet1.Checked
                     sngPlanet1 = (sngRing - sngRingPlus - sngSun) / 2
                 Case True = radRing.Checked
