@@ -60,6 +60,16 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub AnnotationSpurAndWorm_ListEachSelectedValueOnce()
+        Dim strSpur As String = (New AnnotationSpur With {.DIN_Tolerances = True}).CreateAnnotationString("$PRP:", False, Spur.ExternalInternalRack.External, False)
+        Assert.Single(strSpur.Split({vbNewLine}, StringSplitOptions.None), Function(l) l.Contains("""Gear Tooth Quality"""))
+        Dim strWorm As String = (New AnnotationWorm With {.Lead_Gear = True, .Lead_Worm = True, .Lead_Worm_Angle = True}).CreateAnnotationString("$PRP:")
+        For Each strItem As String In {"""Lead Gear""", """Lead Worm""", """Lead Worm Angle"""}
+            Assert.Single(strWorm.Split({vbCrLf}, StringSplitOptions.None), Function(l) l.EndsWith(strItem))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub CycloidalSet_LobePointLiesOnePinRadiusInsideTheEpitrochoid()
         Dim objSet As New CycloidalSet("TestCycloid")
         objSet.Units = ciUnits.Inches

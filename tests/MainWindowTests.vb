@@ -235,6 +235,47 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Ring Plus is what the ring has over sun and planets: the sun or planet solved from it has it
+    ''' taken off, in every handler, and the ratio of a set whose member has no part yet reads 0.
+    ''' </summary>
+    <Fact>
+    Public Sub RingPlusComesOffTheSolvedMemberAndARatioWithoutItsPartReadsZero()
+        PlanetPanel(
+            Sub(a As AssemblyGTX)
+                Dim p As PlanetarySetup = Module1.objPlanetarySetup
+                Try
+                    Click(Module1.radSun.Left + 5, Module1.radSun.Top + 5)
+                    p.intFigure = 5 : p.sngSun = 26 : p.sngPlanet1 = 31 : p.sngPlanet2 = 17 : p.sngRing = 74 : p.sngRingPlus = 2
+                    p.RingPlus_ValueChanged()
+                    Assert.Equal(74 - 2 - 31 - 17, p.sngSun)
+                    p.Planet1_ValueChanged()
+                    Assert.Equal(74 - 2 - 31 - 17, p.sngSun)
+                    p.intFigure = 9 : p.sngRing = 86
+                    p.RingPlus_ValueChanged()
+                    Assert.Equal(86 - 2 - 2 * 31, p.sngSun)
+                    Click(Module1.radPlanet1.Left + 5, Module1.radPlanet1.Top + 5)
+                    p.sngPlanet1 = 0
+                    p.RingPlus_ValueChanged()
+                    Assert.Equal(31, p.sngPlanet1)
+                Finally
+                    p.sngRingPlus = 0
+                    Click(Module1.radRing.Left + 5, Module1.radRing.Top + 5)
+                End Try
+                For Each fig As Integer In {1, 5}
+                    p.intFigure = fig : p.sngSun = 26 : p.sngPlanet1 = 31 : p.sngPlanet2 = 17 : p.sngRing = 74
+                    p.SetUpPlanetary()
+                    ' Planet 1 is the second member in both figures.
+                    DefaultGTX.objAPSpurGear2.strComponentName = ""
+                    Try
+                        Assert.Equal(Format(0, "0.0000") & ":1", a.Gear_Ratio)
+                    Finally
+                        DefaultGTX.objAPSpurGear2.strComponentName = DefaultGTX.objSpurGear2.Name_Component
+                    End Try
+                Next
+            End Sub)
+    End Sub
+
     Private Shared Sub Tool(b As ToolBarButtonsKC)
         GetType(frmGearTrax).GetMethod("ToolBarAction", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(TestProgram.Start(), New Object() {b})
     End Sub
