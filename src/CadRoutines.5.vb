@@ -513,6 +513,9 @@ Partial Module CadRoutines
             CreateCompleteBevelToothCut(
                 objPartCI, objCADDoc, CadScaling,
                 colObjectsToPattern)
+            ' CreatePlaneBy3Points turns direct-add mode on; no SaveStates/RestoreStates pair
+            ' surrounds this call, so it is turned off here.
+            objCADDoc.SetAddToDB(False)
 
         Else
             MessageBox.Show("The active file in SOLIDWORKS Is Not a part document.",
