@@ -217,10 +217,10 @@ Partial Module CadRoutines
                         Loop
                         swTextBox.Text(intX, 0) = strText
                         If intX = 2 Or intX = 3 Then
-                            ' The start is 18 + 12 * 0.5 = 24, so rows 2 and 3 take characters 24
-                            ' to 35 here. The other rows of this layout read their first field
+                            ' The start is 18 + 12 * 0.5 + 1 = 25, so rows 2 and 3 take characters 25
+                            ' to 36 here. The other rows of this layout read their first field
                             ' from character 19.
-                            strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength * 0.5, PlanetAngleMaxLength)
+                            strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength * 0.5 + 1, PlanetAngleMaxLength)
                             Do Until Right(strText, 1) <> " "
                                 strText = Left(strText, strText.Length - 1)
                             Loop
@@ -246,9 +246,9 @@ Partial Module CadRoutines
                                     strText = Left(strText, strText.Length - 1)
                                 Loop
                                 swTextBox.Text(intX, 2) = strText
-                                ' The start is 18 + 12 + 12 = 42, so this field covers characters
-                                ' 42 to 53. It is trimmed from the left, not the right.
-                                strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength + PlanetAngleMaxLength, PlanetAngleMaxLength)
+                                ' The start is 18 + 12 + 12 + 1 = 43, so this field covers characters
+                                ' 43 to 54. It is trimmed from the left, not the right.
+                                strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength + PlanetAngleMaxLength + 1, PlanetAngleMaxLength)
                                 Do Until Left(strText, 1) <> " "
                                     strText = Right(strText, strText.Length - 1)
                                 Loop
@@ -294,9 +294,9 @@ Partial Module CadRoutines
                                     strText = Left(strText, strText.Length - 1)
                                 Loop
                                 swTextBox.Text(intX, 1) = strText
-                                ' The start is 18 + 12 = 30, so this field covers characters 30 to
-                                ' 41.
-                                strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength, PlanetAngleMaxLength)
+                                ' The start is 18 + 12 + 1 = 31, so this field covers characters 31 to
+                                ' 42.
+                                strText = Mid(varAnnotations(intX), PlanetNameMaxLength + PlanetAngleMaxLength + 1, PlanetAngleMaxLength)
                                 Do Until Right(strText, 1) <> " "
                                     strText = Left(strText, strText.Length - 1)
                                 Loop
