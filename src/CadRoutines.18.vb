@@ -378,7 +378,7 @@ Partial Module CadRoutines
         If PlaneDistanceMeters = 0 Then
             myMate = swAssy.AddMate2(0, 0, False, 0, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
         Else
-            myMate = swAssy.AddMate2(5, 0, PlaneDistanceMeters > 0, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, intErrorCode)
+            myMate = swAssy.AddMate2(5, 0, PlaneDistanceMeters > 0, Math.Abs(PlaneDistanceMeters), 0, 0, 1, 1, 0, 0, 0, intErrorCode)
         End If
         swAssy.ClearSelection2(True)
 
