@@ -175,7 +175,7 @@ Partial Module CadRoutines
             swMate = swAssy.AddMate2(0, 0, True, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
             varMate2 = swMate
         Else
-            varMate2 = swAssy.AddMate(5, 1, False, PlaneDistanceMeters, 0)
+            varMate2 = swAssy.AddMate(5, 1, PlaneDistanceMeters < 0, Abs(PlaneDistanceMeters), 0)
         End If
         swAssy.ClearSelection2(True)
 
