@@ -58,14 +58,14 @@ Partial Module CadRoutines
         ' pair of calls therefore leaves exactly these two entities selected for the mate.
         boolstatus = swModel.Extension.SelectByID2(strFrontPlanePart & "@" & strCarrier, "PLANE", 0, 0, 0, True, 0, Nothing, 0)
         ' The sign of PlaneDistanceMeters picks the flip flag. A positive distance is passed with
-        ' flip True, and a negative one is passed unchanged with flip False. Zero makes a
+        ' flip True, and a negative one as its magnitude with flip False. Zero makes a
         ' coincident mate instead of a distance mate.
         If PlaneDistanceMeters = 0 Then
             swMate2 = swAssy.AddMate2(swMateType_e.swMateCOINCIDENT, swMateAlign_e.swMateAlignALIGNED, False, 0, 0, 0, 1, 1, 0, 0, 0, longstatus)
         ElseIf PlaneDistanceMeters > 0 Then
             swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, True, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
         Else
-            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, Abs(PlaneDistanceMeters), 0, 0, 1, 1, 0, 0, 0, longstatus)
         End If
 
         ' Clearing between mates keeps the entities of one mate out of the next.
@@ -256,7 +256,7 @@ Partial Module CadRoutines
         ElseIf PlaneDistanceMeters > 0 Then
             swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, True, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
         Else
-            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, 0, 0, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, Abs(PlaneDistanceMeters), 0, 0, 1, 1, 0, 0, 0, longstatus)
         End If
 
         ' MATE GEAR************
@@ -335,7 +335,7 @@ Partial Module CadRoutines
         ElseIf PlaneDistanceMeters > 0 Then
             swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, True, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, longstatus)
         Else
-            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, longstatus)
+            swAssy.AddMate2(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, Abs(PlaneDistanceMeters), Abs(PlaneDistanceMeters), Abs(PlaneDistanceMeters), 1, 1, 0, 0, 0, longstatus)
         End If
         ' Clear selected part or assembly
         swAssy.ClearSelection2(True)
@@ -443,7 +443,7 @@ Partial Module CadRoutines
             ' ForPositioningOnly is True here, so this distance mate only moves the ring into
             ' place and is not kept. The FixComponent call that follows is what holds the ring
             ' there, so the two steps must stay in this order.
-            swAssy.AddMate3(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, False, PlaneDistanceMeters, PlaneDistanceMeters, PlaneDistanceMeters, 1, 1, 0, 0, 0, True, longstatus)
+            swAssy.AddMate3(swMateType_e.swMateDISTANCE, swMateAlign_e.swMateAlignALIGNED, PlaneDistanceMeters < 0, Abs(PlaneDistanceMeters), Abs(PlaneDistanceMeters), Abs(PlaneDistanceMeters), 1, 1, 0, 0, 0, True, longstatus)
 
         End If
         swAssy.ClearSelection2(True)
