@@ -152,4 +152,19 @@ Public Class CadTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EditInternalSpline_PartWithNoStandardStored_StillLoads()
+        Using New GfxModal(Nothing)
+            Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objSplineAssy, DefaultGTX.objSplineINT, DefaultGTX.objAPSplineINT)
+            Dim strModule As String = Box(f, "txtSplineINTModuleRevised")
+            f.Close()
+            ' The part's Standard property left empty: the dialog opens on the part all the same.
+            CadRoutines.GetCAD().ActiveDoc.ConfigurationManager.ActiveConfiguration.CustomPropertyManager.Set("Standard", "")
+            f = New frmCadEditModelsGTX
+            f.Show()
+            Assert.Equal(strModule, Box(f, "txtSplineINTModuleRevised"))
+            f.Close()
+        End Using
+    End Sub
+
 End Class
