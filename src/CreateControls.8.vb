@@ -490,6 +490,7 @@ Partial Module CreateControls
 
         'Create split between external and internal tabs
         With mySplineInspectTab
+            .colTabs.Clear()
             ' INTERNAL is added to colTabs before EXTERNAL.
             Dim myTab As New TabKC
             With myTab
