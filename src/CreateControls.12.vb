@@ -112,6 +112,7 @@ Partial Module CreateControls
             .Add(myGearBeltTabCAD)
 
             With myGearBeltTabCAD
+                .colTabs.Clear()
                 Dim TabKC As TabKC
 
                 TabKC = New TabKC
@@ -119,8 +120,7 @@ Partial Module CreateControls
                 ' every language.
                 TabKC.Name = objOptions.Language.Create
                 TabKC.PropertyName = "Create"
-                ' Each call appends two more tabs to colTabs on the shared myGearBeltTabCAD, so
-                ' this method runs once per tab object.
+                ' colTabs is cleared above, so a second call does not append the two tabs again.
                 .colTabs.Add(TabKC)
 
                 TabKC = New TabKC
