@@ -692,6 +692,7 @@ Partial Module CreateControls
         colBeltPulleysExpCAD.Add(myBeltPulleyTabCAD)
 
         With myBeltPulleyTabCAD
+            .colTabs.Clear()
             ' Tabs appear in the order they are added, so Create comes before Annotate.
             .colTabs.Add(New TabKC With {.Name = objOptions.Language.Create, .PropertyName = "Create"})
 
