@@ -115,6 +115,7 @@ Partial Module CreateControls
         colBevelExpCAD.Add(myBevelTabCAD)
 
         With myBevelTabCAD
+            .colTabs.Clear()
 
             Dim tab01 As New TabKC
             tab01.Name = objOptions.Language.Create
