@@ -106,6 +106,7 @@ Partial Module CreateControls
         colWormGearsExpCAD.Add(myWGSTabCAD) 'Put here to insure tab order of controls
 
         With myWGSTabCAD
+            .colTabs.Clear()
             .colTabs.Add(New TabKC With {.Name = (objOptions.Language.Create), .PropertyName = "Create"})
             .colTabs.Add(New TabKC With {.Name = (objOptions.Language.Annotate), .PropertyName = "Annotate"})
             .UniqueName = "WormGearSetCAD"
