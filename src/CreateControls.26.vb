@@ -487,6 +487,7 @@ Partial Module CreateControls
         colSpurExpCAD.Add(mySpurTabCAD)
 
         With mySpurTabCAD
+            .colTabs.Clear()
             Dim newTabCreate As New TabKC
             newTabCreate.Name = objOptions.Language.Create
             newTabCreate.PropertyName = "Create"
