@@ -59,6 +59,7 @@ Partial Friend Module CreateControls
 
         objTabsKC = mySpurSizingTab
         With objTabsKC
+            .colTabs.Clear()
 
             objtabtabloading = New TabKC
             With objtabtabloading
