@@ -51,6 +51,14 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub WormSet_LeadAngle_TakesDegrees()
+        Dim w = NewWorm()
+        ' The getter shows the angle as "0.00000deg"; the same text entered back sets it.
+        w.Lead_Worm_Angle = "7deg"
+        Assert.Equal(7, w.dblWormHelixAngle, 6)
+    End Sub
+
+    <Fact>
     Public Sub WormSet_CrowningNoteLandsInWarnings()
         Dim w = NewWorm()
         Dim s = w.Crowning_Drop
