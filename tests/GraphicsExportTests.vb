@@ -60,6 +60,24 @@ Public Class GraphicsExportTests
     End Sub
 
     <Fact>
+    Public Sub PauseWhileStoppedLeavesTheNextPlayRunning()
+        SpurScreen()
+        Dim ap As AssyPosition = DefaultGTX.objAPSpurGear1
+        Tool(ToolBarButtonsKC.Pause)
+        Dim sngBefore As Single = ap.sngMateCompensateAngle
+        ' Play runs until a Pause pressed while it plays.
+        Using tmr As New Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub()
+                                     tmr.Stop()
+                                     Tool(ToolBarButtonsKC.Pause)
+                                 End Sub
+            tmr.Start()
+            Tool(ToolBarButtonsKC.Play_Foward)
+        End Using
+        Assert.NotEqual(sngBefore, ap.sngMateCompensateAngle)
+    End Sub
+
+    <Fact>
     Public Sub InvoluteXYTextFileHoldsTheToothPointsOfThePinion()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
