@@ -155,9 +155,9 @@ Partial Public Class SplineExternal
             End If
             m_strStandard = Value
             If Value = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Or Value = InternationalStandard.ISO_4156_1_2021 Or Value = InternationalStandard.DIN_5480 Or Value = InternationalStandard.DIN_5482 Or Value = InternationalStandard.JIS_B_1603 Then
-                If Units = ciUnits.Inches Then Units = ciUnits.Metric
+                If m_intUnits = ciUnits.Inches Then Units = ciUnits.Metric
             ElseIf Value = InternationalStandard.SAE Then
-                If Units = ciUnits.Metric Then Units = ciUnits.Inches
+                If m_intUnits = ciUnits.Metric Then Units = ciUnits.Inches
             End If
         End Set
     End Property
