@@ -88,8 +88,8 @@ Partial Public Class SplineExternal
                         FormDiameter = Math.Round(FormDiameter, 4)
                     End If
 
-                    ' Conversion to the current units happens only for the exact angles 30, 37.5
-                    ' and 45. Any other angle returns the raw inch figure.
+                    ' The exact angles 30, 37.5 and 45 are rounded before conversion to the current
+                    ' units. Any other angle is converted without rounding.
                     If Units = ciUnits.Metric Then
                         ' Metric results are lowered again and rounded to 2 places. For example,
                         ' 47.7625 - 0.00499 = 47.75751, which rounds to 47.76.
@@ -99,6 +99,8 @@ Partial Public Class SplineExternal
                         FormDiameter = FormDiameter * Inch
                     End If
 
+                Else
+                    FormDiameter = FormDiameter * Inch
                 End If
 
             ElseIf Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
