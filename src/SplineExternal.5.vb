@@ -807,9 +807,9 @@ Partial Class SplineExternal
     Public ReadOnly Property dblPinDiameterGoNoGo As Double
         Get
             ' The gage pin is a smaller multiple of diametral pitch than the part's pin. For P =
-            ' 16, 1.728 / 16 = 0.108. No Inch factor is applied here.
+            ' 16, 1.728 / 16 = 0.108 inch, then scaled by Inch.
             If Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 Then
-                Return 1.728 / dblDiametralPitch
+                Return 1.728 / dblDiametralPitch * Inch
             ElseIf Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                 ' ANSI metric gages reuse the pin diameter of DefaultGTX.objSplineINT, including
                 ' its auto or manual selection, and not this spline's own pin.
