@@ -413,7 +413,7 @@ Partial Public Class SplineInternal
             ln.DimX(0) = ln.Xe * 0.5
             ln.DimY(0) = ln.Ye * 0.5
             ln.DimensionOrient(1) = EntitiesCI.DimensionOrient.FreeLengthVertical
-            ln.DimensionName(1) = "BoreSide2"
+            ln.DimensionName(1) = "BoreSide3"
             ln.DimX(1) = ln.Xe * 2
             ln.DimY(1) = ln.Ye * 0.5
 
