@@ -91,6 +91,36 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub AnsiSplineMajorFit_MaxEffectiveThickness_SameInMetric()
+        Dim dblThickness(1) As Double
+        For Each u As ciUnits In {ciUnits.Inches, ciUnits.Metric}
+            Dim se As New SplineExternal("SplineEXT")
+            se.Units = u
+            se.Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996
+            se.Pitch_Diametral = "16"
+            se.Number_of_teeth = 16
+            se.Root_and_Fit = SplineInherit.RootAndFit.Flat_Root_Major_Diameter_Fit
+            se.Tolerance_Class = SplineExternal.enumTolerance_Class.Class_5
+            dblThickness(If(u = ciUnits.Inches, 0, 1)) = se.dblMaxEffectiveToothThickness
+        Next
+        Assert.Equal(Math.PI / 32 - 0.000015, dblThickness(0), 4)                 ' pi / 2P less the clearance
+        Assert.Equal(25.4 * dblThickness(0), dblThickness(1), 3)
+    End Sub
+
+    <Fact>
+    Public Sub OverPins_UnreachableMeasurement_SaysSoAndReturns()
+        Dim se As New SplineExternal("SplineEXT")
+        se.Units = ciUnits.Inches
+        se.Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996
+        se.Pitch_Diametral = "16"
+        se.Number_of_teeth = 16
+        Using m As New GfxModal(Nothing)
+            Tolerance.MsgOverPinMeasurement(se, 100, 1, False)                        ' no tooth up to 5 in reaches 100 in
+            Assert.StartsWith("GearTrax was not able to compute", Assert.Single(m.Texts))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DinSplinePair_35x2x16_Dimensions()
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         se.Standard = SplineInherit.InternationalStandard.DIN_5480
