@@ -141,13 +141,8 @@ Public MustInherit Class Mating
                 End If
             Next
 
-            ' Assembly positions are matched on the old name, so it is kept and they are given
-            ' the name as strName stores it.
-            Dim strOld As String = strName
+            ' strName's setter moves the assembly positions from the old name to the stored one.
             strName = Value
-            For Each objPosition As AssyPosition In objAssemblyGearTeq.colAssyPositions
-                If objPosition.strComponentName = strOld Then objPosition.strComponentName = strName
-            Next
         End Set
     End Property
 

@@ -556,8 +556,6 @@ private sub picScreen_MouseWheel(sender As object, e As System.Windows.Forms.Mou
 	End If
 
 	Dim pMP As Point = Control.MousePosition
-	Dim pSP As Point = picScreen.Location
-	Dim pPS As Point = Me.Location
 
 	' Converts the screen mouse position to picture coordinates.
 	Dim MouseX As Integer = picScreen.PointToClient(pMP).X
