@@ -139,7 +139,6 @@ Partial Public Class WormGearSet
         Dim xx(6) As Double
         Dim yy(6) As Double
         Dim vSlope As Double
-        Dim vXIntercept As Double
         Dim vRoot As Double
         Dim vYToothTop As Double
         Dim vYToothBottom As Double
@@ -414,7 +413,6 @@ Partial Public Class WormGearSet
             Dim holdDB3 As New Collection
             Dim holdDB4 As New Collection
             Dim holdDB5 As New Collection
-            Dim vNumGuideCurves As Integer
             Dim vDirection As Short = 1
 
             If Direction_Gear = WormGearSet.Direction.Left_hand Then

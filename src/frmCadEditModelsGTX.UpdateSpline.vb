@@ -174,7 +174,6 @@ Partial Public Class frmCadEditModelsGTX
         Dim blnBool As Boolean
         Try
             Dim cltProfileLines As Collection
-            Dim line As LineCI
             ' The second line, the top edge at the outside radius, drives every dimension set below.
             cltProfileLines = objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities
 
