@@ -226,7 +226,7 @@ Partial Public Class Spur
             ' dirty.
             If m_strAGMA_Class = value = False Then IsDirty = True
             If value > 200 Then value = CType(value - 200, AGMA)
-            m_strAGMA_Class = CType(value, AGMA)
+            m_strAGMA_Class = value
         End Set
 
     End Property

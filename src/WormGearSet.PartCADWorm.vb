@@ -532,7 +532,7 @@ Partial Public Class WormGearSet
 
                     ' You should always center a worm off center vertically and loft the multiple threads
                     .SketchName = "SketchHelix" & strName
-                    .intWormThreads = CInt(Me.intThreads) ' Possible multiple threads
+                    .intWormThreads = Me.intThreads ' Possible multiple threads
 
                     .CutName = "ToothCut" & strName
                     .IsCut = True

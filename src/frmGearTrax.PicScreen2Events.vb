@@ -53,7 +53,7 @@ Partial Public Class frmGearTrax
 
         ' Zoom scales by the ratio of the new diagonal to the old one, so it follows the overall
         ' size. For example, 400x300 (diagonal 500) to 800x600 (diagonal 1000) doubles cI.
-        Dim sngNewSize As Single = CSng(CSng((Math.Sqrt((NewHeight ^ 2) + NewWidth ^ 2) / Math.Sqrt((bq ^ 2) + (bp ^ 2)))))
+        Dim sngNewSize As Single = CSng((Math.Sqrt((NewHeight ^ 2) + NewWidth ^ 2) / Math.Sqrt((bq ^ 2) + (bp ^ 2))))
 
         ' The zero point scales by width and height separately, so it keeps its relative place in
         ' the canvas. With bp or bq at 0, these ratios and sngNewSize come out as Infinity or NaN,
