@@ -646,12 +646,12 @@ Partial Public Class Spur
             Dim blnValid As Boolean
             ExtractLinearValue(Value, dblTemp, 4, LengthUnits, blnValid)
             If blnValid = True Then
-                If Not dblBacklash = dblTemp / Math.Cos(dblHelicalAngle * 0.017453292519943295) / Math.Cos(dblNormalPressureAngle * 0.017453292519943295) Then IsDirty = True
+                If Not dblBacklash = dblTemp / Math.Cos(dblHelicalAngle * Degree) / Math.Cos(dblNormalPressureAngle * Degree) Then IsDirty = True
                 ' Converts a normal backlash entry to transverse before storing it in dblBacklash.
-                ' 0.017453292519943295 is pi/180, turning degrees into radians. With a helix angle
+                ' Degree is pi/180, turning degrees into radians. With a helix angle
                 ' of 0 and a normal pressure angle of 20 degrees (cos 0.9397), a normal entry of
                 ' 0.005 stores about 0.00532.
-                dblBacklash = dblTemp / Math.Cos(dblHelicalAngle * 0.017453292519943295) / Math.Cos(dblNormalPressureAngle * 0.017453292519943295)
+                dblBacklash = dblTemp / Math.Cos(dblHelicalAngle * Degree) / Math.Cos(dblNormalPressureAngle * Degree)
             End If
         End Set
     End Property

@@ -73,7 +73,7 @@ Partial Public Class frmGearTrax
                         sngZeroX(intIndex) = CSng(picScreen.Width / 2)
                         ' Only this normal-view internal case shortens the offset by cos(helix
                         ' angle), converted from degrees. Example: 30° gives a factor of 0.866.
-                        sngZeroY(intIndex) = CSng(picScreen.Height / 2 + DefaultGTX.objSpurGear1.dblPitchDiameter / DefaultGTX.objSpurGear1.Inch / 2 * cI(intIndex) * sngX * System.Math.Cos(DefaultGTX.objSpurGear1.dblHelicalAngle * 0.017453292519943295))
+                        sngZeroY(intIndex) = CSng(picScreen.Height / 2 + DefaultGTX.objSpurGear1.dblPitchDiameter / DefaultGTX.objSpurGear1.Inch / 2 * cI(intIndex) * sngX * System.Math.Cos(DefaultGTX.objSpurGear1.dblHelicalAngle * Degree))
                     End If
                 Else
                     If DefaultGTX.objAPSpurGear2.sngMateAngle = 0 Then
@@ -259,13 +259,13 @@ Partial Public Class frmGearTrax
                 If gear.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then
                     'GearTrax simulates meshing from 0 to 1 teeth of the gear.
 
-                    If Xmax < Math.Sin(objAssyPosition.sngMateAngle * 0.017453292519943295) * (gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / 6.283185307179586)) + objAssyPosition.dblX / gear.Inch Then
-                        Xmax = CSng(Math.Sin(objAssyPosition.sngMateAngle * 0.017453292519943295) * gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / 6.283185307179586 _
+                    If Xmax < Math.Sin(objAssyPosition.sngMateAngle * Degree) * (gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / PI2)) + objAssyPosition.dblX / gear.Inch Then
+                        Xmax = CSng(Math.Sin(objAssyPosition.sngMateAngle * Degree) * gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / PI2 _
                         ) + objAssyPosition.dblX / gear.Inch)
                     End If
 
-                    If Xmin > Math.Sin(objAssyPosition.sngMateAngle * 0.017453292519943295) * (gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / 6.283185307179586)) + objAssyPosition.dblX / gear.Inch Then
-                        Xmin = CSng(Math.Sin(objAssyPosition.sngMateAngle * 0.017453292519943295) * gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / 6.283185307179586 _
+                    If Xmin > Math.Sin(objAssyPosition.sngMateAngle * Degree) * (gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / PI2)) + objAssyPosition.dblX / gear.Inch Then
+                        Xmin = CSng(Math.Sin(objAssyPosition.sngMateAngle * Degree) * gear.dblCirclePitch / gear.Inch * (gear.intNumberOfTeeth + gear.intNumberOfTeeth * objAssyPosition.sngMateCompensateAngle / PI2 _
                         ) + objAssyPosition.dblX / gear.Inch)
                     End If
 
