@@ -2,7 +2,7 @@ Imports GearTrax
 
 ''' <summary>
 ''' The CAD feature model (PartFeaturesALL) a component's PartCAD fills, and CadRoutines turning it
-''' into SOLIDWORKS calls, here the stand-in, whose saved part is a text listing (issue 9). The CAD
+''' into SOLIDWORKS calls, here the stand-in, whose saved part is a text listing. The CAD
 ''' routines are called behind the licence check of Create in CAD; message boxes are answered.
 ''' </summary>
 Public Class CadModelTests

@@ -4,8 +4,8 @@ Imports System.Windows.Forms
 Imports GearTrax
 
 ''' <summary>
-''' Create in CAD through the SOLIDWORKS stand-in of stubs/ (issue 10) and the Edit CAD Models
-''' dialog (issue 13), behind the licence gate: the routines CreateModelsGTX.CreateAll runs after
+''' Create in CAD through the SOLIDWORKS stand-in of stubs/ and the Edit CAD Models
+''' dialog, behind the licence gate: the routines CreateModelsGTX.CreateAll runs after
 ''' its OK_to_Run check.
 ''' </summary>
 Public Class CadTests

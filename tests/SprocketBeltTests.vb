@@ -1,6 +1,6 @@
 Imports System.Drawing
 
-''' <summary>Sprocket, synchronous-belt pulley and V-belt pulley: values, rules and drawing (issue 7, issue 3 slips).</summary>
+''' <summary>Sprocket, synchronous-belt pulley and V-belt pulley: values, rules and drawing.</summary>
 Public Class SprocketBeltTests
 
     Private Shared Function NewSprocket() As Sprocket

@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Runtime.Serialization.Formatters.Soap
 
-''' <summary>Worm gear set and external/internal splines: values, rules and drawing (issue 6, issue 3 slips).</summary>
+''' <summary>Worm gear set and external/internal splines: values, rules and drawing.</summary>
 Public Class WormSplineTests
 
     Private Shared Function NewWorm() As WormGearSet
