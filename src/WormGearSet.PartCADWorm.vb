@@ -64,19 +64,19 @@ Partial Public Class WormGearSet
             Dim CTC As Double = Me.dblCenterDistance - Me.dblWormPitchDiameter / 2 * Cos(AngleDeg * (PI / 180))
             Dim CTS As Double = Me.dblWormPitchDiameter / 2 * Sin(AngleDeg * (PI / 180))
             Dim CTT As Double = Sqrt(CTC ^ 2 + CTS ^ 2)
-            Dim XXX As Double = 0
+            Dim AxialAdvance As Double = 0
 
 
-            ' XXX is the axial advance of the thread over AngleDeg, scaled by (worm pitch diameter
+            ' AxialAdvance is the axial advance of the thread over AngleDeg, scaled by (worm pitch diameter
             ' + wheel addendum modification) / worm pitch diameter and signed by hand; lead 0.5 at
             ' 90 degrees with no modification gives 0.125.
             If Me.Direction_Gear = Direction.Right_Hand Then
-                XXX = Me.dblWormLead * (AngleDeg / 360) * ((dblWormPitchDiameter + Me.dblAddendumModificationWheel) / dblWormPitchDiameter)
+                AxialAdvance = Me.dblWormLead * (AngleDeg / 360) * ((dblWormPitchDiameter + Me.dblAddendumModificationWheel) / dblWormPitchDiameter)
             Else
-                XXX = -Me.dblWormLead * (AngleDeg / 360) * ((dblWormPitchDiameter + Me.dblAddendumModificationWheel) / dblWormPitchDiameter)
+                AxialAdvance = -Me.dblWormLead * (AngleDeg / 360) * ((dblWormPitchDiameter + Me.dblAddendumModificationWheel) / dblWormPitchDiameter)
             End If
 
-            Dim CenterDistance As Double = (Sqrt(CTT ^ 2 + XXX ^ 2) - dblPitchDiameter / 2) / 2
+            Dim CenterDistance As Double = (Sqrt(CTT ^ 2 + AxialAdvance ^ 2) - dblPitchDiameter / 2) / 2
             Dim tmpLine As New LineCI
             Dim tmpArc As New ArcByCSECI
             Dim tmpSpline As New SplineCI
@@ -144,7 +144,7 @@ Partial Public Class WormGearSet
                 ' CenterToAngle is measured from the worm axis: for the first point,
                 ' dblCenterDistance 3 and outside radius 1.1 give 1.9.
                 Dim CenterToAngle As Double = Me.dblCenterDistance - myGearRoot(i) + mbrPositive
-                SplineArray1(indexsplineArray + 0) = XXX + myGearRoot(i + 1) * GearHand
+                SplineArray1(indexsplineArray + 0) = AxialAdvance + myGearRoot(i + 1) * GearHand
                 ' Y and Z turn the point about the worm axis by AngleDeg; at 0 degrees Z is 0 and
                 ' Y is -(dblCenterDistance - CenterToAngle).
                 SplineArray1(indexsplineArray + 1) = -(Me.dblCenterDistance - CenterToAngle * Cos(AngleDeg * (PI / 180)))
@@ -157,7 +157,7 @@ Partial Public Class WormGearSet
             ArrayPreCorrection(0, 0) = SplineArray1(0)
             ArrayPreCorrection(0, 1) = SplineArray1(1)
             ArrayPreCorrection(0, 2) = SplineArray1(2)
-            ArrayPreCorrection(1, 0) = XXX
+            ArrayPreCorrection(1, 0) = AxialAdvance
             ArrayPreCorrection(1, 1) = -Me.dblCenterDistance
             ArrayPreCorrection(1, 2) = 0
             indexsplineArray = SplineArray1.Length - 3
@@ -360,27 +360,27 @@ Partial Public Class WormGearSet
                 ' to keep code foot print low by using existing code.
 
                 ' Set the new features
-                Dim MyHold = Me.dblModule
+                Dim MyNominalModule = Me.dblModule
                 Dim MyOutsideDiameter As Double = mySpur.dblMajorDiameter
                 Dim MyInsideDiameter As Double = mySpur.dblMinorDiameter
 
                 ' Duplex builds two profiles, the module 1 percent smaller and 1 percent larger,
                 ' so module 2 gives 1.98 and 2.02; major and minor diameters are written back
                 ' after each change so both keep the nominal values.
-                mySpur.dblModule = MyHold - (MyHold * 0.01) ' Make it loose
+                mySpur.dblModule = MyNominalModule - (MyNominalModule * 0.01) ' Make it loose
                 mySpur.dblMajorDiameter = MyOutsideDiameter
                 mySpur.dblMinorDiameter = MyInsideDiameter
                 mySpur.Recalculate = True ' Creates a negative doubleset to the worm wheel has backlash
                 Dim myDB1() As Double = mySpur.myDB(MaterialCondition.Maximum_Material_Condition, False, False)
 
-                mySpur.dblModule = MyHold + (MyHold * 0.01) ' Make it loose
+                mySpur.dblModule = MyNominalModule + (MyNominalModule * 0.01) ' Make it loose
                 mySpur.dblMajorDiameter = MyOutsideDiameter
                 mySpur.dblMinorDiameter = MyInsideDiameter
                 mySpur.Recalculate = True
                 Dim myDB2() As Double = mySpur.myDB(MaterialCondition.Maximum_Material_Condition, False, False)
 
                 ' Reset the new features
-                mySpur.dblModule = MyHold
+                mySpur.dblModule = MyNominalModule
                 mySpur.dblMajorDiameter = MyOutsideDiameter
                 mySpur.dblMinorDiameter = MyInsideDiameter
                 mySpur.Recalculate = True

@@ -1684,10 +1684,10 @@ Public Class Bevel
             If Me.dblBackAngle = 90 Or Me.dblBackAngle = 270 Then Return Me.dblOutsideDiameter
             myDiameterAtBackCone = dblPitchApexToCrown
 
-            ' Test is the axial distance from crown to back face. The diameter shrinks by 2 · Test
-            ' · tan(90 − back angle): at 45 degrees with Test = 0.5 it becomes OD − 1.0.
-            Dim Test As Double = dblMountingDistance - Me.dblHubProjectionSide(1) - myDiameterAtBackCone
-            myDiameterAtBackCone = dblOutsideDiameter - (Test * 2 * (Math.Tan((90.0! - dblBackAngle) * PIOVER180)))
+            ' myCrownToBack is the axial distance from crown to back face. The diameter shrinks by 2 · myCrownToBack
+            ' · tan(90 − back angle): at 45 degrees with myCrownToBack = 0.5 it becomes OD − 1.0.
+            Dim myCrownToBack As Double = dblMountingDistance - Me.dblHubProjectionSide(1) - myDiameterAtBackCone
+            myDiameterAtBackCone = dblOutsideDiameter - (myCrownToBack * 2 * (Math.Tan((90.0! - dblBackAngle) * PIOVER180)))
 
             Return myDiameterAtBackCone
         End Get

@@ -286,12 +286,12 @@ Partial Public Class frmCadEditModelsGTX
                 End If
 
                 'Internal Spline Length
-                Dim Dim1string As String
-                Dim1string = objCadEditPart.CustomInfo("BaseFeatureName")
+                Dim strBaseFeatureName As String
+                strBaseFeatureName = objCadEditPart.CustomInfo("BaseFeatureName")
                 ' The length is taken from the D1 dimension of the feature whose name is returned
                 ' above. If that dimension is not found, the Internal Spline Length property is
                 ' used instead.
-                vPosID = objCadEditPart.Parameter("D1@" & Dim1string)
+                vPosID = objCadEditPart.Parameter("D1@" & strBaseFeatureName)
 
                 If IsNothing(vPosID) = False Then
                     .dblFaceWidth = vPosID.SystemValue / dconverter

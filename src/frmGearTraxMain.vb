@@ -19,7 +19,7 @@ Partial Public Class frmGearTrax
         Dim strFileName As String
 
         Dim objAP As AssyPosition = Nothing
-        Dim myFlag As Boolean = False
+        Dim blnCycloidalInternal As Boolean = False
         '
         '
         If Not myFT = FileType.DXF And Not myFT = FileType.DXF_Simple Then
@@ -56,18 +56,18 @@ Partial Public Class frmGearTrax
                         If result = System.Windows.Forms.DialogResult.Yes Then
                             objCom = DefaultGTX.objCycloidalSet 'internal
                             objAP = DefaultGTX.objAPCycloidal
-                            myFlag = True
+                            blnCycloidalInternal = True
                         ElseIf result = System.Windows.Forms.DialogResult.No Then
                             objCom = DefaultGTX.objCycloidalSet 'external
                             objAP = DefaultGTX.objAPCycloidal
-                            myFlag = False
+                            blnCycloidalInternal = False
                         Else
                             Exit Sub
                         End If
                     Else
                         objCom = DefaultGTX.objCycloidalSet
                         objAP = DefaultGTX.objAPCycloidal
-                        myFlag = False
+                        blnCycloidalInternal = False
                     End If
 
 
@@ -137,9 +137,9 @@ Partial Public Class frmGearTrax
                 ' 99.
                 ReDim float2D((s1.myDB(s1.Material_Condition, False, True).Length / 2), 2)
             ElseIf TypeOf objCom Is CycloidalSet Then
-                ' myFlag is True only when the user picked the internal member of a dual cycloidal
+                ' blnCycloidalInternal is True only when the user picked the internal member of a dual cycloidal
                 ' set, and that member reads from myDB2.
-                If myFlag = False Then
+                If blnCycloidalInternal = False Then
                     ReDim dblXY(objCom.myDB.Length - 1)
                     dblXY = objCom.myDB
                     ReDim float2D(objCom.myDB.Length / 2, 2)
