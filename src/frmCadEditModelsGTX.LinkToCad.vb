@@ -59,7 +59,6 @@ Partial Public Class frmCadEditModelsGTX
     Private Sub LinkToCAD()
         Dim blnGood As Boolean = True
         blnLegacy = False
-        Dim strTest As String
         Dim intPos As Short
         Dim strProductType As String
         Dim strSplineType As String
@@ -104,9 +103,7 @@ Partial Public Class frmCadEditModelsGTX
                     For Each strConfigName In vCNames
                         intPos += 1
 
-                        strTest = strConfigName
-
-                        Select Case strTest
+                        Select Case strConfigName
                             Case Is = "SpurPinion", "SpurGear", "GearTrax"
 
                                 strProductType = strCustomInfo(objCadEditPart, strConfigName, False, "ProductType")
