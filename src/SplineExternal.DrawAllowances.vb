@@ -41,7 +41,7 @@ Partial Public Class SplineExternal
 
     Public ReadOnly Property dblMachineToleranceANSI(ByVal iClass As Integer) As Double
         Get
-            Dim A As Double, B As Short, C As Double, D As Double
+            Dim A As Double, B As Short, D As Double
             B = Me.intNumberOfTeeth
             Dim X = Me.dblDiametralPitch
             ' The band limits are set 0.1 above whole pitches so that DP 3, 5, 8 and so on fall
@@ -277,7 +277,6 @@ Partial Public Class SplineExternal
     ByVal myCZ As Single, ByVal sngEW As Single, ByVal sngNS As Single,
     ByVal myTabIndex As Short, ByVal ci As Single)
 
-        Dim blnIsSpline As Boolean = True
         Dim iStartSearch As Integer = 0
         Dim bytDashesCL() As Single = {2, 4, 15, 4, 2, 4}
         Dim bytDashesPL() As Single = {8, 4, 2, 4}
@@ -300,8 +299,6 @@ Partial Public Class SplineExternal
         Dim sngXStart As Single, sngYStart As Single, sngX2 As Single, sngY2 As Single
         Dim sngFirstX As Single
         Dim sngFirstY As Single
-        Dim sngSecondX As Single
-        Dim sngSecondY As Single
         Dim sngArcStartX As Single
         Dim sngArcStartY As Single
         Dim Pts() As PointF
