@@ -137,8 +137,6 @@ Partial Public Class Sprocket : Inherits HubBore
         Get
             Dim dblDN As Double 'min value
             Dim dblDX As Double 'max value
-            Dim Ltol_Dn As Double
-            Dim Ltol_Dx As Double
             Dim dblETIP As Double
             ' Both limits are pitch in inches times cot(π/N) less a constant. For 20 teeth cot 9°
             ' ≈ 6.314, giving 5.154 and 6.094 times the pitch.
@@ -225,10 +223,6 @@ Partial Public Class Sprocket : Inherits HubBore
         Dim dblL As Double
         Dim dblX As Double
         Dim dblY As Double
-        Dim dblR As Double
-        Dim dblCX As Double
-        Dim dblCY As Double
-        Dim dblRad As Double
         dblPA = SP.dblPA
         dblMHD = SP.MHD / 2.0
         ' The local dblRb holds the squared radius (MHD/2 − dblRt)², not the property of the same
@@ -264,17 +258,11 @@ Partial Public Class Sprocket : Inherits HubBore
         Dim PRCTX As Double 'Perpendicular Radius Center Tooth X
         Dim PRPTY As Double 'Perpendicular Radius Point OPD Y
         Dim PRPTX As Double 'Perpendicular Radius Point OPD X
-        Dim SRCTY As Double 'Sprocket Radius Centre Tooth Y
-        Dim SRCTX As Double 'Sprocket Radius Centre Tooth X
-        Dim SRPTY As Double 'Sprocket Radius Point OPD Y
-        Dim SRPTX As Double 'Sprocket Radius Point OPD X
         Dim SectionAngle As Double 'Angle of Sprocket Section
         Dim SideVertical As Double 'Sprocket Vertical Side
         Dim SideHorizontal As Double 'Sprocket Horizontal Side
         Dim RCPEndY As Double 'Radius Centre Point End Y
         Dim RCPEndX As Double 'Radius Centre Point End X
-        Dim PRCPEndY As Double 'Perpendicular Radius Centre Point End Y
-        Dim PRCPEndX As Double 'Perpendicular Radius Centre Point End X
         Dim IntersectionY As Double 'Intersection Y
         Dim IntersectionX As Double 'Intersection X
         Dim TipRadiusSC As Double
