@@ -517,7 +517,6 @@ Partial Public Class SplineExternal
 
         Get
             Dim i As Short
-            Dim FactorSI As Single = Inch
 
             Dim x7d As Double
             Dim c8a As Double

@@ -752,7 +752,6 @@ Partial Public Class SplineInternal
             ' returned collection do not carry over to the next read.
             Dim HMIcolAuxiliarySketch As Collection = New Collection()
             Dim aCircle As CircleCI = New CircleCI
-            Dim k As Single = Inch
             '       Aux Diameters------------------------------------------------
             'Pitch Diameter - Concentric -------------------------------
             HMIcolAuxiliarySketch.Add(New CircleCI)

@@ -575,7 +575,6 @@ Partial Public Class SplineInternal
     <Browsable(False)>
     Public ReadOnly Property colRevolveEntitiesGoNoGo() As Collection
         Get
-            Dim sngFwds As Single = Inch
 
             Dim L As Double, R As Double, r1 As Double, blank As Double, MA As Double, Berad As Double, BerimR As Double
             Dim count As Short

@@ -177,13 +177,11 @@ Partial Public Class SplineInternal
     <System.ComponentModel.Browsable(False)> Public ReadOnly Property colRevolveEntities() As Collection
         Get
             Dim g As Short
-            Dim dblMM As Single = Inch
             Dim dblCZGages As Double
             Dim colSketch As Collection
             Dim ln As LineCI
             Dim ptY As Double
             Dim dblBlankRadius As Double
-            Dim dblMinorRadius As Double
             ' The profile spans from -dblMidPlane to +dblMidPlane, so the revolved part is 2 x
             ' dblMidPlane wide. Example: 5 gives a width of 10.
             dblCZGages = dblMidPlane
@@ -382,7 +380,6 @@ Partial Public Class SplineInternal
             Dim colSketch As New Collection
             Dim ptY As Double
             Dim dblBoreRadius As Double
-            Dim intKey As Short = 1
             ptY = dblFormDiameter / 2
             dblBoreRadius = (dblFormDiameter / 2) + (dblAddendum * 2)
             Dim XsNow As Double, XeNow As Double
