@@ -19,7 +19,6 @@ Partial Public Class Sprocket
     ''' </summary>
     Public Property colDINToothEntities(ByVal blnForDXF As Boolean) As Collection
         Get
-            Dim objLine As New LineCI
             Dim objArc As New ArcByCSECI
             Dim colEntities As New Collection
             ' Rows 1 to 5 are points, column 1 is X and column 2 is Y; row 0 and column 0 stay
@@ -306,7 +305,6 @@ Public Class AnnotationSprocket
 
         Dim AnnotationString As String = ""
 
-        Dim strValue As String = ""
         Dim intPadding As Short = 20
 
         If Number_of_Teeth = True Then

@@ -277,7 +277,6 @@ Partial Class Sprocket
             End If
             Dim invPnts(1) As Double
             Dim seatPnts(1) As Double
-            Dim myInch As Single = Inch
             Dim myPoints As PointF() = Nothing
             Dim stepAng As Double = maxAng / 50 / (objOptions.Involute_Precision + 1)
             Dim ang1, ang2, avgAng, cx, cy, halfPitch As Double

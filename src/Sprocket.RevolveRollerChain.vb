@@ -184,7 +184,6 @@ Partial Public Class Sprocket
 
 #Region " Sprocket Chain Number "
     Private Sub SetAllMateChainNumbers(objMe As Object)
-        Dim c As New Collection
 
         If AddingNewComponent Then Return
 

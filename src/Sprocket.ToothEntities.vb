@@ -20,7 +20,6 @@ Partial Public Class Sprocket
             ' The sketch is centered on X = 0, so the first face sits at minus half the total
             ' width.
             Dim sngHalfSprocketWidth As Single = dblSprocketWidthTotal / 2
-            Dim inSngW As Single = Inch
             Dim dblGapBetweenStrands As Double
             Dim dblRadius As Double = OD / 2 - h1
             Dim objLine As LineCI
@@ -660,7 +659,6 @@ Partial Public Class Sprocket
             Dim objLine As New LineCI
             Dim objArc As New ArcByCSECI
             Dim colEnts As New Collection
-            Dim inSngW As Single = Inch
             ' RiX and RiY start at zero; the tip arc center is whatever this call leaves in them.
             Call GetRtXY_SC(Me, RiX, RiY)
             ' Half the angular tooth pitch in radians; 20 teeth give about 0.157, or 9 degrees.

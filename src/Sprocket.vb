@@ -408,9 +408,6 @@ Imports GearTrax.OrderedPropertyGrid
             Dim atemp As New Collection
             Dim circletemp As New CircleCI
 
-            Dim intUnit As Single
-            intUnit = Inch
-
 
             'Diameter
             'set diameter values
