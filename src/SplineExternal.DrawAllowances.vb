@@ -934,22 +934,22 @@ Partial Public Class SplineExternal
     End Property
     <System.ComponentModel.Browsable(False)> Public ReadOnly Property dblModule() As Double
         Get
-            Dim sngVerticalLocation As Short = 30
+            Dim shtWarningIndex As Short = 30
             If Me.Standard = InternationalStandard.DIN_5480 Then
                 ' Rounding to 4 places before the comparison lets a module such as 25.4 / 12.7 = 2
                 ' match its list entry. Reading the module always writes to index 30 of the
                 ' default indexed property, which is empty whenever the module is in the list or
                 ' the standard is not DIN 5480.
-                Dim i = CSng(System.Math.Round(25.4 / Me.dblDiametralPitch, 4))
-                Select Case i
+                Dim sngRoundedModule = CSng(System.Math.Round(25.4 / Me.dblDiametralPitch, 4))
+                Select Case sngRoundedModule
                     Case 0.5F, 0.6F, 0.75F, 0.8F, 1.0F, 1.25F, 1.5F, 1.75F, 2.0F, 2.5F, 3.0F, 4.0F, 5.0F, 6.0F, 8.0F, 10.0F
-                        strWarnings(sngVerticalLocation) = ""
+                        strWarnings(shtWarningIndex) = ""
                     Case Else
-                        strWarnings(sngVerticalLocation) = "The Module is not a standard increment."
+                        strWarnings(shtWarningIndex) = "The Module is not a standard increment."
                         Exit Select
                 End Select
             Else
-                strWarnings(sngVerticalLocation) = ""
+                strWarnings(shtWarningIndex) = ""
             End If
 
             ' For example, DP 12.7 gives module 2.
