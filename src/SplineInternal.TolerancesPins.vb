@@ -758,19 +758,19 @@ Partial Public Class SplineInternal
             ElseIf Spline_Gages_INT = CADCreatingGoNoGo.NotGo_Sector_Plug_Gage Then
                 ' The H1 and Z1 tables take millimetres and return micrometres, so /1000 gives
                 ' millimetres before the Single cast.
-                Dim dblSngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
+                Dim sngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
                 ' H1 is split evenly around the nominal size: max adds half and min subtracts
                 ' half.
-                Return dblGageToothThickness + dblSngPlugH1Tolerance / 2.0#
+                Return dblGageToothThickness + sngPlugH1Tolerance / 2.0#
             ElseIf Spline_Gages_INT = CADCreatingGoNoGo.Go_Composite_Plug_Gage Then
-                Dim dblSngRingZ1Tolerance As Single = CSng(RingAndPlugGage_Z1_Tolerances(dblMajorDiameterMax * 25.4 / Inch, dblGageToothThickness) / 1000.0#)
-                Dim dblSngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
+                Dim sngRingZ1Tolerance As Single = CSng(RingAndPlugGage_Z1_Tolerances(dblMajorDiameterMax * 25.4 / Inch, dblGageToothThickness) / 1000.0#)
+                Dim sngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
                 ' The go composite plug is first shifted by Z1 and then given plus or minus half
                 ' of H1.
-                Return dblGageToothThickness + dblSngRingZ1Tolerance + dblSngPlugH1Tolerance / 2.0#
+                Return dblGageToothThickness + sngRingZ1Tolerance + sngPlugH1Tolerance / 2.0#
             ElseIf Spline_Gages_INT = CADCreatingGoNoGo.NotGo_Composite_Plug_Gage Then
-                Dim dblSngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
-                Return dblGageToothThickness + dblSngPlugH1Tolerance / 2.0#
+                Dim sngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
+                Return dblGageToothThickness + sngPlugH1Tolerance / 2.0#
             End If
         End Get
     End Property
@@ -780,15 +780,15 @@ Partial Public Class SplineInternal
             If Spline_Gages_INT = CADCreatingGoNoGo.NotCreatingGoNoGo Then
                 Return dblGageToothThickness
             ElseIf Spline_Gages_INT = CADCreatingGoNoGo.NotGo_Sector_Plug_Gage Then
-                Dim dblSngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
-                Return dblGageToothThickness - dblSngPlugH1Tolerance / 2.0#
+                Dim sngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
+                Return dblGageToothThickness - sngPlugH1Tolerance / 2.0#
             ElseIf Spline_Gages_INT = CADCreatingGoNoGo.Go_Composite_Plug_Gage Then
-                Dim dblSngRingZ1Tolerance As Single = CSng(RingAndPlugGage_Z1_Tolerances(dblMajorDiameterMax * 25.4 / Inch, dblGageToothThickness) / 1000.0#)
-                Dim dblSngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
-                Return dblGageToothThickness + dblSngRingZ1Tolerance - dblSngPlugH1Tolerance / 2.0#
+                Dim sngRingZ1Tolerance As Single = CSng(RingAndPlugGage_Z1_Tolerances(dblMajorDiameterMax * 25.4 / Inch, dblGageToothThickness) / 1000.0#)
+                Dim sngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
+                Return dblGageToothThickness + sngRingZ1Tolerance - sngPlugH1Tolerance / 2.0#
             ElseIf Spline_Gages_INT = CADCreatingGoNoGo.NotGo_Composite_Plug_Gage Then
-                Dim dblSngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
-                Return dblGageToothThickness - dblSngPlugH1Tolerance / 2.0#
+                Dim sngPlugH1Tolerance As Single = CSng(PlugGage_H1_Tolerances(dblMajorDiameterMax * 25.4 / Inch) / 1000.0#)
+                Return dblGageToothThickness - sngPlugH1Tolerance / 2.0#
             End If
         End Get
     End Property
