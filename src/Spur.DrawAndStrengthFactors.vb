@@ -435,7 +435,7 @@ Partial Public Class Spur
             ' makes the sum zero and Cp infinite; neither case raises an exception.
             Cp = Math.Sqrt(1 / Cp)
 
-            Return CDbl(Cp)
+            Return Cp
         End Get
     End Property
     <Browsable(False)> _
