@@ -44,7 +44,7 @@ Partial Public Class Sprocket
             sngFlankRadius = CSng(0.12 * dblRollerDiameter * (intNumberofTeeth + 2))
             sngSeatAngle = CSng(140 - 90 / intNumberofTeeth)
             ' Degrees to radians; half of 135.5 is 67.75 degrees.
-            sngHalfAngle = CSng(sngSeatAngle / 2 * 0.017453292519943295)
+            sngHalfAngle = CSng(sngSeatAngle / 2 * inRad)
             ' The flank center sits seat radius plus flank radius from the seat center, on the
             ' line at the half angle. So the two arcs touch externally at point 3 and bend
             ' opposite ways.
@@ -79,8 +79,8 @@ Partial Public Class Sprocket
             ' despite Single rounding.
             Dim dblFlankLength As Double = Math.Sqrt((dblPoints(3, 1) - dblPoints(4, 1)) ^ 2 + (dblPoints(3, 2) - dblPoints(4, 2)) ^ 2)
             Dim dblFlankAngle As Double = Formulas.GetLineAngle(dblPoints(4, 1), dblPoints(4, 2), dblPoints(5, 1), dblPoints(5, 2))
-            dblPoints(5, 1) = dblPoints(4, 1) + Math.Cos(-dblFlankAngle * 0.017453292519943295) * dblFlankLength
-            dblPoints(5, 2) = dblPoints(4, 2) - Math.Sin(-dblFlankAngle * 0.017453292519943295) * dblFlankLength
+            dblPoints(5, 1) = dblPoints(4, 1) + Math.Cos(-dblFlankAngle * inRad) * dblFlankLength
+            dblPoints(5, 2) = dblPoints(4, 2) - Math.Sin(-dblFlankAngle * inRad) * dblFlankLength
 
             ' Each arc starts where the previous one ended: tip, seat-flank point, its mirror,
             ' mirrored tip. Reordering the adds breaks that chain.

@@ -487,9 +487,9 @@ Partial Public Class Sprocket
             objArc = colEnts(colEnts.Count)
             objArc.Xs = Xs + dbl41Adder
             objArc.Ys = Ys
-            ' 0.017453292519943295 is pi / 180, so a and b are in degrees.
-            objArc.Xe = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objArc.Ye = W - F * System.Math.Cos((a - b) * 0.017453292519943295)
+            ' inRad is pi / 180, so a and b are in degrees.
+            objArc.Xe = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objArc.Ye = W - F * System.Math.Cos((a - b) * inRad)
             objArc.Xc = dblPitchDiameter / 2 - V + dbl41Adder
             objArc.Yc = W
             objArc.Direction = -1
@@ -500,19 +500,19 @@ Partial Public Class Sprocket
             End If
             colEnts.Add(New LineCI)
             objLine = colEnts(colEnts.Count)        ' was in a "1" one-based index
-            objLine.Xs = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objLine.Ys = W - F * System.Math.Cos((a - b) * 0.017453292519943295)
-            objLine.Xe = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objLine.Ye = E * System.Math.Cos((a - b) * 0.017453292519943295) - M
+            objLine.Xs = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objLine.Ys = W - F * System.Math.Cos((a - b) * inRad)
+            objLine.Xe = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objLine.Ye = E * System.Math.Cos((a - b) * inRad) - M
             If chkSprocketConstrainSketch.Checked Then
                 objLine.Restraint(0) = EntitiesCI.Restraints.Fixed
             End If
             colEnts.Add(New ArcByCSECI)
             objArc = colEnts(colEnts.Count)        ' was in a "1" one-based index
-            objArc.Xs = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objArc.Ys = E * System.Math.Cos((a - b) * 0.017453292519943295) - M
-            objArc.Xe = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * 0.017453292519943295) + dbl41Adder
-            objArc.Ye = dblSeatRadius * System.Math.Cos(a * 0.017453292519943295)
+            objArc.Xs = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objArc.Ys = E * System.Math.Cos((a - b) * inRad) - M
+            objArc.Xe = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * inRad) + dbl41Adder
+            objArc.Ye = dblSeatRadius * System.Math.Cos(a * inRad)
             objArc.Xc = dblPitchDiameter / 2 + T + dbl41Adder
             objArc.Yc = -M
             objArc.Direction = 1
@@ -524,10 +524,10 @@ Partial Public Class Sprocket
             ' of the #32 gear set. (third ansi circular arc in profile
             colEnts.Add(New ArcByCSECI)
             objArc = colEnts(colEnts.Count)
-            objArc.Xs = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * 0.017453292519943295) + dbl41Adder
-            objArc.Ys = dblSeatRadius * System.Math.Cos(a * 0.017453292519943295)
-            objArc.Xe = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * 0.017453292519943295) + dbl41Adder
-            objArc.Ye = -(dblSeatRadius * System.Math.Cos(a * 0.017453292519943295))
+            objArc.Xs = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * inRad) + dbl41Adder
+            objArc.Ys = dblSeatRadius * System.Math.Cos(a * inRad)
+            objArc.Xe = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * inRad) + dbl41Adder
+            objArc.Ye = -(dblSeatRadius * System.Math.Cos(a * inRad))
             objArc.Xc = dblPitchDiameter / 2 + dbl41Adder
             objArc.Yc = 0
             objArc.Direction = 1
@@ -539,10 +539,10 @@ Partial Public Class Sprocket
             ' and the center Y.
             colEnts.Add(New ArcByCSECI)
             objArc = colEnts(colEnts.Count)        ' was in a "1" one-based index
-            objArc.Xs = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * 0.017453292519943295) + dbl41Adder
-            objArc.Ys = -(dblSeatRadius * System.Math.Cos(a * 0.017453292519943295))
-            objArc.Xe = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objArc.Ye = -(E * System.Math.Cos((a - b) * 0.017453292519943295) - M)
+            objArc.Xs = dblPitchDiameter / 2 - dblSeatRadius * System.Math.Sin(a * inRad) + dbl41Adder
+            objArc.Ys = -(dblSeatRadius * System.Math.Cos(a * inRad))
+            objArc.Xe = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objArc.Ye = -(E * System.Math.Cos((a - b) * inRad) - M)
             objArc.Xc = dblPitchDiameter / 2 + T + dbl41Adder
             objArc.Yc = M
             objArc.Direction = 1
@@ -553,10 +553,10 @@ Partial Public Class Sprocket
             colEnts.Add(New LineCI)
             objLine = colEnts(colEnts.Count)        ' was in a "1" one-based index
 
-            objLine.Xs = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objLine.Ys = -E * System.Math.Cos((a - b) * 0.017453292519943295) + M
-            objLine.Xe = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objLine.Ye = -W + F * System.Math.Cos((a - b) * 0.017453292519943295)
+            objLine.Xs = dblPitchDiameter / 2 + T - E * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objLine.Ys = -E * System.Math.Cos((a - b) * inRad) + M
+            objLine.Xe = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objLine.Ye = -W + F * System.Math.Cos((a - b) * inRad)
             If chkSprocketConstrainSketch.Checked Then
                 objLine.Restraint(0) = EntitiesCI.Restraints.Fixed
             End If
@@ -565,8 +565,8 @@ Partial Public Class Sprocket
             objArc = colEnts(colEnts.Count)        ' was in a "1" one-based index
             objArc.Xe = Xs + dbl41Adder
             objArc.Ye = -Ys
-            objArc.Xs = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * 0.017453292519943295) + dbl41Adder
-            objArc.Ys = -W + F * System.Math.Cos((a - b) * 0.017453292519943295)
+            objArc.Xs = dblPitchDiameter / 2 - V + F * System.Math.Sin((a - b) * inRad) + dbl41Adder
+            objArc.Ys = -W + F * System.Math.Cos((a - b) * inRad)
             objArc.Xc = dblPitchDiameter / 2 - V + dbl41Adder
             objArc.Yc = -W
             objArc.Direction = -1
@@ -686,7 +686,7 @@ Partial Public Class Sprocket
             gaRadAtPoints(6, 0) = gaRadAtPoints(1, 0)
             gaRadAtPoints(6, 1) = -gaRadAtPoints(1, 1)
             ' construct 6 radian angle radially offset by 180 degrees of tooth pitch
-            DrawRoutines.RotatePointDBL(gaRadAtPoints(6, 0), gaRadAtPoints(6, 1), 0, 0, -(2 * Math.PI / intNumberofTeeth) / 0.017453292519943295)
+            DrawRoutines.RotatePointDBL(gaRadAtPoints(6, 0), gaRadAtPoints(6, 1), 0, 0, -(2 * Math.PI / intNumberofTeeth) / inRad)
             '=======================================================================
             ' rotate 2 points created above into the 6 radian position 180 degrees
             ' different from the angle of the first two points
