@@ -1891,7 +1891,7 @@ Whoa:
 
                     ' π/N radians turned into degrees: half a tooth pitch, e.g. 9 degrees for 20
                     ' teeth. It moves the key from the positive X axis onto a tooth centre.
-                    sngKeyAngle = ((Math.PI / objCom.intNumberOfTeeth) / 0.017453292519943295)
+                    sngKeyAngle = ((Math.PI / objCom.intNumberOfTeeth) / DegToRad)
                     RotatePointDBL(dblKeyoutsideX, dblKeyOutsideY, 0, 0, sngKeyAngle)
                     RotatePointDBL(dblKeyIn, dblKeyInsideY, 0, 0, sngKeyAngle)
                     RotatePointDBL(dblKeyOut, dblKeyOutSideOutside, 0, 0, sngKeyAngle)

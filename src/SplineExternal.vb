@@ -917,7 +917,7 @@ Description("Base Diameter is tangent to the pressure angle.  The involute curve
                         ' angle. The constant converts degrees to radians. Example: +0.1 mm
                         ' thickness, 30°, module 2 gives 0.1 / 2 / 0.57735 / 2 = +0.0433 added to
                         ' the current coefficient.
-                        New_AddMod = Difference / 2 / Math.Tan(dblPressureAngle * 0.017453292519943295)
+                        New_AddMod = Difference / 2 / Math.Tan(dblPressureAngle * DegToRad)
                         New_AddMod = New_AddMod / dblModule
                         New_AddMod = New_AddMod + dblAddModCoef
                         ' The message is built before the assignment, so it shows the old
@@ -980,7 +980,7 @@ Description("Base Diameter is tangent to the pressure angle.  The involute curve
                         Difference = Measure - dblMinActualToothThickness
                         ' This is the same profile-shift conversion as the maximum actual
                         ' thickness, measured against the current minimum actual thickness.
-                        New_AddMod = Difference / 2 / Math.Tan(dblPressureAngle * 0.017453292519943295)
+                        New_AddMod = Difference / 2 / Math.Tan(dblPressureAngle * DegToRad)
                         New_AddMod = New_AddMod / dblModule
                         New_AddMod = New_AddMod + dblAddModCoef
                         Message = "The addendum modification coefficient will be changed from " _
@@ -1038,7 +1038,7 @@ Description("Base Diameter is tangent to the pressure angle.  The involute curve
                         Difference = Measure - dblMaxEffectiveToothThickness
                         ' This is the same profile-shift conversion, measured against the current
                         ' maximum effective thickness.
-                        New_AddMod = Difference / 2 / Math.Tan(dblPressureAngle * 0.017453292519943295)
+                        New_AddMod = Difference / 2 / Math.Tan(dblPressureAngle * DegToRad)
                         New_AddMod = New_AddMod / dblModule
                         New_AddMod = New_AddMod + dblAddModCoef
                         Message = "The addendum modification coefficient will be changed from " _
