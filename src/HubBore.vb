@@ -447,50 +447,50 @@ Whoa:
 
     <Browsable(False)>
     Public Function dblShadingID1stSide(ByVal O As Object) As Double
-        Dim dbl2 As Double = 0
-        Dim dbl3 As Double = 0
+        Dim dblBoreOrHubDia As Double = 0
+        Dim dblShadingID As Double = 0
 
         If O.dblHubProjectionSide(1) <> 0 Then
             ' The larger of the chamfered bore and the filleted hub diameter. Example: bore 1.0
             ' with chamfer 0.03 gives 1.06, and hub 2.0 with fillet 0.06 gives 2.12, so 2.12 is
             ' kept unless the bushing bore is larger.
-            dbl2 = Formulas.GreaterValue((O.dblBore(O) + 2 * O.dblBoreChamfer), (O.dblHubDiameterSide(1) + 2 * O.dblHubFilletSide(1)))
+            dblBoreOrHubDia = Formulas.GreaterValue((O.dblBore(O) + 2 * O.dblBoreChamfer), (O.dblHubDiameterSide(1) + 2 * O.dblHubFilletSide(1)))
         Else
-            dbl2 = O.dblBore(O) + ((2) * O.dblBoreChamfer)
+            dblBoreOrHubDia = O.dblBore(O) + ((2) * O.dblBoreChamfer)
         End If
 
-        dbl3 = Formulas.GreaterValue(dbl2, O.Bushing.dblBushingBore(O.Mounting_Split_Taper_Bushing, O.Inch))
-        Return dbl3
+        dblShadingID = Formulas.GreaterValue(dblBoreOrHubDia, O.Bushing.dblBushingBore(O.Mounting_Split_Taper_Bushing, O.Inch))
+        Return dblShadingID
     End Function
 
     <Browsable(False)>
     Public Function dblShadingID2ndSide(ByVal O As Object) As Double
 
-        Dim dbl1 As Double = 0
-        Dim dbl2 As Double = 0
-        Dim dbl3 As Double = 0
+        Dim dblHubLength As Double = 0
+        Dim dblBoreOrHubDia As Double = 0
+        Dim dblBushingID As Double = 0
 
         If O.Mounting_Bushing_Side = BushingSide.Bushing_on_1st_Side Then
             If O.dblHubProjectionSide(2) <> 0 Then
-                dbl2 = Formulas.GreaterValue((O.dblBore(O) + 2 * O.dblBoreChamfer), (O.dblHubDiameterSide(2) + 2 * O.dblHubFilletSide(2)))
+                dblBoreOrHubDia = Formulas.GreaterValue((O.dblBore(O) + 2 * O.dblBoreChamfer), (O.dblHubDiameterSide(2) + 2 * O.dblHubFilletSide(2)))
             Else
-                dbl2 = O.dblBore(O) + ((2) * O.dblBoreChamfer)
+                dblBoreOrHubDia = O.dblBore(O) + ((2) * O.dblBoreChamfer)
             End If
-            dbl1 = O.dblFaceWidth + O.dblHubProjectionSide(1) + O.dblHubProjectionSide(2)
+            dblHubLength = O.dblFaceWidth + O.dblHubProjectionSide(1) + O.dblHubProjectionSide(2)
             'reduces shading spca based on bushing angle
-            dbl3 = O.Bushing.dblBushingBore(O.Mounting_Split_Taper_Bushing, O.Inch)
+            dblBushingID = O.Bushing.dblBushingBore(O.Mounting_Split_Taper_Bushing, O.Inch)
             ' Equals bore × (1 - 2 sin(taper)). For a bushing bore of 2.0 and a 4 degree taper:
             ' 2.0 - 2 × 0.0698 × 2.0 = 1.72.
-            dbl3 = dbl3 - (Math.Sin(O.Bushing.dblTapperAngleRad(O.Mounting_Split_Taper_Bushing)) * 2 * dbl3)
-            Return Formulas.GreaterValue(dbl2, dbl3)
+            dblBushingID = dblBushingID - (Math.Sin(O.Bushing.dblTapperAngleRad(O.Mounting_Split_Taper_Bushing)) * 2 * dblBushingID)
+            Return Formulas.GreaterValue(dblBoreOrHubDia, dblBushingID)
         Else
             If O.dblHubProjectionSide(2) <> 0 Then
-                dbl2 = Formulas.GreaterValue((O.dblBore(O) + 2 * O.dblBoreChamfer), (O.dblHubDiameterSide(2) + 2 * O.dblHubFilletSide(2)))
+                dblBoreOrHubDia = Formulas.GreaterValue((O.dblBore(O) + 2 * O.dblBoreChamfer), (O.dblHubDiameterSide(2) + 2 * O.dblHubFilletSide(2)))
             Else
-                dbl2 = O.dblBore(O) + ((2) * O.dblBoreChamfer)
+                dblBoreOrHubDia = O.dblBore(O) + ((2) * O.dblBoreChamfer)
             End If
-            dbl3 = O.Bushing.dblBushingBore(O.Mounting_Split_Taper_Bushing, O.Inch)
-            Return Formulas.GreaterValue(dbl2, dbl3)
+            dblBushingID = O.Bushing.dblBushingBore(O.Mounting_Split_Taper_Bushing, O.Inch)
+            Return Formulas.GreaterValue(dblBoreOrHubDia, dblBushingID)
         End If
 
     End Function
