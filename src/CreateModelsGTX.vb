@@ -392,11 +392,11 @@ Module CreateModelsGTX
         ' Lock files are checked only with blnCreateAll set, and only for each component's plain
         ' name plus strPartExtension. A single open file stops the run before anything is written.
         If blnCreateAll = True Then
-            Dim test As Boolean = False
+            Dim blnLockFileExists As Boolean = False
             Dim strFile As String = ""
             For Each objC In colGears
-                test = Formulas.DetermineIfFileExists(strPath1 & "~$" + objC.strName & strPartExtension)
-                If test = True Then
+                blnLockFileExists = Formulas.DetermineIfFileExists(strPath1 & "~$" + objC.strName & strPartExtension)
+                If blnLockFileExists = True Then
                     strFile = strFile + (strPath1 & objC.strName & strPartExtension & vbCrLf)
                 End If
             Next objC
@@ -991,8 +991,8 @@ Module CreateModelsGTX
                                                 ' count instead, so 30 teeth give 0.1047 rad.
                                                 sngLeadAngle = Math.PI / objW1.intNumberOfTeeth
                                             End If
-                                            Dim mytest As Boolean = False
-                                            If objW1.Direction_Gear = WormGearSet.Direction.Right_Hand Then mytest = True
+                                            Dim blnFlipGearMate As Boolean = False
+                                            If objW1.Direction_Gear = WormGearSet.Direction.Right_Hand Then blnFlipGearMate = True
                                             Call CadRoutines.AddCadHelicalToWormMates(objCadAssy,
                                                                                       objSpur.intNumberOfTeeth,
                                                                                       objW1.intThreads,
@@ -1004,7 +1004,7 @@ Module CreateModelsGTX
                                                                                       apParent.intInstance,
                                                                                       "",
                                                                                       strAssyName,
-                                                                                      mytest)
+                                                                                      blnFlipGearMate)
 
                                         Else
                                             ' Parallel shafts use gear mates offset by the
