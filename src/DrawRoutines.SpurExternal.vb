@@ -389,14 +389,14 @@ Partial Module DrawRoutines
         Dim NewX1 As Double
         Dim NewY1 As Double
 
-        For aaa As Integer = 1 To 7 Step 1
+        For intEighth As Integer = 1 To 7 Step 1
             Dim A As Single = myAP.sngMateCompensateAngle
             ' Sections at eighths of the face width, e.g. 0.8 gives depths 0.1 to 0.7 at the pitch
             ' radius plus that depth; only the tooth at the mate phase gets them, as A holds no
             ' tooth index.
-            Dim bbb As Double = aaa / 8 * c.dblFaceWidth
-            collines = c.colFaceGearSketchEntities(bbb, c.dblAddendum, False)
-            dblA = bbb + c.dblPitchDiameter / 2
+            Dim dblOffsetFromPD As Double = intEighth / 8 * c.dblFaceWidth
+            collines = c.colFaceGearSketchEntities(dblOffsetFromPD, c.dblAddendum, False)
+            dblA = dblOffsetFromPD + c.dblPitchDiameter / 2
             Dim j As Short = 0
             For Each dxfe As LineCI In collines
                 With dxfe
