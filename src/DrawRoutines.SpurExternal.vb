@@ -495,7 +495,7 @@ Partial Module DrawRoutines
                 ' With no partner the radius is that of a 20-tooth gear of the same pitch,
                 ' 20·p/π/2; e.g. p = 0.5 gives about 1.59, so 0.1 rad shifts about 0.159 before
                 ' the c.Inch factor.
-                sngRackOffset = sngRackOffset + myAP.sngMateCompensateAngle * (20 * c.dblCirclePitch / 3.141592653589793 / 2 * c.Inch)
+                sngRackOffset = sngRackOffset + myAP.sngMateCompensateAngle * (20 * c.dblCirclePitch / Math.PI / 2 * c.Inch)
             End If
 
             ' With no profile data nothing is drawn, including the closing lines, pitch line and

@@ -158,9 +158,9 @@ Partial Module DrawRoutines
             z2p(4) = -z2p(2)
             z2p(5) = -z2p(2)
             z2p(6) = z2p(1)
-            ' 0.0174532925... converts degrees to radians; the slot is rotated to 90 minus the tap
+            ' Deg2Rad converts degrees to radians; the slot is rotated to 90 minus the tap
             ' start angle.
-            ZX = (90 - S.Bushing.sngTapStartAngle(S.Mounting_Split_Taper_Bushing)) * 0.017453292519943295
+            ZX = (90 - S.Bushing.sngTapStartAngle(S.Mounting_Split_Taper_Bushing)) * Deg2Rad
             For inty = 1 To 6
                 ' This is a plane rotation of (radius, +half width) by ZX, giving one slot wall.
                 x3p(inty) = x2p(inty) * cos(ZX) - xBUND * sin(ZX)
