@@ -457,7 +457,7 @@ Partial Module CreateControls
             colControlsBeltPulleys.Clear()
         End If
 
-        Dim SH, intX2, lngColor As Short
+        Dim SH As Short
         SH = 10
 
         Dim intX As Short = 250
