@@ -153,7 +153,7 @@ Partial Module DrawRoutines
         Dim dblHeight As Double = GetHexHeadHeight(dblScrewSize, mInch)
         Dim dblClearanceHoleDia As Double = GetClearanceHoleDia(dblScrewSize, mInch)
         Dim HexRad(5, 1) As Single
-        Dim I As Int16, J As Int16
+        Dim I As Int16
         Dim TopCircleRad As Single
         Dim pts() As PointF = Nothing
         Dim TempX As Single, TempY As Single
@@ -241,15 +241,14 @@ Partial Module DrawRoutines
           ByVal Hand As HelixDirection, ByVal NumOfTeeth As Int16, sngMateCompAngleRad As Single, ByVal OnTooth As Boolean, myShaftAngle As Double, ByVal Scale As Single)
         ' Nothing is drawn while blnMouseDownSmoothing is set.
         If blnMouseDownSmoothing Then Exit Sub
-        Dim iCtr As Int16
         Dim PR, A, B As Single 'A, and B are the X and Y coordinates to draw the tooth profile
-        Dim x1, y1, x2, y2 As Single
+        Dim x1, y1 As Single
         ' NumOfTeeth of zero gives an infinite step rather than an error, since this is Double
         ' division. The line loop below only runs for more than three teeth, but the pitch circles
         ' are still drawn.
         Dim HelixStep = 2 * PI / NumOfTeeth
         Dim Ang As Single
-        Dim Start As Single, Finish As Single, Move As Single
+        Dim Start As Single, Finish As Single
         Dim SN, CN, SE, CE As Single
 
         PR = (Pd / 2)
@@ -326,12 +325,11 @@ Partial Module DrawRoutines
           ByVal Xc As Double, ByVal Yc As Double, ByVal Zc As Double, ByVal HelixAngle As Double,
           ByVal Hand As HelixDirection, ByVal NumOfTeeth As Int16, ByVal Rotation As Single, ByVal OnTooth As Boolean, ByVal blnFaceGear As Boolean, ByVal Scale As Single)
         If blnMouseDownSmoothing Then Exit Sub
-        Dim iCtr As Int16
         Dim PR, A, B, C, D, E, F As Single 'A, and B are the X and Y coordinates to draw the tooth profile
-        Dim x1, Y1, x2, y2 As Single
+        Dim x1, Y1 As Single
         Dim HelixStep = 2 * PI / NumOfTeeth
         Dim Ang As Single
-        Dim Start As Single, Finish As Single, Move As Single
+        Dim Start As Single, Finish As Single
         Dim SN, CN, SE, CE As Single
 
         PR = (Pd / 2)
@@ -433,12 +431,10 @@ Partial Module DrawRoutines
          ByVal Xc As Double, ByVal Yc As Double, ByVal Zc As Double, ByVal HelixAngle As Double,
          ByVal Hand As HelixDirection, ByVal NumOfTeeth As Int16, ByVal Rotation As Single, ByVal OnTooth As Boolean, ByVal Scale As Single)
         If blnMouseDownSmoothing Then Exit Sub
-        Dim iCtr As Int16
         Dim PR, A, B As Single 'A, and B are the X and Y coordinates to draw the tooth profile
-        Dim x1, y1, x2, y2 As Single
         Dim HelixStep = 2 * PI / NumOfTeeth
         Dim Ang As Single
-        Dim Start As Single, Finish As Single, Move As Single
+        Dim Start As Single, Finish As Single
         Dim SN, CN, SE, CE As Single
 
         PR = (Pd / 2)
@@ -488,12 +484,10 @@ Partial Module DrawRoutines
           ByVal ApexOffset As Double, ByVal Length As Double, ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal sngZX As Single, ByVal sngZY As Single, ByVal sngEW As Single, ByVal sngNS As Single,
           ByVal Xc As Double, ByVal Yc As Double, ByVal Zc As Double, ByVal NumOfTeeth As Int16, ByVal Rotation As Single, ByVal OnTooth As Boolean, ByVal Scale As Single)
         If blnMouseDownSmoothing Then Exit Sub
-        Dim iCtr As Int16
         Dim PR, A, B As Single 'A, and B are the X and Y coordinates to draw the tooth profile
-        Dim x1, y1, x2, y2 As Single
         Dim HelixStep = 2 * PI / NumOfTeeth
         Dim Ang As Single
-        Dim Start As Single, Finish As Single, Move As Single
+        Dim Start As Single, Finish As Single
         Dim SN, CN, SE, CE As Single
 
         PR = (Pd / 2)
