@@ -104,7 +104,7 @@ Partial Module DrawRoutines
         SinMateAngle = CSng(Sin(sngMateAngle * PI / 180))
         CosMateAngle = CSng(Cos(sngMateAngle * PI / 180))
 
-        Dim dblX2, dblY1, dblZ1, dblY2, dblZ2 As Double
+        Dim dblX2, dblY1, dblZ1 As Double
 
         For tc = 1 To NumOfTeeth
 
@@ -167,16 +167,13 @@ Partial Module DrawRoutines
     End Sub
     Public Sub DrawHelix3d(ByVal g As Graphics, ByVal myPen As Pen, ByVal Diameter As Double, ByVal Width1 As Single, ByVal Width2 As Single, ByVal sngEW As Single, ByVal sngNS As Single, ByVal Xc As Double, ByVal Yc As Double, ByVal Zc As Double, ByVal HelixAngle As Double, ByVal Hand As HelixDirection, ByVal NumOfTeeth As Short, ByVal Rotation As Single, ByVal myShaftAngle As Double, ByVal Scale As Single)
 
-        Dim PD As Double
         Dim Angle As Double
         Dim Points() As PointF = Nothing
         Dim Radius As Double = Diameter / 2
         Dim ptx, pty, ptz As Single
 
-        Dim Lead As Double
         Dim v As Double
 
-        Dim HelSte As Double
         Dim Dist As Double = Width2 - Width1
         ' The step is the span divided by slightly more than 20, so 21 samples are taken and the
         ' last stays just short of Width2 despite rounding. For widths 0 and 10 the step is about
@@ -229,7 +226,6 @@ Partial Module DrawRoutines
     End Sub
     Public Sub AddPoint3d(ByRef objPoints() As PointF, ByVal X As Double, ByVal Y As Double, ByVal gXc As Double, ByVal gYc As Double, ByVal gZc As Double, ByVal EWd As Double, ByVal NSd As Double, ByVal Scale As Double)
 
-        Dim Lenght As Integer
         Dim Dim0 As Integer
 
         Dim x1 As Single
@@ -607,7 +603,6 @@ Partial Module DrawRoutines
 
         Dim pts() As PointF = Nothing
         Dim ang As Double
-        Dim SinY, CosY, SinX, CosX As Single
 
         Dim Rad As Single
 
@@ -685,7 +680,7 @@ Partial Module DrawRoutines
 
     End Sub
     Public Sub DrawLine3dRev2(ByVal g As Graphics, ByVal myPen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal sngZX As Single, ByVal sngZY As Single, ByVal xc As Double, ByVal yc As Double, ByVal zc As Double, ByVal sngEW As Single, ByVal sngNS As Single, ByVal myRotationRadians As Single, ByVal Scale As Single, Optional ByVal Direction As Short = DepthMode.CR_CT)
-        Dim TA, TB, TC, TD, TE, TF As Single
+        Dim TA, TC, TD, TE, TF As Single
         Dim A, B, C, D, E, F As Single
         Dim SinZx, CosZx, SinYx, CosYx As Single
 
