@@ -13,22 +13,14 @@ Partial Module DrawRoutines
         Dim dblY As Double 'Y Coordinate
         Dim dblZ As Double 'Z Coordinate
         Dim dblCB As Double 'Change in Base Diameter
-        Dim dblDP As Double 'Diametral Pitch
-        Dim sngBLOBPitch As Single
-        Dim boolDrawLeftFlank As Boolean
-        Dim boolDrawRightFlank As Boolean
         Dim sngX3 As Single
         Dim sngY3 As Single
         Dim sngX4 As Single
         Dim sngY4 As Single
-        Dim sngLastTopX As Single
-        Dim sngLastTopY As Single
-        Dim sngBOBAngle As Single
         Dim sngX5 As Single
         Dim sngY5 As Single
         Dim sngX6 As Single
         Dim sngY6 As Single
-        Dim prevPage As Integer
         Dim intSelectedIndex As Short
         '-------------END OF INITIALIZATIONS-------------
         intSelectedIndex = DefaultGTX.tabGearTraxSelectedIndex
@@ -459,19 +451,13 @@ Partial Module DrawRoutines
         Dim sngY5 As Single
         Dim sngX6 As Single
         Dim sngY6 As Single
-        Dim sngY2s As Single
-        Dim sngXP As Single
-        Dim prevPage As Integer
         Dim intSelectedIndex As Short
-        Dim sngSB As Single
         '-------------END OF INITIALIZATIONS-------------
         intSelectedIndex = DefaultGTX.tabGearTraxSelectedIndex
 
         Dim sngRackOffset As Single
-        Dim dblRackOffset As Double
         Dim dblBLH As Double
         Dim sngDB As Double = c.dblBacklash / 2 * Math.Cos(c.dblPressureAngle * Deg2Rad)
-        Dim dblCB As Double
         Dim sngInch As Single = c.Inch
         Dim v() As Single = {2, 4, 15, 4, 2, 4}
         ' The pitch line intensity is the alpha and must be 0 to 255 or FromArgb throws. The dash
