@@ -132,13 +132,8 @@ Public Class Elliptical
 		Dim point1 As PointF() = Nothing
 		Dim sngInch As Single = Inch
 		Dim dblToothMarker As Double
-		Dim sngAngleOffset As Single
 		Dim dblRadius As Double
-		Dim dblSaveX As Double
 		Dim sngCM As Single
-		Dim t, tlast As Single
-		Dim PenLight As Pen
-		Dim s As Single
 		Dim LightDashDotPen As New Pen(Color.FromArgb(objOptions.Style.Color_Pitch_Line_Intensity.GetHashCode(), objOptions.Style.Color_Pitch_Line), 1 / G.DpiX)
 		Dim Pattern As Single() = New Single() {8, 4, 2, 4}
 		LightDashDotPen.DashPattern = Pattern
@@ -642,7 +637,6 @@ Public Property intPoints() As Int16
 		Dim Point1 As System.Drawing.PointF
 		Dim Point2 As System.Drawing.PointF
 		Dim colPoint As Collection
-		Dim arrTemp() As Double
 		' One rack line per pitch point, 0 to intPoints inclusive.
 		For i As Int16 = 0 To intPoints
 			Dim myLine3 As New LineCI
@@ -928,7 +922,6 @@ Public Property intPoints() As Int16
 		Dim Point1 As System.Drawing.PointF
 		Dim Point2 As System.Drawing.PointF
 		Dim colPoint As Collection
-		Dim c As Boolean
 		Dim FirstFound As Boolean
 		Dim PointA As PointF
 		Dim arrMidPoint() As Double
@@ -1018,7 +1011,6 @@ Public Property intPoints() As Int16
 
 		' n points give n - 1 midpoints, with no end point copied.
 		ReDim arrMidPoint(arrSplineTrailing.Length - 3)
-		Dim i2 As Int16
 		For i As Int16 = 0 To arrSplineTrailing.Length - 3 Step 2
 			arrMidPoint(i) = (arrSplineTrailing(i) + arrSplineTrailing(i + 2)) / 2
 			arrMidPoint(i + 1) = (arrSplineTrailing(i + 1) + arrSplineTrailing(i + 3)) / 2
@@ -1038,8 +1030,6 @@ Public Property intPoints() As Int16
 		Dim arrLength(0) As Double
 		Dim intLCIntersection As Int16
 		Dim intPointsForArray As Int16 = 0
-		Dim Xloc As Double
-		Dim Yloc As Double
 		' Keeps midpoints from the start up to the one nearest the centre. Points beyond the
 		' widened radius limit are skipped rather than ending the loop.
 		For i As Int16 = 0 To CShort(iLeastValueIndex + intMidPointAdjust - 0) Step 2
