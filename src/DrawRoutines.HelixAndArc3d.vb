@@ -497,10 +497,10 @@ Partial Module DrawRoutines
 
                 ix = CSng(x1 * CosEW - (z1 * SinEW))
                 iz = CSng(x1 * SinEW + (z1 * CosEW))
-                iy = CSng(y1)
+                iy = y1
                 z1 = CSng(iy * SinNS + CosNS * iz)
                 y1 = CSng(iy * CosNS - SinNS * iz)
-                x1 = CSng(ix)
+                x1 = ix
                 AddPoint(pts, x1, y1, Scale)
 
             Next
@@ -705,10 +705,10 @@ Partial Module DrawRoutines
         E = CSng(Sin(myRotationRadians) * x2 + (Cos(myRotationRadians) * y2))
         F = CSng(z2)
         x1 = CSng(CosYx * A + SinYx * C)
-        y1 = CSng(B)
+        y1 = B
         z1 = CSng(CosYx * C - SinYx * A)
         x2 = CSng(CosYx * D + SinYx * F)
-        y2 = CSng(E)
+        y2 = E
         z2 = CSng(CosYx * F - SinYx * D)
 
         A = CSng(CosZx * x1 + SinZx * y1)

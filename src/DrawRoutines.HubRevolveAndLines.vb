@@ -372,11 +372,11 @@ Partial Module DrawRoutines
 
         myTmp = CSng(y3 * sngCNS - z3 * sngSNS)
         z3 = CSng(y3 * sngSNS + z3 * sngCNS)
-        y3 = CSng(myTmp)
+        y3 = myTmp
 
         myTmp = CSng(y4 * sngCNS - z4 * sngSNS)
         z4 = CSng(y4 * sngSNS + z4 * sngCNS)
-        y4 = CSng(myTmp)
+        y4 = myTmp
 
         g.DrawLine(myPen, x3 * Scale, y3 * Scale, x4 * Scale, y4 * Scale)
 
