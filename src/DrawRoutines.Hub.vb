@@ -53,11 +53,11 @@ Partial Module DrawRoutines
         End If
 
 
-        Dim angletest As Single = 0
+        Dim sngKeywayAngleOffset As Single = 0
 
         ' One tooth pitch is 2π/N, so π/N turns the keyway half a pitch; 20 teeth gives about
         ' 0.157 rad, or 9 degrees.
-        If objCom.Keyway_Position = KeywayPos.On_Tooth_Center Then angletest = Math.PI / objCom.intNumberOfTeeth
+        If objCom.Keyway_Position = KeywayPos.On_Tooth_Center Then sngKeywayAngleOffset = Math.PI / objCom.intNumberOfTeeth
 
         ' A split taper bushing replaces the bore, keyway and set screws entirely.
         If objCom.Mounting_Split_Taper_Bushing = Bushing.MountingStyle.None Then
@@ -72,19 +72,19 @@ Partial Module DrawRoutines
                     If TypeOf objCom Is WormGearSet Then
                         ' Only the worm case with both hubs shifts Y by Yadder here; the other
                         ' worm cases pass Yadder as an offset argument instead.
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y + Yadder, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y + Yadder, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                     ElseIf TypeOf objCom Is Bevel Then
                         With CType(objCom, Bevel)
                             ' Rounding to 4 places treats a web under 0.00005 as none, so the
                             ' bore starts at the face rather than the web.
                             If Math.Round(objCom.dblWeb, 4) = 0 Then
-                                DrawBoreRev2(g, penSL, "X", .dblBore(objCom), .dblBoreChamfer, .dblApexToFace, .dblApextoBack, .Keyway, .dblKeyWidth(objCom.Keyway, .dblBore(objCom), .Inch), .dblKeyHeight(.Keyway, .dblBore(objCom), .Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                                DrawBoreRev2(g, penSL, "X", .dblBore(objCom), .dblBoreChamfer, .dblApexToFace, .dblApextoBack, .Keyway, .dblKeyWidth(objCom.Keyway, .dblBore(objCom), .Inch), .dblKeyHeight(.Keyway, .dblBore(objCom), .Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                             Else
-                                DrawBoreRev2(g, penSL, "X", .dblBore(objCom), .dblBoreChamfer, .dblApexToWeb, .dblApextoBack, .Keyway, .dblKeyWidth(.Keyway, .dblBore(objCom), .Inch), .dblKeyHeight(.Keyway, .dblBore(objCom), .Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                                DrawBoreRev2(g, penSL, "X", .dblBore(objCom), .dblBoreChamfer, .dblApexToWeb, .dblApextoBack, .Keyway, .dblKeyWidth(.Keyway, .dblBore(objCom), .Inch), .dblKeyHeight(.Keyway, .dblBore(objCom), .Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                             End If
                         End With
                     Else
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                     End If
 
                 ElseIf objCom.dblHubDiameterSide(1) <> 0 And objCom.dblHubProjectionSide(1) <> 0 Then
@@ -92,9 +92,9 @@ Partial Module DrawRoutines
                     If TypeOf objCom Is Bevel Then
                         With CType(objCom, Bevel)
                             If Math.Round(objCom.dblWeb, 4) = 0 Then
-                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, .dblApexToFace, .dblApextoBack, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, .dblApexToFace, .dblApextoBack, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                             Else
-                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, .dblApexToWeb, .dblApextoBack, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, .dblApexToWeb, .dblApextoBack, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                             End If
                         End With
                     ElseIf TypeOf objCom Is WormGearSet Then
@@ -103,10 +103,10 @@ Partial Module DrawRoutines
                         ' and negated; 2 threads, 40 teeth and a mate angle of 10 give -0.5.
                         Dim threads As Single = objCom.intThreads / objCom.intNumberOfTeeth * myAP.sngMateCompensateAngle
 
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + angletest, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, myAP.dblBevelShaftAngle, -threads + angletest, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + sngKeywayAngleOffset, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, myAP.dblBevelShaftAngle, -threads + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
 
                     Else
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -(objCom.dblMidPlane + objCom.dblHubProjectionSide(1)), objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                     End If
 
                 ElseIf objCom.dblHubDiameterSide(2) <> 0 And objCom.dblHubProjectionSide(2) <> 0 Then
@@ -115,9 +115,9 @@ Partial Module DrawRoutines
 
                         Dim threads As Single = objCom.intThreads / objCom.intNumberOfTeeth * myAP.sngMateCompensateAngle
 
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + angletest, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, myAP.dblBevelShaftAngle, -threads + angletest, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + sngKeywayAngleOffset, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, myAP.dblBevelShaftAngle, -threads + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                     Else
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), -objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), -objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                     End If
 
                 Else
@@ -125,24 +125,24 @@ Partial Module DrawRoutines
                     If TypeOf objCom Is Bevel Then
                         With CType(objCom, Bevel)
                             If Math.Round(objCom.dblWeb, 4) = 0 Then
-                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, .dblApexToFace, (.dblMidPlane + .dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, .dblApexToFace, (.dblMidPlane + .dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                             Else
-                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, objCom.dblApexToWeb, (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, Z, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                                DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, objCom.dblApexToWeb, (objCom.dblMidPlane + objCom.dblHubProjectionSide(2)), objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, Z, -myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                             End If
                         End With
                     ElseIf TypeOf objCom Is WormGearSet Then
 
                         Dim threads As Single = CType(objCom, WormGearSet).intThreads / CType(objCom, WormGearSet).intNumberOfTeeth * myAP.sngMateCompensateAngle
 
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + angletest, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, -myAP.dblBevelShaftAngle, threads + angletest, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + sngKeywayAngleOffset, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, -myAP.dblBevelShaftAngle, threads + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                     Else
                         ' DIN 6885 keyways take the hub depth from dblKeyHeightDIN6885t2;
                         ' every other bore call uses dblKeyHeight. This is the only branch
                         ' that also adds the spur shaft angle.
                         If objCom.Keyway = HubBore.BoreKeyway.DIN_6885_Keyway Then
-                            DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeightDIN6885t2(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle + myAP.dblSpurShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                            DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeightDIN6885t2(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle + myAP.dblSpurShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                         Else
-                            DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + angletest, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle + myAP.dblSpurShaftAngle, myAP.sngMateCompensateAngle + angletest, sngEW, sngNS, sngScale)
+                            DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), myAP.sngMateCompensateAngle + sngKeywayAngleOffset, 0, 0, 0, 0, 0, myAP.dblX, Y, myAP.dblZ, myAP.dblBevelShaftAngle + myAP.dblSpurShaftAngle, myAP.sngMateCompensateAngle + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                         End If
                     End If
                 End If
