@@ -78,8 +78,8 @@ Partial Module DrawRoutines
         Dim dblPart2CenterY As Single
         Dim dblPart2CenterZ As Single
         Dim dblAngle1 As Double
-        Dim dblaa As Double
-        Dim dblbb As Double
+        Dim dblSide_a As Double
+        Dim dblSide_b As Double
         Dim dblSide_c As Double
         Dim dblAngle2 As Double
         Dim dblCAngle As Double
@@ -414,17 +414,17 @@ Partial Module DrawRoutines
             dblPart2CenterY = CSng(-objAP2.dblY)
             dblPart2CenterZ = CSng(objAP2.dblZ)
 
-            ' This applies the law of sines, with dblaa the form radius and dblbb the pitch radius
-            ' of objPart2, and Angle1 equal to 90° minus the pressure angle. sin(Angle1) × dblbb /
-            ' dblaa must stay within 1 for ArcSin. dblSide_c is the side opposite the remaining
+            ' This applies the law of sines, with dblSide_a the form radius and dblSide_b the pitch radius
+            ' of objPart2, and Angle1 equal to 90° minus the pressure angle. sin(Angle1) × dblSide_b /
+            ' dblSide_a must stay within 1 for ArcSin. dblSide_c is the side opposite the remaining
             ' angle.
             dblAngle1 = (90 - objPart2.dblPressureAngle) * (Math.PI / 180)
-            dblaa = objPart2.dblFormDiameter / 2 / sngGearRadius2
-            dblbb = objPart2.dblPitchDiameter / 2 / sngGearRadius2
-            dblAngle2 = Math.Sin(dblAngle1) / dblaa * dblbb
+            dblSide_a = objPart2.dblFormDiameter / 2 / sngGearRadius2
+            dblSide_b = objPart2.dblPitchDiameter / 2 / sngGearRadius2
+            dblAngle2 = Math.Sin(dblAngle1) / dblSide_a * dblSide_b
             dblAngle2 = Formulas.ArcSin(dblAngle2)
             dblCAngle = Math.PI - (dblAngle1 + dblAngle2)
-            dblSide_c = dblaa / Math.Sin(dblAngle1) * Math.Sin(dblCAngle)
+            dblSide_c = dblSide_a / Math.Sin(dblAngle1) * Math.Sin(dblCAngle)
 
             dblPA1 = objPart1.dblPressureAngle * (Math.PI / 180)
             sngYa = dblPart2CenterY + Math.Sin(dblPA1) * objPart2.dblBaseDiameter / 2 / sngGearRadius2
@@ -461,12 +461,12 @@ Partial Module DrawRoutines
             If dblCutoff * Scale > dblCircleLimit Then
                 If dblCutoff * Scale > 0.3 Then dblCutoff = 0.0019 * (150 / Scale)
                 dblAngle1 = (objPart2.dblPressureAngle + 90) * (Math.PI / 180)
-                dblaa = objPart2.dblMajorDiameterForLineOfAction / 2 / sngGearRadius2
-                dblbb = objPart2.dblPitchDiameter / 2 / sngGearRadius2
-                dblAngle2 = Math.Sin(dblAngle1) / dblaa * dblbb
+                dblSide_a = objPart2.dblMajorDiameterForLineOfAction / 2 / sngGearRadius2
+                dblSide_b = objPart2.dblPitchDiameter / 2 / sngGearRadius2
+                dblAngle2 = Math.Sin(dblAngle1) / dblSide_a * dblSide_b
                 dblAngle2 = Formulas.ArcSin(dblAngle2)
                 dblCAngle = Math.PI - (dblAngle1 + dblAngle2)
-                dblSide_c = dblaa / Math.Sin(dblAngle1) * Math.Sin(dblCAngle)
+                dblSide_c = dblSide_a / Math.Sin(dblAngle1) * Math.Sin(dblCAngle)
 
                 sngYaTip = CSng(-(Math.Cos(objPart2.dblPressureAngle * (Math.PI / 180)) * dblSide_c))
                 sngXaTip = Math.Sin(objPart2.dblPressureAngle * (Math.PI / 180)) * dblSide_c + objPart2.dblPitchDiameter / 2 / sngGearRadius2
