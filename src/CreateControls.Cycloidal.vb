@@ -379,17 +379,17 @@ Partial Module CreateControls
         ' The CAD button is a 14 pixel wide strip whose left edge is 18 pixels inside the form's
         ' width; with a form 800 wide it spans 782 to 796. The width is read once here, so a later
         ' resize does not move it.
-        Dim ww As Int16 = 18
-        Dim hh As Int16 = 70
-        Dim sww As Int16 = 14
-        Dim shh As Int16 = 24
+        Dim intRightInset As Int16 = 18
+        Dim intButtonHeight As Int16 = 70
+        Dim intButtonWidth As Int16 = 14
+        Dim intButtonTop As Int16 = 24
 
         colControlsCycloidal.Add(btnCADcycloidal)
         With btnCADcycloidal
-            .Left = Form1.Width - ww
-            .Top = shh
-            .Width = sww
-            .Height = hh
+            .Left = Form1.Width - intRightInset
+            .Top = intButtonTop
+            .Width = intButtonWidth
+            .Height = intButtonHeight
             .Text = "CAD"
             .Components.Add(objFormControls)
             .UniqueName = "CycloidalCAD"
@@ -398,7 +398,7 @@ Partial Module CreateControls
             ' Vertical text because the 14 pixel button is too narrow for a horizontal caption.
             .Alignment = StringFormatFlags.DirectionVertical
         End With
-        shh += hh
+        intButtonTop += intButtonHeight
     End Sub
     Public Sub CreateControlsCycloidalExpAnnotate()
         If Not colCycloidalExpAnnotate Is Nothing Then colCycloidalExpAnnotate.Clear()
