@@ -1675,9 +1675,9 @@ Public Property intPoints() As Int16
 			GetMajorCurve(720, True, 20.0 / 100)
 			' Stops one tooth short. The last trailing spline is added after the loop because it
 			' has nothing to join with.
-			For xx As Int16 = intNumberOfTeeth / 2 To intNumberOfTeeth / 2 + (intNumberOfTeeth - 2) / 4 - 1
-				Dim aP1() As Double = GetSplineTrailing(xx, 0.25)
-				Dim aP2() As Double = GetSplineLeading(xx + 1, 0.25)
+			For intTooth As Int16 = intNumberOfTeeth / 2 To intNumberOfTeeth / 2 + (intNumberOfTeeth - 2) / 4 - 1
+				Dim aP1() As Double = GetSplineTrailing(intTooth, 0.25)
+				Dim aP2() As Double = GetSplineLeading(intTooth + 1, 0.25)
 				JoinSplines(aP1, aP2)
 
 				colEntities.Add(New SplineCI)
@@ -1703,7 +1703,7 @@ Public Property intPoints() As Int16
 					Line1 = colEntities(colEntities.Count)
 					Line1.Xs = x
 					Line1.Ys = y
-					If xx = intNumberOfTeeth / 2 Then
+					If intTooth = intNumberOfTeeth / 2 Then
 						StartX = aP1(0)
 						StartY = aP1(1)
 						x = aP1(aP1.Length - 2)
@@ -1863,9 +1863,9 @@ Public Property intPoints() As Int16
 				Line1.Ys = y
 			End If
 
-			For xx As Int16 = ((intNumberOfTeeth + 1) / 2) To intNumberOfTeeth - 1
-				Dim aP1() As Double = GetSplineTrailing(xx, 0.25)
-				Dim aP2() As Double = GetSplineLeading(xx + 1, 0.25)
+			For intTooth As Int16 = ((intNumberOfTeeth + 1) / 2) To intNumberOfTeeth - 1
+				Dim aP1() As Double = GetSplineTrailing(intTooth, 0.25)
+				Dim aP2() As Double = GetSplineLeading(intTooth + 1, 0.25)
 
 				If aP1 IsNot Nothing And aP2 IsNot Nothing Then
 					JoinSplines(aP1, aP2)
@@ -1889,7 +1889,7 @@ Public Property intPoints() As Int16
 				If blnForDXF = False Then
 					' The last joined spline ends the chain, so the pending line is completed
 					' instead of starting a new one.
-					If xx = intNumberOfTeeth - 1 Then
+					If intTooth = intNumberOfTeeth - 1 Then
 						x = aP1(aP1.Length - 2)
 						y = aP1(aP1.Length - 1)
 						Line1 = colEntities(colEntities.Count - 1)
