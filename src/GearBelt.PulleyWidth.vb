@@ -236,16 +236,16 @@ Partial Public Class GearBelt
                     ' Rounding to three places lets a stored 15.9999 still match 16. A width of 20
                     ' falls to Case Else, which resets Belt_Width to 16mm.
                     Select Case Math.Round(dblBeltWidth, 3)
-                        Case Convert.ToDouble(Math.Round(16, 3))
+                        Case 16
                             pulleywidth = 21 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(25, 3))
+                        Case 25
                             pulleywidth = 30 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(32, 3))
+                        Case 32
                             pulleywidth = 37 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(50, 3))
+                        Case 50
                             pulleywidth = 55 / 25.4 * Inch
 
                         Case Else
@@ -266,16 +266,16 @@ Partial Public Class GearBelt
                     Dim pulleywidth As Double
 
                     Select Case Math.Round(dblBeltWidth, 3)
-                        Case Convert.ToDouble(Math.Round(32, 3))
+                        Case 32
                             pulleywidth = 38 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(50, 3))
+                        Case 50
                             pulleywidth = 56 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(75, 3))
+                        Case 75
                             pulleywidth = 81 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(100, 3))
+                        Case 100
                             pulleywidth = 106 / 25.4 * Inch
 
                         Case Else
@@ -353,13 +353,13 @@ Partial Public Class GearBelt
                     ' Belt_Width to 9mm.
                     Select Case Math.Round(dblBeltWidth, 3)
 
-                        Case Convert.ToDouble(Math.Round(9, 3))
+                        Case 9
                             pulleywidth = 9 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(15, 3))
+                        Case 15
                             pulleywidth = 15 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(25, 3))
+                        Case 25
                             pulleywidth = 25 / 25.4 * Inch
 
                         Case Else
@@ -382,16 +382,16 @@ Partial Public Class GearBelt
 
                     Select Case Math.Round(dblBeltWidth, 3)
 
-                        Case Convert.ToDouble(Math.Round(20, 3))
+                        Case 20
                             pulleywidth = 20 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(30, 3))
+                        Case 30
                             pulleywidth = 30 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(50, 3))
+                        Case 50
                             pulleywidth = 50 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(85, 3))
+                        Case 85
                             pulleywidth = 85 / 25.4 * Inch
 
                         Case Else
@@ -414,19 +414,19 @@ Partial Public Class GearBelt
 
                     Select Case Math.Round(dblBeltWidth, 3)
 
-                        Case Convert.ToDouble(Math.Round(40, 3))
+                        Case 40
                             pulleywidth = 40 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(55, 3))
+                        Case 55
                             pulleywidth = 55 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(85, 3))
+                        Case 85
                             pulleywidth = 85 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(115, 3))
+                        Case 115
                             pulleywidth = 115 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(170, 3))
+                        Case 170
                             pulleywidth = 170 / 25.4 * Inch
 
                         Case Else
@@ -451,19 +451,19 @@ Partial Public Class GearBelt
 
                         ' For this pitch the pulley is wider than the belt. A 115mm belt gives 120
                         ' / 25.4 = 4.724 before scaling.
-                        Case Convert.ToDouble(Math.Round(115, 3))
+                        Case 115
                             pulleywidth = 120 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(170, 3))
+                        Case 170
                             pulleywidth = 175 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(230, 3))
+                        Case 230
                             pulleywidth = 235 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(290, 3))
+                        Case 290
                             pulleywidth = 300 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(340, 3))
+                        Case 340
                             pulleywidth = 350 / 25.4 * Inch
 
                         Case Else
@@ -488,16 +488,16 @@ Partial Public Class GearBelt
                     ' anything else resets to 12mm.
                     Select Case Math.Round(dblBeltWidth, 3)
 
-                        Case Convert.ToDouble(Math.Round(12, 3))
+                        Case 12
                             pulleywidth = 12 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(21, 3))
+                        Case 21
                             pulleywidth = 21 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(36, 3))
+                        Case 36
                             pulleywidth = 36 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(62, 3))
+                        Case 62
                             pulleywidth = 62 / 25.4 * Inch
 
                         Case Else
@@ -520,19 +520,19 @@ Partial Public Class GearBelt
 
                     Select Case Math.Round(dblBeltWidth, 3)
 
-                        Case Convert.ToDouble(Math.Round(20, 3))
+                        Case 20
                             pulleywidth = 20 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(37, 3))
+                        Case 37
                             pulleywidth = 37 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(68, 3))
+                        Case 68
                             pulleywidth = 68 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(90, 3))
+                        Case 90
                             pulleywidth = 90 / 25.4 * Inch
 
-                        Case Convert.ToDouble(Math.Round(125, 3))
+                        Case 125
                             pulleywidth = 125 / 25.4 * Inch
 
                         Case Else
