@@ -15,10 +15,10 @@ Partial Module Formulas
         Dim A As Double, B As Double
         Dim i As Double, K As Double, x As Integer
         Dim StartK As Double
-        ' PA is in degrees, and 0.017453292519943295 is PI/180. The value held here is twice the
+        ' PA is in degrees, and PIOVER180 is PI/180. The value held here is twice the
         ' involute of PA. For example, PA = 20 gives tan(0.349066) - 0.349066 = 0.014904, so InvPA
         ' = 0.029808.
-        InvPA = (Tan(PA * 0.017453292519943295) - PA * 0.017453292519943295) * 2    'Double Inv PA
+        InvPA = (Tan(PA * PIOVER180) - PA * PIOVER180) * 2    'Double Inv PA
         ' Any helix angle below 0.0001 counts as spur. Helical input never reaches the search.
         If dblHelicalAngle < 0.0001 Then 'Spur Gear
             If blnExternal Then
@@ -45,7 +45,7 @@ Partial Module Formulas
                             ' Span = base radius * (K / B + 2 * PI * x / Teeth + 2 inv PA).
                             ' Example: PitchDiameter 40, Teeth 20, PA 20, BetweenTeeth 3, K = PI
                             ' gives 18.7939 * (0.15708 + 0.62832 + 0.02981) = 15.3209.
-                            SpanMeasurement = B * Cos(PA * 0.017453292519943295) * ((K / B) + (2 * PI * x / Teeth) + InvPA)
+                            SpanMeasurement = B * Cos(PA * PIOVER180) * ((K / B) + (2 * PI * x / Teeth) + InvPA)
                         Catch ex As Exception
                             ' -99 is the same value returned for helical gears, so callers cannot
                             ' tell the two cases apart by the result.
@@ -75,7 +75,7 @@ Partial Module Formulas
                 Do Until i < 0.0000001
                     For K = StartK To dblMaxTT Step i
                         Try
-                            SpanMeasurement = B * Cos(PA * 0.017453292519943295) * ((K / B) + (2 * PI * x / Teeth) + InvPA)
+                            SpanMeasurement = B * Cos(PA * PIOVER180) * ((K / B) + (2 * PI * x / Teeth) + InvPA)
                         Catch ex As Exception
                         End Try
                         If SpanMeasurement > InputMeasurement Then
@@ -107,7 +107,7 @@ Partial Module Formulas
         Dim A As Double, B As Double
         ' PA is in degrees. This is twice the involute of PA, computed exactly as in
         ' GetToothThicknessBySpan, so the two functions stay inverse to each other.
-        Dim InvPA As Double = (Tan(PA * 0.017453292519943295) - PA * 0.017453292519943295) * 2
+        Dim InvPA As Double = (Tan(PA * PIOVER180) - PA * PIOVER180) * 2
         Dim T As Double, NT As Double
         If dblHelicalAngle < 0.0001 Then 'Spur
             If blnExternal Then
@@ -118,7 +118,7 @@ Partial Module Formulas
                 ' If the formula raises an error, SpanMeasurement keeps its initial 0 and that 0
                 ' is returned.
                 On Error Resume Next
-                SpanMeasurement = B * Cos(PA * 0.017453292519943295) * ((ToothThickness / B) + (2 * PI * N / NT) + InvPA)
+                SpanMeasurement = B * Cos(PA * PIOVER180) * ((ToothThickness / B) + (2 * PI * N / NT) + InvPA)
                 ' This turns normal error handling back on before returning.
                 On Error GoTo 0
                 Return SpanMeasurement
@@ -128,7 +128,7 @@ Partial Module Formulas
                 NT = Teeth
                 B = PitchDiameter / 2
                 On Error Resume Next
-                SpanMeasurement = B * Cos(PA * 0.017453292519943295) * ((ToothThickness / B) + (2 * PI * N / NT) + InvPA)
+                SpanMeasurement = B * Cos(PA * PIOVER180) * ((ToothThickness / B) + (2 * PI * N / NT) + InvPA)
                 On Error GoTo 0
                 Return SpanMeasurement
             End If

@@ -53,8 +53,8 @@ Partial Friend Module Formulas
         dblBaseDia = S.dblBaseDiameter * (1 + sngShrinkage)
         ' Shrinkage scales the cosine, not the angle, so the pressure angle drops. E.g. 20° at
         ' 0.02 gives cos 0.9585, about 16.6°.
-        dblPressureAngleRad = Cos(S.dblPressureAngle * 0.017453292519943295) * (1 + sngShrinkage)
-        dblPressureAngle = ArcCos(dblPressureAngleRad) / 0.017453292519943295
+        dblPressureAngleRad = Cos(S.dblPressureAngle * PIOVER180) * (1 + sngShrinkage)
+        dblPressureAngle = ArcCos(dblPressureAngleRad) / PIOVER180
         dblRootRadius = S.dblFilletRadius * (1 - sngShrinkage)
         dblDedendum = S.dblDedendum * (1 + sngShrinkage)
         If TypeOf S Is SplineInternal Then
@@ -116,7 +116,7 @@ Partial Friend Module Formulas
 
         Dim hob_protux2 As Double = 0
         If TypeOf S Is Spur Then
-            hob_protux2 = (S.dblHobProtuberance * 2) / Cos(S.dblpressureangle * 0.017453292519943295)
+            hob_protux2 = (S.dblHobProtuberance * 2) / Cos(S.dblpressureangle * PIOVER180)
         End If
         If TypeOf S Is SplineInternal Then
             ' Spline space widths are used as given, with no shrinkage, protuberance or drop.
@@ -172,7 +172,7 @@ Partial Friend Module Formulas
         ' This is rp·sin(pressure angle), the tangent length from the base circle to the pitch
         ' point. At 154 it becomes that roll angle in degrees, e.g. PA 20° and PD 2 give 0.342 and
         ' 20.86°.
-        dblToothHalf = (Sin(dblPressureAngle * 0.017453292519943295) * dblPitchDia) * 0.5
+        dblToothHalf = (Sin(dblPressureAngle * PIOVER180) * dblPitchDia) * 0.5
         ' A zero base diameter returns here with Pass already True and intStep and Involute
         ' untouched.
         If dblBaseDia = 0 Then Exit Sub
@@ -237,14 +237,14 @@ Partial Friend Module Formulas
             ' angle. E.g. Dt 2.2 and Db 1.879 give a tangent length of 0.572, which is 34.9°. The
             ' tip diameter must not be below the base diameter.
             dblRadians2 = Atan(Sqrt(((dblTipDiameter ^ 2) - (dblBaseDia ^ 2))) / dblBaseDia)
-            dblRadians2 /= 0.017453292519943295
-            dblToothHalf = (Sin(dblRadians2 * 0.017453292519943295) * dblTipDiameter) / 2.0
+            dblRadians2 /= PIOVER180
+            dblToothHalf = (Sin(dblRadians2 * PIOVER180) * dblTipDiameter) / 2.0
             dblA2 = ((dblToothHalf / (Math.PI * dblBaseDia)) * 360.0)
             dblAngReduction = dblA2
         Else
             dblRadians2 = Atan(Sqrt(((dblTipDiameter ^ 2) - (dblBaseDia ^ 2))) / dblBaseDia)
-            dblRadians2 /= 0.017453292519943295
-            dblToothHalf = (Sin(dblRadians2 * 0.017453292519943295) * dblTipDiameter) / 2.0
+            dblRadians2 /= PIOVER180
+            dblToothHalf = (Sin(dblRadians2 * PIOVER180) * dblTipDiameter) / 2.0
             dblA2 = ((dblToothHalf / (Math.PI * dblBaseDia)) * 360.0)
             dblAngReduction = dblA2
         End If
@@ -310,7 +310,7 @@ Partial Friend Module Formulas
             Involute(intStep, 1) = ((Math.PI * dblBaseDia) * ii / 360.0)
             ' Column 2 is the roll angle less dblCurAngle, in radians, so the whole flank is
             ' turned by dblCurAngle.
-            Involute(intStep, 2) = (ii - dblCurAngle) * 0.017453292519943295
+            Involute(intStep, 2) = (ii - dblCurAngle) * PIOVER180
             intStep = intStep + 1
         Next
 
@@ -356,7 +356,7 @@ Partial Friend Module Formulas
         End If
 
 
-        halfp = (Sin(dblPressureAngle * 0.017453292519943295) * dblPitchDiameter) * 0.5
+        halfp = (Sin(dblPressureAngle * PIOVER180) * dblPitchDiameter) * 0.5
         dblRadians = (halfp / (Math.PI * dblBaseCircleDiameter)) * 360.0
 
         Select Case True
@@ -384,8 +384,8 @@ Partial Friend Module Formulas
 
         ' gap is still 0 here, so ang_tooth_pr is 0. gap is reused later as a tangent length and
         ' then as a radial distance.
-        ang_tooth_pr = Atan(gap / 1 / dblPitchDiameter) / 0.017453292519943295
-        ang_crv_ax2 = Atan(tooth_half / dblPitchDiameter) / 0.017453292519943295
+        ang_tooth_pr = Atan(gap / 1 / dblPitchDiameter) / PIOVER180
+        ang_crv_ax2 = Atan(tooth_half / dblPitchDiameter) / PIOVER180
         ang_tooth_ax = ang_tooth_ax - ang_tooth_pr - ang_crv_ax2
 
         If dblBaseCircleDiameter > (dblPitchDiameter - (2 * (dblDedendum - dblFilletRadius))) Then
@@ -428,18 +428,18 @@ Partial Friend Module Formulas
 
         End If
 
-        If TypeOf S Is Spur Then ang_pr_ax = Atan(Sqrt((Involute_Tip + 0.0 * S.Inch) ^ 2 - dblBaseCircleDiameter ^ 2) / dblBaseCircleDiameter) / 0.017453292519943295
-        dblRadians3 = Sin(ang_pr_ax * 0.017453292519943295) * Involute_Tip / 2
+        If TypeOf S Is Spur Then ang_pr_ax = Atan(Sqrt((Involute_Tip + 0.0 * S.Inch) ^ 2 - dblBaseCircleDiameter ^ 2) / dblBaseCircleDiameter) / PIOVER180
+        dblRadians3 = Sin(ang_pr_ax * PIOVER180) * Involute_Tip / 2
         dblRadians3 = (dblRadians3 / (Math.PI * dblBaseCircleDiameter)) * 360
         ang_tip = dblRadians3
         ' cosp is a diameter one normal module, 1/inchdp in Inch units, below the tip. Above it,
         ' 405-414 offset the flank by PGT_Clearance.
         cosp = Involute_Tip - ((1.0 / inchdp) * S.Inch)
         Try
-            ang_pr_ax = Atan(Sqrt(cosp ^ 2 - dblBaseCircleDiameter ^ 2) / dblBaseCircleDiameter) / 0.017453292519943295
+            ang_pr_ax = Atan(Sqrt(cosp ^ 2 - dblBaseCircleDiameter ^ 2) / dblBaseCircleDiameter) / PIOVER180
         Catch ex As Exception
         End Try
-        dblRadians2 = Sin(ang_pr_ax * 0.017453292519943295) * cosp / 2
+        dblRadians2 = Sin(ang_pr_ax * PIOVER180) * cosp / 2
         dblRadians2 = (dblRadians2 / (Math.PI * dblBaseCircleDiameter)) * 360
         crang2 = dblRadians2
         intStep = 1
@@ -449,7 +449,7 @@ Partial Friend Module Formulas
                 If S.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
                     For n_ang = ang_base To ang_tip Step 0.5
                         Involute(intStep, 1) = (Math.PI * dblBaseCircleDiameter * n_ang / 360.0)
-                        Involute(intStep, 2) = (n_ang - ang_tooth_ax) * 0.017453292519943295
+                        Involute(intStep, 2) = (n_ang - ang_tooth_ax) * PIOVER180
                         intStep = intStep + 1
                     Next
                 Else ' External
@@ -458,7 +458,7 @@ Partial Friend Module Formulas
                     For n_ang = ang_base To crang2
                         If n_ang > crang2 - 1 Then n_ang = crang2
                         Involute(intStep, 1) = (Math.PI * dblBaseCircleDiameter * n_ang / 360.0)
-                        Involute(intStep, 2) = (n_ang - ang_tooth_ax) * 0.017453292519943295
+                        Involute(intStep, 2) = (n_ang - ang_tooth_ax) * PIOVER180
                         intStep = intStep + 1
                     Next
                     For n_ang = crang2 To ang_tip Step 0.5
@@ -470,7 +470,7 @@ Partial Friend Module Formulas
                         ' Converts the arc length from PGT_Clearance into degrees at radius n_rb.
                         ang_tooth_pr = temp_var / (n_rb * 2 * Math.PI) * 360
                         Involute(intStep, 1) = (Math.PI * dblBaseCircleDiameter * n_ang / 360.0)
-                        Involute(intStep, 2) = (n_ang - ang_tooth_ax + ang_tooth_pr) * 0.017453292519943295
+                        Involute(intStep, 2) = (n_ang - ang_tooth_ax + ang_tooth_pr) * PIOVER180
                         intStep = intStep + 1
                     Next
                 End If
@@ -479,13 +479,13 @@ Partial Friend Module Formulas
                 For n_ang = ang_base To crang2
                     If n_ang > crang2 - 1 Then n_ang = crang2
                     Involute(intStep, 1) = (Math.PI * dblBaseCircleDiameter * n_ang / 360.0)
-                    Involute(intStep, 2) = (n_ang - ang_tooth_ax) * 0.017453292519943295
+                    Involute(intStep, 2) = (n_ang - ang_tooth_ax) * PIOVER180
                     intStep = intStep + 1
                 Next
                 For n_ang = ang_base To ang_tip Step 0.5
                     If n_ang > ang_tip - 1 Then n_ang = ang_tip
                     Involute(intStep, 1) = (Math.PI * dblBaseCircleDiameter * n_ang / 360.0)
-                    Involute(intStep, 2) = (n_ang - ang_tooth_ax) * 0.017453292519943295
+                    Involute(intStep, 2) = (n_ang - ang_tooth_ax) * PIOVER180
                     intStep = intStep + 1
                 Next
         End Select

@@ -63,7 +63,7 @@ Partial Friend Module Formulas
         ' This is the tangent length at the pitch circle, and InvolutePitch is its roll angle in
         ' degrees. Example: pitch diameter 2, 20° and base diameter 1.879 give rb1 0.342 and
         ' InvolutePitch about 20.86°, which is tan 20° in degrees.
-        rb1 = Sin(PressureAngle * 0.017453292519943295) * Rr * 0.5
+        rb1 = Sin(PressureAngle * PIOVER180) * Rr * 0.5
         InvolutePitch = rb1 / (PI * BaseDiameter) * (360)
         ' This is a length, not an angle: the space width (circular pitch less tooth thickness)
         ' plus twice dblDrop. The Select below picks the thickness by material condition, and any
@@ -87,7 +87,7 @@ Partial Friend Module Formulas
         AngleWithMovement = -AngleWithMovement
 
         'Subtract root moment for Internal gears
-        RootMoveAngle = System.Math.Atan(RootMovement / Rr) / 0.017453292519943295
+        RootMoveAngle = System.Math.Atan(RootMovement / Rr) / PIOVER180
         AngleWithMovement = AngleWithMovement - RootMoveAngle
 
         ' If the base circle lies outside Rr - 2 * (Dedendum - FilletRadius), the flank starts on
@@ -102,9 +102,9 @@ Partial Friend Module Formulas
             BaseCircleCenterDistanceRoot = RootInvoluteAngle / (BaseDiameter * PI) * (360)
         End If
 
-        Alpha = Atan((Math.Sqrt(Pow(AlphaTotal, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / 0.017453292519943295 'Pressure Angle at the Tip of the gear
+        Alpha = Atan((Math.Sqrt(Pow(AlphaTotal, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / PIOVER180 'Pressure Angle at the Tip of the gear
 
-        InvoluteAtDiameter = Sin(Alpha * 0.017453292519943295) * AlphaTotal / 2 'Involute Radius
+        InvoluteAtDiameter = Sin(Alpha * PIOVER180) * AlphaTotal / 2 'Involute Radius
         ' Converts a tangent length to a roll angle in degrees: length divided by base
         ' circumference, times 360. Example: 0.5 on base diameter 2 gives 28.65°.
         Beta = InvoluteAtDiameter / (PI * BaseDiameter) * (360) 'Involute Total Angle
@@ -128,10 +128,10 @@ Partial Friend Module Formulas
         CircleTipEnd = Vy * 2
 
         On Error Resume Next
-        Alpha = Atan((Math.Sqrt((Pow(CircleTipEnd, 2) - Pow(BaseDiameter, 2))) / BaseDiameter)) / 0.017453292519943295 'Pressure Angle at the Tip of the gear
+        Alpha = Atan((Math.Sqrt((Pow(CircleTipEnd, 2) - Pow(BaseDiameter, 2))) / BaseDiameter)) / PIOVER180 'Pressure Angle at the Tip of the gear
         On Error GoTo 0
 
-        InvoluteAtDiameter = Sin(Alpha * 0.017453292519943295) * CircleTipEnd / 2 'Involute Radius
+        InvoluteAtDiameter = Sin(Alpha * PIOVER180) * CircleTipEnd / 2 'Involute Radius
         Beta = InvoluteAtDiameter / (PI * BaseDiameter) * (360) 'Involute Total Angle
         InvoluteAtDiameterTip = Beta
 
@@ -155,12 +155,12 @@ Partial Friend Module Formulas
 
             Involute(intStep, 1) = PI * BaseDiameter * InvoluteDifference / 360
 
-            Involute(intStep, 2) = (InvoluteDifference - AngleWithMovement) * 0.017453292519943295
+            Involute(intStep, 2) = (InvoluteDifference - AngleWithMovement) * PIOVER180
             intStep = intStep + 1
         Next InvoluteDifference
 
         'Find the angle of the tip relief
-        CircleTipEnd = 90 * 0.017453292519943295 - theta1Tip
+        CircleTipEnd = 90 * PIOVER180 - theta1Tip
 
         Dim XSpot As Short
         XSpot = intStep - 1
@@ -256,7 +256,7 @@ Partial Friend Module Formulas
         AlphaTotal = Addendum * 2 + Rr - (S.dblToothTipRadius * 2.0#)
         If dblTipDiameter < AlphaTotal Then AlphaTotal = dblTipDiameter
 
-        rb1 = Sin(PressureAngle * 0.017453292519943295) * Rr * 0.5
+        rb1 = Sin(PressureAngle * PIOVER180) * Rr * 0.5
         InvolutePitch = rb1 / (PI * BaseDiameter) * (360)
         ZeroBacklashContactAngle = ((S.dblCirclePitch - S.dblToothThickness) + (dblDrop * 2))
 
@@ -268,7 +268,7 @@ Partial Friend Module Formulas
         AngleWithMovement = -AngleWithMovement
 
         'Subtract root moment for Internal gears
-        RootMoveAngle = System.Math.Atan(RootMovement / Rr) / 0.017453292519943295
+        RootMoveAngle = System.Math.Atan(RootMovement / Rr) / PIOVER180
         AngleWithMovement = AngleWithMovement - RootMoveAngle
 
         If BaseDiameter > Rr - (2 * (Dedendum - FilletRadius)) Then
@@ -279,9 +279,9 @@ Partial Friend Module Formulas
             BaseCircleCenterDistanceRoot = RootInvoluteAngle / (BaseDiameter * PI) * (360)
         End If
 
-        Alpha = Atan((Math.Sqrt(Pow(AlphaTotal, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / 0.017453292519943295 'Pressure Angle at the Tip of the gear
+        Alpha = Atan((Math.Sqrt(Pow(AlphaTotal, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / PIOVER180 'Pressure Angle at the Tip of the gear
 
-        InvoluteAtDiameter = Sin(Alpha * 0.017453292519943295) * AlphaTotal / 2 'Involute Radius
+        InvoluteAtDiameter = Sin(Alpha * PIOVER180) * AlphaTotal / 2 'Involute Radius
         Beta = InvoluteAtDiameter / (PI * BaseDiameter) * (360) 'Involute Total Angle
 
         InvoluteAtDiameterTip = Beta
@@ -301,10 +301,10 @@ Partial Friend Module Formulas
         CircleTipEnd = Vy * 2
 
         On Error Resume Next
-        Alpha = Atan((Math.Sqrt((Pow(CircleTipEnd, 2) - Pow(BaseDiameter, 2))) / BaseDiameter)) / 0.017453292519943295 'Pressure Angle at the Tip of the gear
+        Alpha = Atan((Math.Sqrt((Pow(CircleTipEnd, 2) - Pow(BaseDiameter, 2))) / BaseDiameter)) / PIOVER180 'Pressure Angle at the Tip of the gear
         On Error GoTo 0
 
-        InvoluteAtDiameter = Sin(Alpha * 0.017453292519943295) * CircleTipEnd / 2 'Involute Radius
+        InvoluteAtDiameter = Sin(Alpha * PIOVER180) * CircleTipEnd / 2 'Involute Radius
         Beta = InvoluteAtDiameter / (PI * BaseDiameter) * (360) 'Involute Total Angle
         InvoluteAtDiameterTip = Beta
 
@@ -315,12 +315,12 @@ Partial Friend Module Formulas
         For InvoluteDifference = BaseCircleCenterDistanceRoot To InvoluteAtDiameterTip + 0.0001 Step Beta
             If InvoluteDifference > InvoluteAtDiameterTip - Beta Then InvoluteDifference = InvoluteAtDiameterTip
             Involute(intStep, 1) = PI * BaseDiameter * InvoluteDifference / 360
-            Involute(intStep, 2) = (InvoluteDifference - AngleWithMovement) * 0.017453292519943295
+            Involute(intStep, 2) = (InvoluteDifference - AngleWithMovement) * PIOVER180
             intStep = intStep + 1
         Next InvoluteDifference
 
         'Find the angle of the tip relief
-        CircleTipEnd = 90 * 0.017453292519943295 - theta1Tip
+        CircleTipEnd = 90 * PIOVER180 - theta1Tip
 
         Dim XSpot As Short
         XSpot = intStep - 1
@@ -401,7 +401,7 @@ Partial Friend Module Formulas
             If dblTipDiameter < AlphaTotal Then AlphaTotal = dblTipDiameter
         End If
 
-        rb1 = Sin(PressureAngle * 0.017453292519943295) * Rr * 0.5
+        rb1 = Sin(PressureAngle * PIOVER180) * Rr * 0.5
         InvolutePitch = rb1 / (PI * BaseDiameter) * (360)
         ZeroBacklashContactAngle = ((S.dblCirclePitch - S.dblToothThickness) + (dblDrop * 2))
         Select Case myMaterialCondition
@@ -431,7 +431,7 @@ Partial Friend Module Formulas
         End Select
 
         'Subtract root moment for Internal gears
-        RootMoveAngle = Atan(Delta / Rr) / 0.017453292519943295
+        RootMoveAngle = Atan(Delta / Rr) / PIOVER180
         CircleTipCheck = CircleTipCheck - RootMoveAngle
 
         If BaseDiameter > Rr - (2 * (Dedendum - FilletRadius)) Then
@@ -460,8 +460,8 @@ Partial Friend Module Formulas
         Dim ModificationStartAngle, InvoluteStep As Double
         Dim DeepClearanceLength, DeepClearanceTip, RootRadiusTip As Double
 
-        Alpha = Atan((Math.Sqrt(Pow(AlphaTotal, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / 0.017453292519943295 'Pressure Angle at the Tip of the gear
-        InvoluteAtDiameter = Sin(Alpha * 0.017453292519943295) * AlphaTotal / 2 'Involute Radius
+        Alpha = Atan((Math.Sqrt(Pow(AlphaTotal, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / PIOVER180 'Pressure Angle at the Tip of the gear
+        InvoluteAtDiameter = Sin(Alpha * PIOVER180) * AlphaTotal / 2 'Involute Radius
         Beta = InvoluteAtDiameter / (PI * BaseDiameter) * (360) 'Involute Total Angle
 
         InvoluteAtDiameterTip = Beta
@@ -472,10 +472,10 @@ Partial Friend Module Formulas
         ' Computes the roll angle at the relief start diameter. Example: major diameter 2.2 and
         ' relief length 0.03 put the start at 2.14.
         On Error Resume Next
-        Alpha = Atan((Math.Sqrt(Pow(dblModificationDiameterTip, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / 0.017453292519943295 'Pressure Angle at the start of the tip relief
+        Alpha = Atan((Math.Sqrt(Pow(dblModificationDiameterTip, 2) - Pow(BaseDiameter, 2))) / BaseDiameter) / PIOVER180 'Pressure Angle at the start of the tip relief
         On Error GoTo 0
 
-        InvoluteAtDiameter = Sin(Alpha * 0.017453292519943295) * dblModificationDiameterTip / 2 'Involute Radius
+        InvoluteAtDiameter = Sin(Alpha * PIOVER180) * dblModificationDiameterTip / 2 'Involute Radius
         Beta = InvoluteAtDiameter / (PI * BaseDiameter) * (360) 'Involute Total Angle
 
         ModificationStartAngle = Beta 'involute Total angle
@@ -490,7 +490,7 @@ Partial Friend Module Formulas
         For InvoluteDifference = BaseCircleCenterDistanceRoot To ModificationStartAngle Step InvoluteStep
             If InvoluteDifference > ModificationStartAngle - InvoluteStep Then InvoluteDifference = ModificationStartAngle
             Involute(intStep, 1) = PI * BaseDiameter * InvoluteDifference / 360
-            Involute(intStep, 2) = (InvoluteDifference - CircleTipCheck) * 0.017453292519943295
+            Involute(intStep, 2) = (InvoluteDifference - CircleTipCheck) * PIOVER180
             intStep = intStep + 1
 
         Next InvoluteDifference
@@ -527,7 +527,7 @@ Partial Friend Module Formulas
             ' 0.001 at radius 1 is about 0.0573°.
             RootRadiusTip = DeepClearanceTip / (InvolutePitchTip * 2 * PI) * 360
             Involute(intStep, 1) = PI * BaseDiameter * InvoluteDifference / 360
-            Involute(intStep, 2) = (InvoluteDifference - CircleTipCheck + RootRadiusTip) * 0.017453292519943295
+            Involute(intStep, 2) = (InvoluteDifference - CircleTipCheck + RootRadiusTip) * PIOVER180
             intStep = intStep + 1
         Next InvoluteDifference
 
@@ -546,7 +546,7 @@ Partial Friend Module Formulas
         Do
             StartIterations = H
             For i = StartIterations To 10 Step Iterations
-                If ((Math.Sin(i * 0.017453292519943295) * Radius) * 2) > (Addendum1 / Math.Cos((i + PA) * 0.017453292519943295)) Then
+                If ((Math.Sin(i * PIOVER180) * Radius) * 2) > (Addendum1 / Math.Cos((i + PA) * PIOVER180)) Then
                     Iteration = i
                     ' Setting i past the end bound ends the For at the first hit.
                     i = 100
@@ -555,7 +555,7 @@ Partial Friend Module Formulas
             H = Iteration - Iterations
             Iterations = Iterations / 10
         Loop Until Iterations < 0.0000001
-        PGT_Clearance = Math.Tan((Iteration + PA) * 0.017453292519943295) * Addendum1 - Math.Tan(PA * 0.017453292519943295) * Addendum1
+        PGT_Clearance = Math.Tan((Iteration + PA) * PIOVER180) * Addendum1 - Math.Tan(PA * PIOVER180) * Addendum1
     End Function
     Public Function Parabolic_Clearance(ByVal FocalLength As Double, ByVal X As Double) As Double
         If X <= 0 Then
@@ -690,8 +690,8 @@ Partial Friend Module Formulas
                 dx = FilletCenterX + PitchDiameter * PI * (x / 360)
                 ' dy must use the unrotated dx, so it is computed before dx is overwritten.
                 ' Together the two lines rotate (dx, y) by an angle that depends on x.
-                dy = y * Sin(x * 0.017453292519943295) - dx * Cos(x * 0.017453292519943295)
-                dx = dx * Sin(x * 0.017453292519943295) + y * Cos(x * 0.017453292519943295)
+                dy = y * Sin(x * PIOVER180) - dx * Cos(x * PIOVER180)
+                dx = dx * Sin(x * PIOVER180) + y * Cos(x * PIOVER180)
                 dblTrochoid(NumberOfPoints, 1) = -dy
                 dblTrochoid(NumberOfPoints, 2) = dx
                 NumberOfPoints = NumberOfPoints + 1

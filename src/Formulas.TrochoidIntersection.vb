@@ -62,8 +62,8 @@ Partial Module Formulas
                 If AverageAlpha > 170 And AverageAlpha < 190 Then AverageAlpha = AverageAlpha - 180
 
                 'Used to be z-1 until 11/21/2005
-                X = dblTrochoid(Z - 2, 1) + (System.Math.Cos((AverageAlpha - 90) * 0.017453292519943295)) * FilletRadius
-                Y = dblTrochoid(Z - 2, 2) + (System.Math.Sin((AverageAlpha - 90) * 0.017453292519943295)) * FilletRadius
+                X = dblTrochoid(Z - 2, 1) + (System.Math.Cos((AverageAlpha - 90) * PIOVER180)) * FilletRadius
+                Y = dblTrochoid(Z - 2, 2) + (System.Math.Sin((AverageAlpha - 90) * PIOVER180)) * FilletRadius
                 Distance = System.Math.Sqrt((System.Math.Abs(X) - System.Math.Abs(dblTrochoid(intLoopEnd - 1, 3))) ^ 2 + (System.Math.Abs(Y) - System.Math.Abs(dblTrochoid(intLoopEnd - 1, 4))) ^ 2)
 
                 ' Only points with positive X are kept. They are mirrored to -X, and the output
@@ -100,7 +100,7 @@ Partial Module Formulas
         ' (0,0)->(-1,1) gives 135, and (0,0)->(1,-1) gives -45.
         If x <> 0 And y <> 0 Then
 
-            alpha = System.Math.Atan(y / x) / 0.017453292519943295
+            alpha = System.Math.Atan(y / x) / PIOVER180
 
             If x > 0 And y > 0 Then
                 CalculateLineAngle = alpha
@@ -142,8 +142,8 @@ Partial Module Formulas
         X = SpaceWidth / 2
         ' Example: PA 20 and FilletRadius 0.1 give a = 0.1064. A dedendum of 1.25 gives b = 1.15 *
         ' 0.364 = 0.4186.
-        a = FilletRadius / System.Math.Cos(PA * 0.017453292519943295)
-        b = (Dedendum - FilletRadius) * System.Math.Tan(PA * 0.017453292519943295)
+        a = FilletRadius / System.Math.Cos(PA * PIOVER180)
+        b = (Dedendum - FilletRadius) * System.Math.Tan(PA * PIOVER180)
         'the hard part
         X = X - a - b
 
@@ -159,12 +159,12 @@ Partial Module Formulas
 
         ' Example: PA 20, N 20, dedendum coefficient 1.25 and fillet coefficient 0.3 give x =
         ' 0.36397 - 0.2 * 1.63757 = 0.03646.
-        x = System.Math.Tan(PA * 0.017453292519943295) - 4 / N * ((b - rc) / System.Math.Sin(2 * PA * 0.017453292519943295) + rc / (2 * System.Math.Cos(PA * 0.017453292519943295)))
+        x = System.Math.Tan(PA * PIOVER180) - 4 / N * ((b - rc) / System.Math.Sin(2 * PA * PIOVER180) + rc / (2 * System.Math.Cos(PA * PIOVER180)))
         x = System.Math.Atan(x)
 
         ' This is the base diameter divided by cos(x). With the numbers above and P = 1, 18.794 /
         ' 0.99934 gives 18.806 before the Inch factor.
-        GetTIF = N * System.Math.Cos(PA * 0.017453292519943295) / (P * System.Math.Cos(x)) * Inch
+        GetTIF = N * System.Math.Cos(PA * PIOVER180) / (P * System.Math.Cos(x)) * Inch
 
     End Function
 
@@ -571,7 +571,7 @@ Partial Module Formulas
 
         LowestBestLiveCP = 0.0
 
-        alpha = myParent.dblPressureAngle * 0.017453292519943295
+        alpha = myParent.dblPressureAngle * PIOVER180
         DiametralPitch = myParent.dblDiametralPitch
         CP_Increment = G.dblCirclePitch * 0.01
         InvolutePhi = System.Math.Tan(alpha) - alpha                '5.19.2004
@@ -590,7 +590,7 @@ Partial Module Formulas
                     ' (N1 + N2) / (2 * DiametralPitch) is the sum of both pitch radii.
                     BaseRadius = (myParent.intNumberOfTeeth + G.intNumberOfTeeth) / (2 * DiametralPitch)
                     InvolutePhi2 = Involute(RollAngle)
-                    ReturnValue = System.Math.Cos(myParent.dblPressureAngle * 0.017453292519943295) / System.Math.Cos(InvolutePhi2) * BaseRadius * G.Inch
+                    ReturnValue = System.Math.Cos(myParent.dblPressureAngle * PIOVER180) / System.Math.Cos(InvolutePhi2) * BaseRadius * G.Inch
                     If ReturnValue > Dist Then
                         BestLiveCP = CP
                         CP = G.dblCirclePitch * 2
@@ -639,18 +639,18 @@ Partial Module Formulas
         ' addendum modification. Worm gears use the wheel's modification.
         If TypeOf S Is WormGearSet Then
             With CType(S, WormGearSet)
-                d = System.Math.Tan(.dblPressureAngle * 0.017453292519943295) - 4 / .intNumberOfTeeth * ((.dblAddendumCoef + .dblClearanceCoef - .dblAddModCoef_Wheel - C) / System.Math.Sin(2 * .dblPressureAngle * 0.017453292519943295) + C / (2 * System.Math.Cos(.dblPressureAngle * 0.017453292519943295)))
+                d = System.Math.Tan(.dblPressureAngle * PIOVER180) - 4 / .intNumberOfTeeth * ((.dblAddendumCoef + .dblClearanceCoef - .dblAddModCoef_Wheel - C) / System.Math.Sin(2 * .dblPressureAngle * PIOVER180) + C / (2 * System.Math.Cos(.dblPressureAngle * PIOVER180)))
             End With
         ElseIf TypeOf S Is Spur Then
             With CType(S, Spur)
                 If .External_Internal_Rack = Spur.ExternalInternalRack.External Then
-                    d = System.Math.Tan(S.dblPressureAngle * 0.017453292519943295) - 4 / .intNumberOfTeeth * ((.dblAddendumCoef + .dblClearanceCoef - .dblAddModCoef - C) / System.Math.Sin(2 * .dblPressureAngle * 0.017453292519943295) + C / (2 * System.Math.Cos(.dblPressureAngle * 0.017453292519943295)))
+                    d = System.Math.Tan(S.dblPressureAngle * PIOVER180) - 4 / .intNumberOfTeeth * ((.dblAddendumCoef + .dblClearanceCoef - .dblAddModCoef - C) / System.Math.Sin(2 * .dblPressureAngle * PIOVER180) + C / (2 * System.Math.Cos(.dblPressureAngle * PIOVER180)))
                 ElseIf .External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
                     Dim R As Double
                     ' Internal gears use a separate estimate and return early. Racks return 0.
                     R = dblRollAngle(.dblMajorDiameter / 2 - .dblFilletRadius, .dblBaseDiameter)
 
-                    d = .dblMajorDiameter - (.dblFilletRadius - .dblFilletRadius * System.Math.Tan(R * 0.017453292519943295 / 1.5)) * 2
+                    d = .dblMajorDiameter - (.dblFilletRadius - .dblFilletRadius * System.Math.Tan(R * PIOVER180 / 1.5)) * 2
                     GetTrueInvoluteFormDiameter = d
                     Exit Function
                 Else
@@ -661,16 +661,16 @@ Partial Module Formulas
 
         ElseIf TypeOf S Is SplineExternal Then
             With CType(S, SplineExternal)
-                d = System.Math.Tan(.dblPressureAngle * 0.017453292519943295) - 4 / .intNumberOfTeeth * ((.dblAddendumCoef + .dblClearanceCoef - .dblAddModCoef - C) / System.Math.Sin(2 * .dblPressureAngle * 0.017453292519943295) + C / (2 * System.Math.Cos(.dblPressureAngle * 0.017453292519943295)))
+                d = System.Math.Tan(.dblPressureAngle * PIOVER180) - 4 / .intNumberOfTeeth * ((.dblAddendumCoef + .dblClearanceCoef - .dblAddModCoef - C) / System.Math.Sin(2 * .dblPressureAngle * PIOVER180) + C / (2 * System.Math.Cos(.dblPressureAngle * PIOVER180)))
             End With
         Else
-            d = Math.Tan(S.dblPressureAngle * 0.017453292519943295) - 4 / S.intNumberOfTeeth * ((S.dblAddendumCoef + S.dblClearanceCoef - S.dblAddModCoef - C) / System.Math.Sin(2 * S.dblPressureAngle * 0.017453292519943295) + C / (2 * System.Math.Cos(S.dblPressureAngle * 0.017453292519943295)))
+            d = Math.Tan(S.dblPressureAngle * PIOVER180) - 4 / S.intNumberOfTeeth * ((S.dblAddendumCoef + S.dblClearanceCoef - S.dblAddModCoef - C) / System.Math.Sin(2 * S.dblPressureAngle * PIOVER180) + C / (2 * System.Math.Cos(S.dblPressureAngle * PIOVER180)))
         End If
 
         ' Late-bound members that are missing throw here and yield 0.
         Try
             d = System.Math.Atan(d)
-            GetTrueInvoluteFormDiameter = S.intNumberOfTeeth * System.Math.Cos(S.dblPressureAngle * 0.017453292519943295) / (S.dblDiametralPitch * System.Math.Cos(d)) * S.inch
+            GetTrueInvoluteFormDiameter = S.intNumberOfTeeth * System.Math.Cos(S.dblPressureAngle * PIOVER180) / (S.dblDiametralPitch * System.Math.Cos(d)) * S.inch
         Catch ex As Exception
             GetTrueInvoluteFormDiameter = 0
             Exit Function
@@ -726,14 +726,14 @@ Partial Module Formulas
         Dim at As Double
         Dim intSpan As Integer
 
-        zb = S.intNumberOfTeeth * (INV(S.dblPressureAngle * 0.017453292519943295) / INV(S.dblNormalPressureAngle * 0.017453292519943295))
-        gamma = Math.Atan((S.intNumberOfTeeth + 2 * S.dblAddModCoef * Math.Cos(S.dblHelicalAngle * 0.017453292519943295)) / S.intNumberOfTeeth * Math.Tan(S.dblHelicalAngle * 0.017453292519943295))
-        at = ArcCos(Math.Cos(S.dblNormalPressureAngle * 0.017453292519943295) * Math.Cos(S.dblHelicalAngle * 0.017453292519943295) / (Math.Cos(gamma) * (1 + 2 * (S.dblAddModCoef / S.intNumberOfTeeth) * Math.Cos(S.dblHelicalAngle * 0.017453292519943295))))
+        zb = S.intNumberOfTeeth * (INV(S.dblPressureAngle * PIOVER180) / INV(S.dblNormalPressureAngle * PIOVER180))
+        gamma = Math.Atan((S.intNumberOfTeeth + 2 * S.dblAddModCoef * Math.Cos(S.dblHelicalAngle * PIOVER180)) / S.intNumberOfTeeth * Math.Tan(S.dblHelicalAngle * PIOVER180))
+        at = ArcCos(Math.Cos(S.dblNormalPressureAngle * PIOVER180) * Math.Cos(S.dblHelicalAngle * PIOVER180) / (Math.Cos(gamma) * (1 + 2 * (S.dblAddModCoef / S.intNumberOfTeeth) * Math.Cos(S.dblHelicalAngle * PIOVER180))))
 
         Try
             ' CInt rounds half to even after the +0.5, so 2.3 gives 3, 2.0 gives 2 and 3.0 gives
             ' 4. If the conversion throws, intSpan stays 0.
-            intSpan = CInt((zb / Math.PI) * (Math.Tan(at) - 2 * (S.dblAddModCoef / zb) * Math.Tan(S.dblNormalPressureAngle * 0.017453292519943295) - INV(S.dblNormalPressureAngle * 0.017453292519943295)) + 0.5)
+            intSpan = CInt((zb / Math.PI) * (Math.Tan(at) - 2 * (S.dblAddModCoef / zb) * Math.Tan(S.dblNormalPressureAngle * PIOVER180) - INV(S.dblNormalPressureAngle * PIOVER180)) + 0.5)
         Catch ex As Exception
 
         End Try
