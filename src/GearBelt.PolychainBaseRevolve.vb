@@ -376,7 +376,7 @@ Partial Public Class GearBelt
 
         ' Pts(7) starts as the mirrored touching point Pts(6) and is turned by one tooth interval.
         ' Dividing radians by π/180 gives degrees, e.g. 18° for 20 teeth.
-        DrawRoutines.RotatePointDBL(Pts(7, 0), Pts(7, 1), 0, 0, CSng((2 * Math.PI) / GB.intNumberOfTeeth / 0.017453292519943295))
+        DrawRoutines.RotatePointDBL(Pts(7, 0), Pts(7, 1), 0, 0, CSng((2 * Math.PI) / GB.intNumberOfTeeth / PIOVER180))
 
 
         ' With zero teeth the loop never runs. The division above gives infinity rather than an
@@ -385,7 +385,7 @@ Partial Public Class GearBelt
 
             ' Degrees: tooth I's share of 360 plus Rotation, which is taken in radians. 20 teeth,
             ' I = 3 and Rotation = 0 give 54°.
-            sngIntervalAngle = ((2 * Math.PI) / GB.intNumberOfTeeth * I) / 0.017453292519943295 + Rotation / 0.017453292519943295
+            sngIntervalAngle = ((2 * Math.PI) / GB.intNumberOfTeeth * I) / PIOVER180 + Rotation / PIOVER180
 
             DrawRoutines.DrawArc3dByCSE(G, myPen, "Z", Pts(7, 0), Pts(7, 1), _
                       Pts(1, 0), Pts(1, 1), 0, 0, myAP.dblX, NY, myAP.dblZ, _

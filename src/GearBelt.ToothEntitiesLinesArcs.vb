@@ -313,7 +313,7 @@ Partial Public Class GearBelt
 
                 dblToothXY(6, 0) = -dblToothXY(1, 0)
                 dblToothXY(6, 1) = dblToothXY(1, 1)
-                DrawRoutines.RotatePointDBL(dblToothXY(6, 0), dblToothXY(6, 1), 0, 0, -2 * Math.PI / Me.intNumberOfTeeth / 0.017453292519943295)
+                DrawRoutines.RotatePointDBL(dblToothXY(6, 0), dblToothXY(6, 1), 0, 0, -2 * Math.PI / Me.intNumberOfTeeth / PIOVER180)
 
                 '    | R2 |R1 |
                 '                /----------\
