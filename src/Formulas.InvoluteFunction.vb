@@ -382,7 +382,7 @@ Partial Module Formulas
             myDB(myY) = myXP
             myDB(myY + 1) = myYP
         Next
-        myTheta = 1.5707963267948966 - a
+        myTheta = PI / 2 - a
         myBmaxY = S.dblMinorDiameter / 2 * Math.Tan(a)
         myStep = myBmaxY / Math.Tan(myTheta / 2)
 
