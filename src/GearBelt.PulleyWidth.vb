@@ -773,36 +773,36 @@ Partial Public Class GearBelt
                     Return (0 * Inch)
 
                 Case BeltPitch.T_2_5_Form_SE_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.T_5_Form_SE_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.T_10_Form_SE_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.T_20_Form_SE_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
 
                 Case BeltPitch.T_2_5_Form_N_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.T_5_Form_N_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.T_10_Form_N_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.T_20_Form_N_DIN_7721
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
 
                 'Metric pitch available in our DIN 38851 Pulleys
                 Case BeltPitch.Gates_PowerGrip_GT_2mm
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_3mm
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_5mm
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_8mm
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_14mm
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_20mm
-                    Return CDbl(0.0 / 25.4 * Inch)
+                    Return 0.0 / 25.4 * Inch
 
                 Case BeltPitch.Gates_PolyChain_GT_8mm
                     Return (0 * Inch)
@@ -876,17 +876,17 @@ Partial Public Class GearBelt
 
                 'Metric pitch available in our DIN 38851 Pulleys
                 Case BeltPitch.Gates_PowerGrip_GT_2mm
-                    Return CDbl(0.75 / 25.4 * Inch)
+                    Return 0.75 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_3mm
-                    Return CDbl(1.2 / 25.4 * Inch)
+                    Return 1.2 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_5mm
-                    Return CDbl(2.06 / 25.4 * Inch)
+                    Return 2.06 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_8mm
-                    Return CDbl(3.45 / 25.4 * Inch)
+                    Return 3.45 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_14mm
-                    Return CDbl(6.04 / 25.4 * Inch)
+                    Return 6.04 / 25.4 * Inch
                 Case BeltPitch.Gates_PowerGrip_GT_20mm
-                    Return CDbl(8.5 / 25.4 * Inch)
+                    Return 8.5 / 25.4 * Inch
 
                 Case BeltPitch.Gates_PolyChain_GT_8mm
                     Return (2.6 / 25.4 * Inch)
