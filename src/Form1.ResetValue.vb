@@ -45,7 +45,7 @@ Partial Public Class Form1
                                     .Text = myComp.Roll_Angle_at_Operating_Diameter(True)
                                 Else
                                     If objprop.Name = "Keyway" Then
-                                        intCheck = CShort(9)
+                                        intCheck = 9
                                     End If
                                     ' ToString is called on the returned object, so a property
                                     ' returning Nothing throws NullReferenceException here. The
@@ -121,10 +121,10 @@ Partial Public Class Form1
                         Dim myComp As SplineExternal = CType(.Components.Item(1), SplineExternal)
                         For Each objprop As System.Reflection.PropertyInfo In GetType(SplineExternal).GetProperties()
                             If objprop.Name = "intClassFitJIS" Then
-                                intCheck = CShort(89)
+                                intCheck = 89
                             End If
                             If .PropertyName = "intClassFitJIS" Then
-                                intCheck = CShort(89)
+                                intCheck = 89
                             End If
                             If objprop.Name = .PropertyName Then
                                 .Text = CStr(objprop.GetValue(myComp))

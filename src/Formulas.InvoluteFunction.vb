@@ -354,7 +354,7 @@ Partial Module Formulas
 
         ' Example: pitch 2 and minor 1.5 give a step of -0.05 and x points 1.00, 0.95 and 0.90.
         ' That stops three steps short of the root radius 0.75.
-        For myY = S.dblPitchDiameter / 2 To S.dblMinorDiameter / 2 - (mySpacing * 3) - CDbl(0.0001) Step mySpacing
+        For myY = S.dblPitchDiameter / 2 To S.dblMinorDiameter / 2 - (mySpacing * 3) - 0.0001 Step mySpacing
             ReDim Preserve myDB(myDB.Length + 1)
             myDB(myDB.Length - 2) = myY
             myDB(myDB.Length - 1) = 0
@@ -377,8 +377,8 @@ Partial Module Formulas
 
         For myY = 0 To myDB.Length - 1 Step 2
             ' Rotates every point counterclockwise by a.
-            myXP = ((CDbl(myDB(myY)) * Math.Cos(a)) + (CDbl(myDB(myY + 1)) * -Math.Sin(a)))
-            myYP = ((CDbl(myDB(myY)) * Math.Sin(a)) + (CDbl(myDB(myY + 1)) * Math.Cos(a)))
+            myXP = ((myDB(myY) * Math.Cos(a)) + (myDB(myY + 1) * -Math.Sin(a)))
+            myYP = ((myDB(myY) * Math.Sin(a)) + (myDB(myY + 1) * Math.Cos(a)))
             myDB(myY) = myXP
             myDB(myY + 1) = myYP
         Next
