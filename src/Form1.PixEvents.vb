@@ -201,7 +201,6 @@ Partial Public Class Form1
                     If TypeOf objActiveControl Is SliderKC Then
                         Dim objS As SliderKC = objActiveControl
                         If objS.IsMouseOverSlider Or blnSliderIsActive2 Then
-                            Dim xxx As Short = 666
                             objS.PositionSliderByMouseX(MSX)
                             blnSliderIsActive2 = True
                         End If

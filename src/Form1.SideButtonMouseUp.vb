@@ -14,7 +14,6 @@ Partial Public Class Form1
     ''' template file picker.
     ''' </summary>
     Private Sub SideButtonKC_MouseUp(ByVal mySB As SideButtonKC, ByVal blnEditLabel As Boolean)
-        Dim intIndex As Int32
 
         ' This is cleared on every click, the label editor included. Only opening the Spur sizing
         ' panel sets it back to True, so it stays True only while that panel is the last one

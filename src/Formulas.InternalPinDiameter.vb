@@ -12,7 +12,7 @@ Partial Module Formulas
         'Get Tooth Thickness based on Span Measurement
 
         Dim SpanMeasurement As Double, InvPA As Double
-        Dim A As Double, B As Double
+        Dim B As Double
         Dim i As Double, K As Double, x As Integer
         Dim StartK As Double
         ' PA is in degrees, and PIOVER180 is PI/180. The value held here is twice the

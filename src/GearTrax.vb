@@ -57,7 +57,6 @@ Partial Public Class Form1
                     Exit Sub
                 End If
             End If
-            Dim intTN As Short
             Dim strFileName As String
             Dim strTextLine() As String
             Dim lngAppStarted As Integer
