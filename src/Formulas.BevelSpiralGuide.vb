@@ -18,7 +18,7 @@ Partial Module Formulas
 		Dim LocalAngle As Double, delta As Double
 		Dim ConeDistanceChange As Double, PointsZchange As Double
 		Dim PointsXchange As Double, StartAngle As Double
-		Dim EndAngle As Double, k As Double
+		Dim EndAngle As Double
 		Dim ChangeAngle As Double, j As Integer
 		Dim spiralhand As Short
 		Dim DeltaAngle As Double, mylocalRp As Short
@@ -103,7 +103,7 @@ Partial Module Formulas
 
 		Dim ConeDistanceChange As Double, PointsZchange As Double, PointsXchange As Double
 		Dim Hex1 As Double, Hex2 As Double
-		Dim lineAngle As Double, MyOffSetRadian As Double
+		Dim lineAngle As Double
 		Dim YY As Double, HEX3 As Double
 		'needed for the spiral method call for the gear 
 
@@ -278,11 +278,11 @@ Partial Module Formulas
 	''' Rf of the origin. Returns -dimx, or 0 when X1 as passed is positive or nothing hits.
 	''' </summary>
 	Function FindFilletCenterXforNoTrochoid(ByVal X1 As Double, ByVal Y1 As Double, ByVal X2 As Double, ByVal Y2 As Double, ByVal Rf As Double, ByVal Dm As Double) As Double
-		Dim X0 As Double = 0.001, EndPointXc As Double
+		Dim X0 As Double = 0.001
 		Dim linehyp As Double, dimx As Double, dimy As Double, dimh As Double
-		Dim itemp As Double, y As Double, x As Double
+		Dim x As Double
 		Dim StartX As Double, Vangle As Double
-		Dim AR2 As Double, StartX0 As Double
+		Dim StartX0 As Double
 
 
 		linehyp = Dm / 2
@@ -334,16 +334,14 @@ Partial Module Formulas
 	Sub GetInvoluteArrayBevelInternal(ByVal B As Bevel, ByRef Involute As Array, ByRef intStep As Integer, ByRef blnWithFilletLine As Boolean,
 	 ByVal myDrop As Single)
 		Dim i As Integer, invtheta As Double
-		Dim invthetaTip As Double, invthetaRoot As Double
 		Dim myRp As Double			   'radius pitch
 		Dim ReferenceAngle As Double
 		Dim PressureOffset As Double
 		Dim limitingradius As Double, RolleorPitStartangle As Double
 
 		Dim RolleorPitEndangle As Double, RoAinv As Double
-		Dim intNumberofPoints As Integer, ThicknessOffset As Double, RolleorPitrad As Double
-		Dim InvolutePitStartrad As Double, InvoluteRoot As Double, InvolutePitEndrad As Double
-		Dim RolleorPitEndrad As Double, RolleorPitBasex As Double, RolleorPitBasey As Double, RolleorPitTotalDeg As Double
+		Dim ThicknessOffset As Double
+		Dim RolleorPitBasex As Double
 
 		Dim BigalphaforRolleoverPit As Double, RolleoverPitBaseToRoot As Double, radiusofarcBevel As Double
 		Dim Tipdiameter As Double, SpaceWidth As Double
@@ -425,25 +423,16 @@ Partial Module Formulas
 
 	Sub GetInvoluteArrayBevel(ByVal B As Bevel, ByRef Involute As Array, ByRef intStep As Integer, ByRef blnWithFilletLine As Boolean,
 	 ByVal myAddendumAdder As Single, ByVal myDrop As Single)
-		Dim i As Integer, invtheta As Double, invtheta1 As Double, invtheta2 As Double, temp As Double
+		Dim i As Integer, invtheta As Double, invtheta2 As Double
 
-		Dim invthetaTip As Double, invthetaRoot As Double
 		Dim ReferenceAngle As Double
 		Dim PressureOffset As Double
-		Dim limitingradius As Double, blnWithDedendumLine As Boolean
 		Dim RolleorPitStartangle As Double
-		Dim Tip As Double, ArcLimitingradius As Double, ArcToRoot As Double
 
-		Dim RolleorPitEndangle As Double, RoAinv As Double
-		Dim intNumberofPoints As Integer, ThicknessOffset As Double, RolleorPitrad As Double
-		Dim InvolutePitrad As Double, InvoluteRoot As Double
+		Dim ThicknessOffset As Double
 
-		Dim RolleorPitBasex As Double, RolleorPitBasey As Double, RolleorPitTotalDeg As Double
+		Dim BaseToTip As Double, Tipdiameter As Double
 
-		Dim bigalphatip As Double, BigarlimitingAngle As Double, BaseToTip As Double, Tipdiameter As Double
-
-		Dim AlargeLInv As Double, AlargeLRad As Double, AmyRp As Double
-		Dim BigalphaforRolleorPit As Double, RolleorPitBaseToRoot As Double, radiusofarcBevel As Double
 		Dim invtheta3 As Double, TempPitx1 As Double, TempPitx0 As Double
 		Dim BigalphatipBEV1 As Double, RoAinvBEV1 As Double
 
