@@ -9,7 +9,7 @@ Partial Module Formulas
     ''' count. (0,0) is returned for no hit and when the points nearly coincide (A at most 1e-7).
     ''' </summary>
     Private Function FindLineCircleIntersections(ByVal cx As Single, ByVal cy As Single, ByVal radius As Single, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single) As PointF
-        Dim dx, dy, A, B, C, detSqrt, t1, t2, ix1, iy1, ix2, iy2 As Single
+        Dim dx, dy, A, B, C, detSqrt, t1, ix1, iy1, ix2, iy2 As Single
         Dim int2 As New PointF
         int2.X = 0
         int2.Y = 0
@@ -57,8 +57,6 @@ Partial Module Formulas
     Private Function FindCenterOfCircleBy3Points(p1 As System.Drawing.PointF, p2 As System.Drawing.PointF, p3 As System.Drawing.PointF) As PointF
         Dim center As PointF
 
-        Dim ma As Double
-        Dim mb As Double
         Dim centerx As Single
         Dim centery As Single
 
@@ -157,8 +155,8 @@ Partial Module Formulas
     ''' </summary>
     Public Sub ModifyToothProfileBelowPitchLineParabolic(S As Spur, ByRef myDB() As Double)
         Dim i As Int16
-        Dim P1, P2, ptX1, ptY1, myConst, myA, ptA As Double
-        Dim myMinorDiam, myBelowPitchModAmt, pl2, ptX2, ptY2, myLength As Double
+        Dim P1, ptX1, ptY1, myConst, myA, ptA As Double
+        Dim myMinorDiam, myBelowPitchModAmt, pl2 As Double
         ' A radius, not a diameter: half the minor diameter plus the relief length.
         myMinorDiam = S.dblMinorDiameter / 2 + S.dblModificationProfileLengthBPL
         myBelowPitchModAmt = S.dblModificationProfileAmountBPL
@@ -193,8 +191,8 @@ Partial Module Formulas
     ''' </summary>
     Public Sub ModifyToothProfileBelowPitchLineLinear(S As Spur, ByRef myDB() As Double)
         Dim i As Int16
-        Dim P1, P2, ptX1, ptY1, myConst, myA, ptA As Double
-        Dim myMinorDiam, myBelowPitchModAmt, pl2, ptX2, ptY2 As Double
+        Dim P1, ptX1, ptY1, myConst, myA, ptA As Double
+        Dim myMinorDiam, myBelowPitchModAmt, pl2 As Double
         myMinorDiam = S.dblMinorDiameter / 2 + S.dblModificationProfileLengthBPL
         myBelowPitchModAmt = S.dblModificationProfileAmountBPL
         myConst = (1 / (myBelowPitchModAmt * 4)) * (S.dblModificationProfileLengthBPL ^ 2)
@@ -227,27 +225,16 @@ Partial Module Formulas
     ''' </summary>
     Public Sub CreateToothArrayBevel2015Rev1(S As Bevel, ByRef myDB() As Double, ByRef intInvolute As Int16, mScale As Single, AddendumAdder As Double, myDrop As Double)
         Dim dblPDia, dblPA, dblBDia, dblA, dblD, dblR, dblC As Double
-        Dim AddendumAngle, RootAngle As Double
         Dim intT, intL As Integer
-        Dim boolFirst, boolLast, boolHighestPt As Boolean
-        Dim dblRollAngle As Double
+        Dim boolFirst, boolHighestPt As Boolean
         Dim i As Int16
-        Dim dblX, dblY, Ox, Oy As Double
+        Dim dblX, dblY, Ox As Double
         Dim ThreeD(155, 4), TwoD(155, 2), ThreeDTestArray(200, 2) As Double
-        Dim BevelGearAddendumModFactor As Double
-        Dim dblToothThickness As Double
-        Dim dblLowestAddendumHeight, dblHighestAddendumHeight As Double
-
-        Dim dblModAmt As Double
 
         Dim intArraySize As Integer
-        Dim loopCounter As Int16
-        Dim Ox0, Oy0 As Double
-        Dim d2z(100), z2d(100), dblTrochoidConstant As Double
-        Dim dblParabolicConstant, myY1, myX1, myX2, myY2, myYDelta, myXDelta, myXNumber As Double
+        Dim d2z(100), z2d(100) As Double
 
         Dim thickness, myX, myY, myZ As Double
-        Dim myFilletPoints() As Double
         Dim d As Double
 
         Dim intCounter As Integer
@@ -493,7 +480,7 @@ Partial Module Formulas
 
         If S.dblSpiralAngle > 1 Then
             'S.dblSpiralAngle = 1 makes a gear flat & also < 1 for Rack helicals.
-            Dim myNewX, myNewY, myLength, myAngle As Double
+            Dim myNewY, myLength, myAngle As Double
             Dim myRadians As Double = S.dblSpiralAngle * PI / 180
 
             For i = 0 To myDB.Length - 1 Step 3
@@ -530,31 +517,16 @@ Partial Module Formulas
 
         If S.dblPitchAngle > 90 Then AddLinesFromScratch = True
 
-        Dim AddendumAngle, RootAngle As Double
-        Dim intT, intL As Integer
-        Dim boolFirst, boolLast, boolHighestPt As Boolean
-        Dim dblRollAngle As Double
+        Dim intT As Integer
+        Dim boolHighestPt As Boolean
         Dim i As Int16
-        Dim dblX, dblY, Ox, Oy As Double
+        Dim dblX, dblY, Ox As Double
         Dim ThreeD(155, 4), TwoD(155, 2), ThreeDTestArray(200, 2) As Double
-        Dim BevelGearAddendumModFactor As Double
-        Dim dblToothThickness As Double
-        Dim dblLowestAddendumHeight, dblHighestAddendumHeight As Double
-
-        Dim dblModAmt As Double
 
         Dim intArraySize As Integer
-        Dim loopCounter As Int16
-        Dim Ox0, Oy0 As Double
-        Dim d2z(100), z2d(100), dblTrochoidConstant As Double
-        Dim dblParabolicConstant, myY1, myX1, myX2, myY2, myYDelta, myXDelta, myXNumber As Double
+        Dim d2z(100), z2d(100) As Double
 
-        Dim thickness, myX, myY, myZ As Double
-        Dim myFilletPoints() As Double
-        Dim d As Double
-
-        Dim dblSsqrRadius, dblSsqrX, dblSsqrY As Double
-        Dim A, B, C, yValue, cValue, eValue, gValue, jValue, kValue As Double
+        Dim myX, myY, myZ As Double
 
         Dim intCounter As Integer
         Dim dblFaceHt As Double
@@ -641,7 +613,7 @@ Partial Module Formulas
         P(0) = ThreeDTestArray(1, 1)
         P(1) = ThreeDTestArray(1, 2)
         Dim intTotalRadius, rollAngle, theta1, theta2 As Double
-        Dim Cy, Cx, Xfc, Yfc, theta3, theta4 As Double
+        Dim Cy, Xfc, Yfc, theta3 As Double
         Dim tempWidth As Double
         intTotalRadius = Sqrt((P(0) ^ 2 + P(1) ^ 2))
         ' Point 1 must lie at or outside the formative base radius, otherwise ArcCos returns NaN.
@@ -656,7 +628,7 @@ Partial Module Formulas
         Yfc = Cos(rollAngle) * (S.dblFormativePitchDiameter / 2 + dblD - dblR)
 
         Dim arcAngle As Double = PI / 2 - theta2
-        Dim arcCenterX, arcCenterY, endAngle, startAngle As Double
+        Dim arcCenterX, arcCenterY As Double
 
         ' The offset is added here, so these points lie on the far side of the fillet center from
         ' the origin.
