@@ -4,22 +4,10 @@ Partial Module Formulas
 
     Public Sub CalcTrochoidOffsets(FilletRadius As Double, Points As Integer, FilletCenterY As Double, PitchDiameter As Double, ByRef dblTrochoid(,) As Double)
 
-        Dim alpha As Double
         Dim Alpha1 As Double
         Dim Alpha2 As Double
         Dim AverageAlpha As Double
-        Dim rc As Double
-        Dim SpaceWidth As Double
-        Dim Tooththickness As Double
-        Dim PressureAngle As Double
-        Dim intNumberOfTeeth As Integer
-        Dim DiametralPitch As Double
         Dim Inch As Double
-        Dim TIF As Double
-        Dim LineDistance As Double
-        Dim BaseRadius As Double
-        Dim FilletCenterX As Double
-        Dim RadialLineAngle As Double
         Dim X As Double
         Dim Y As Double
         Dim Z As Integer
@@ -546,24 +534,12 @@ Partial Module Formulas
         Dim BaseRadius As Double
 
         Dim ReturnValue As Double
-        Dim InvolutePhioffset As Double
 
-        Dim BestLiveInv As Double
         Dim BestLiveCP As Double
-        Dim Dist2 As Double
-        Dim BestBestLiveCP As Double
-        Dim BestDist2 As Double
         Dim LowestBestLiveCP As Double
         Dim CP_Increment As Double
-        Dim BestCPOffset As Double
-        Dim CircularPitchOffset As Double
         Dim OriginalMidPatameter As Double
-        Dim F As Short
-        Dim LiveFlag As Short
-        Dim CirclularPitch As Double
-        Dim RackTipPressureAngle As Double
         Dim InvolutePhi2 As Double
-        Dim Inch As Single
         Dim CP As Double
         Dim ROT As Double
 
@@ -621,7 +597,6 @@ Partial Module Formulas
     Public Function GetTrueInvoluteFormDiameter(S As Object) As Double
         Dim d As Double
         Dim C As Double
-        Dim TIF As Double
         'returns TrueInvoluteFormDiameter
 
         C = 0
