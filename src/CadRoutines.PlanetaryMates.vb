@@ -27,18 +27,9 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc
         Dim swModel As ModelDoc2
         Dim swMate2 As Object
-        Dim myModelView As Object
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longwarnings As Long
-        Dim swBody As Body2
-        Dim nCount As Integer
-        Dim i As Integer
-        Dim swCompModel As ModelDoc2
-        Dim swComp As Component2
         Dim Selmgr As Object
-        Dim intRow As Integer
-        Dim intAssyDimLevel As Integer
 
 
         swAssy = objAssy
@@ -102,10 +93,6 @@ Partial Module CadRoutines
     ' ***************************************************************************
     Public Function AddCarrierPlate(ByVal objCad As Object, ByVal objCadAssy As Object, ByVal myAP As AssyPosition, ByVal objPC As PlanetCarrier, ByVal myInstance As Integer, ByVal dblCadScaling As Double, ByRef strPathNameExt As String) As Object
 
-        Dim intCnt1 As Integer
-        Dim intCnt2 As Integer
-        Dim nArray As Integer
-        Dim nArrayTrailer As Integer
 
         ' Gives the function a defined result until it is replaced by the component returned
         ' below.
@@ -133,15 +120,12 @@ Partial Module CadRoutines
         Dim swApp As SldWorks.SldWorks
         Dim swAssy As AssemblyDoc
         Dim swModel As ModelDoc2
-        Dim myModelView As Object
         Dim longstatus As Long
-        Dim longwarnings As Long
         Dim swMate2 As Object
         Dim Selmgr As Object
         Dim boolstatus As Boolean
         Dim intPlanet As Short
         Dim strAxisNameRef As String
-        Dim strAxisName As String
         Dim strCarrier As String
 
         ' Typecast to SW objects.
@@ -216,24 +200,9 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc
         Dim swModel As ModelDoc2
         Dim swMate2 As Object
-        Dim myModelView As Object
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longwarnings As Long
-        Dim swBody As Body2
-        Dim nCount As Integer
-        Dim i As Integer
-        Dim swCompModel As ModelDoc2
-        Dim swComp As Component2
         Dim Selmgr As Object
-        Dim myPlanetAssy As Object
-        Dim myPlanetPart As Object
-        Dim myCarrierAssy As Object
-        Dim myCarrierPart As Object
-        Dim strAxis5 As String
-        Dim strAxis6 As String
-        Dim intRow As Integer
-        Dim intAssyDimLevel As Integer
 
         swAssy = objAssy
         swApp = GetCAD()
@@ -289,9 +258,7 @@ Partial Module CadRoutines
         Dim swApp As SldWorks.SldWorks
         Dim swAssy As AssemblyDoc
         Dim swModel As ModelDoc2
-        Dim myModelView As Object
         Dim longstatus As Long
-        Dim longwarnings As Long
         Dim swMate2 As Object
         Dim Selmgr As Object
         Dim boolstatus As Boolean
@@ -371,10 +338,6 @@ Partial Module CadRoutines
 
         Dim swApp As SldWorks.SldWorks
         Dim swModel As ModelDoc2
-        Dim myModelView As Object
-        Dim longstatus As Long
-        Dim longwarnings As Long
-        Dim swMate2 As Object
         Dim Selmgr As Object
         Dim boolstatus As Boolean
 
@@ -410,18 +373,9 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc
         Dim swModel As ModelDoc2
         Dim swMate2 As Object
-        Dim myModelView As Object
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longwarnings As Long
-        Dim swBody As Body2
-        Dim nCount As Integer
-        Dim i As Integer
-        Dim swCompModel As ModelDoc2
-        Dim swComp As Component2
         Dim Selmgr As Object
-        Dim intRow As Integer
-        Dim intAssyDimLevel As Integer
 
         swAssy = objAssy
         swApp = GetCAD()
@@ -497,18 +451,9 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc
         Dim swModel As ModelDoc2
         Dim swMate2 As Object
-        Dim myModelView As Object
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longwarnings As Long
-        Dim swBody As Body2
-        Dim nCount As Integer
-        Dim i As Integer
-        Dim swCompModel As ModelDoc2
-        Dim swComp As Component2
         Dim Selmgr As Object
-        Dim intRow As Integer
-        Dim intAssyDimLevel As Integer
 
         swAssy = objAssy
         swApp = GetCAD()
