@@ -15,13 +15,10 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc = objAssy
         Dim boolstatus As Boolean
         Dim longstatus As Integer
-        Dim longWarnings As Integer
         Dim varMate As Object
-        Dim varRetVal As Object
 
         Dim swApp As SldWorks.SldWorks
         Dim swModel As ModelDoc2
-        Dim objModelView As Object 'IModelView
         Dim objSelMgr As Object 'ISelectionMgr
 
         Dim dblMateExtension As Double
@@ -77,13 +74,10 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc = objAssy
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longWarnings As Integer
         Dim varMate2 As Object
-        Dim varRetVal As Object
 
         Dim swApp As SldWorks.SldWorks
         Dim swModel As ModelDoc2
-        Dim objModelView As Object 'IModelView
         Dim objSelMgr As Object 'ISelectionMgr
         Dim swMate As SldWorks.Mate2
 
@@ -145,13 +139,10 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc = objAssy
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longWarnings As Integer
         Dim varMate2 As Object
-        Dim varRetVal As Object
 
         Dim swApp As SldWorks.SldWorks
         Dim swModel As ModelDoc2
-        Dim objModelView As Object 'IModelView
         Dim objSelMgr As Object 'ISelectionMgr
         Dim swMate As SldWorks.Mate2
 
@@ -251,7 +242,6 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longWarnings As Integer
 
         ' If objAssy is not an AssemblyDoc, the routine returns without adding any mates.
         Try
@@ -263,13 +253,11 @@ Partial Module CadRoutines
 
         Dim swApp As SldWorks.SldWorks
         Dim swModel As ModelDoc2
-        Dim objModelView As Object 'IModelView
         Dim objSelMgr As Object 'ISelectionMgr
 
         Dim varMate2 As Object
         Dim swMate As SldWorks.Mate2
 
-        Dim dblMateExtension As Double
         Dim dblMateAngle As Double
 
         swApp = GetCAD()
@@ -345,17 +333,13 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc = objAssy
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longWarnings As Integer
         Dim varMate2 As Object
-        Dim varRetVal As Object
 
         Dim swApp As SldWorks.SldWorks
         Dim swModel As ModelDoc2
-        Dim objModelView As Object 'IModelView
         Dim objSelMgr As Object 'ISelectionMgr
         Dim swMate As SldWorks.Mate2
 
-        Dim dblDistFacePlanes As Double
 
         swApp = GetCAD()
         swModel = swApp.IActiveDoc2
@@ -420,17 +404,13 @@ Partial Module CadRoutines
         Dim swAssy As AssemblyDoc = objAssy
         Dim boolstatus As Boolean
         Dim longstatus As Long
-        Dim longWarnings As Integer
         Dim varMate2 As Object
-        Dim varRetVal As Object
 
         Dim swApp As SldWorks.SldWorks
         Dim swModel As ModelDoc2
-        Dim objModelView As Object 'IModelView
         Dim objSelMgr As Object 'ISelectionMgr
         Dim swMate2 As SldWorks.Mate2
 
-        Dim dblDistFacePlanes As Double
 
         swApp = GetCAD()
         swModel = swApp.IActiveDoc2
