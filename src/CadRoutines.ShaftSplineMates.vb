@@ -14,9 +14,9 @@ Partial Module CadRoutines
                                            strPart1 As String, strTrailer1 As String, _
                                            strPart2 As String, strTrailer2 As String, sngPlanetAngle As Single)
 
-        Dim SwAsm As AssemblyDoc, longstatus As Long, longwarnings As Long, Boolstatus As Boolean, swMateOk As Mate2
+        Dim SwAsm As AssemblyDoc, longstatus As Long, Boolstatus As Boolean, swMateOk As Mate2
 
-        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swFeature As Feature, feat0 As Feature, swSelMgr As Object
+        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swSelMgr As Object
 
         ' The trailer must be added before any "@" name is built, or the selections will miss the
         ' component.
@@ -77,9 +77,9 @@ Partial Module CadRoutines
 
         frmGearTrax.DrawStatusText("Adding shaft mates")
 
-        Dim SwAsm As AssemblyDoc, longstatus As Long, longwarnings As Long, Boolstatus As Boolean, swMateOk As Mate2
+        Dim SwAsm As AssemblyDoc, longstatus As Long, Boolstatus As Boolean, swMateOk As Mate2
 
-        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swFeature As Feature, feat0 As Feature, swSelMgr As Object
+        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swSelMgr As Object
 
         strPart1 += strTrailer1         'add on the trailer letter if there is one
         strPart2 += strTrailer2         'add on the trailer letter if there is one
@@ -145,9 +145,9 @@ Partial Module CadRoutines
 
         frmGearTrax.DrawStatusText("Adding shaft mates")
 
-        Dim SwAsm As AssemblyDoc, longstatus As Long, longwarnings As Long, Boolstatus As Boolean, swMateOk As Mate2
+        Dim SwAsm As AssemblyDoc, longstatus As Long, Boolstatus As Boolean, swMateOk As Mate2
 
-        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swFeature As Feature, feat0 As Feature, swSelMgr As Object
+        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swSelMgr As Object
 
         strPart1 += strTrailer1         'add on the trailer letter if there is one
         strPart2 += strTrailer2         'add on the trailer letter if there is one
@@ -220,9 +220,9 @@ Partial Module CadRoutines
 
         frmGearTrax.DrawStatusText("Adding basic mates")
 
-        Dim SwAsm As AssemblyDoc, longstatus As Long, longwarnings As Long, Boolstatus As Boolean, swMateOk As Mate2
+        Dim SwAsm As AssemblyDoc, longstatus As Long, Boolstatus As Boolean, swMateOk As Mate2
 
-        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swFeature As Feature, feat0 As Feature, swSelMgr As Object
+        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swSelMgr As Object
 
         strPart += strTrailer         'add on the trailer letter if there is one
 
@@ -264,9 +264,9 @@ Partial Module CadRoutines
 
         frmGearTrax.DrawStatusText("Adding basic mates")
 
-        Dim SwAsm As AssemblyDoc, longstatus As Long, longwarnings As Long, Boolstatus As Boolean, swMateOk As Mate2
+        Dim SwAsm As AssemblyDoc, longstatus As Long, Boolstatus As Boolean, swMateOk As Mate2
 
-        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swFeature As Feature, feat0 As Feature, swSelMgr As Object
+        Dim swApp As SldWorks.SldWorks, swModel As ModelDoc2, swSelMgr As Object
 
         strPart += strTrailer         'add on the trailer letter if there is one
 
@@ -315,7 +315,7 @@ Partial Module CadRoutines
         Dim swApp As SldWorks.SldWorks = GetCAD()
 
         If swApp IsNot Nothing Then
-            Dim swModel As ModelDoc2, swFeature As Feature, feat0 As Feature, swSelMgr As Object
+            Dim swModel As ModelDoc2, swSelMgr As Object
 
             swModel = swApp.IActiveDoc2
             If swModel Is Nothing Then Exit Sub ' no part in cad session
@@ -342,7 +342,7 @@ Partial Module CadRoutines
         Dim swApp As SldWorks.SldWorks = GetCAD()
 
         If swApp IsNot Nothing Then
-            Dim swModel As ModelDoc2, swFeature As Feature, feat0 As Feature, swSelMgr As Object
+            Dim swModel As ModelDoc2, swSelMgr As Object
 
             swModel = swApp.IActiveDoc2
             If swModel Is Nothing Then Exit Sub ' no part in cad session
