@@ -139,7 +139,7 @@ Partial Module CadRoutines
             Dim XYZPoint As Object = New Object
             Dim ArrayPts As Object = New Object
             Dim myCounter As Integer = 0
-            Dim Xe, Ye, Ze As Double, Xm, Ym, Zm As Double
+            Dim Xe, Ye, Ze As Double, Xm, Ym As Double
             Dim Ys As Double
 
             TotalPts = (myArray.Length / 3) - 1

@@ -13,7 +13,6 @@ Partial Module CadRoutines
         'CHECK THE STANDDARD PLANE
         Dim result As Boolean
         Dim myMate As Object
-        Dim lngMate As Long
         Dim swAssy As AssemblyDoc
         Dim swSelMgr As Object
         Dim swModel As ModelDoc2
@@ -72,7 +71,6 @@ Partial Module CadRoutines
 
         Dim result As Boolean
         Dim myMate As Object
-        Dim lngMate As Long
         Dim swAssy As AssemblyDoc
         Dim swSelMgr As Object
         Dim swModel As ModelDoc2
@@ -162,12 +160,10 @@ Partial Module CadRoutines
         'THIS ROUTINE MATES TWO GEARS SIDE BY SIDE
         Dim result As Boolean
         Dim myMate As Object
-        Dim lngMate As Long
         Dim swAssy As AssemblyDoc
         Dim swSelMgr As Object
         Dim swModel As ModelDoc2
         Dim swApp As SldWorks.SldWorks
-        Dim dblCenterDistance As Double
         Dim strInst1 As String
         Dim strInst2 As String
         Dim intErrorCode As Long
@@ -242,7 +238,6 @@ Partial Module CadRoutines
         'THIS ROUTINE MATES TWO GEARS SIDE BY SIDE
         Dim result As Boolean
         Dim myMate As Object
-        Dim lngMate As Long
         Dim swAssy As AssemblyDoc
         Dim swSelMgr As Object
         Dim swModel As ModelDoc2

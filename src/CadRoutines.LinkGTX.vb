@@ -30,7 +30,6 @@ Partial Module CadRoutines
         ' Metric is the starting unit. Every product branch sets this again from its own pitch
         ' diameter text.
         Dim DefaultUnits As Double = 1000
-        Dim bIntetOpt As Boolean
 #End Region
 
 #Region "YouAreAuthoring GearTrax under a Debugger"
