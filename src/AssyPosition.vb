@@ -292,11 +292,11 @@ Partial Public Class AssyPosition
         ' Brings the input into the open range -2π to 2π so the thresholds below, which reach only
         ' 7π/4, cover it; 7.0 becomes about 0.717. One turn is removed per pass, so a large input
         ' loops once per turn.
-        While sAngle_rad >= 6.283185307179586
-            sAngle_rad = CSng(sAngle_rad - 6.283185307179586)
+        While sAngle_rad >= 2 * Math.PI
+            sAngle_rad = CSng(sAngle_rad - 2 * Math.PI)
         End While
-        While sAngle_rad <= -6.283185307179586
-            sAngle_rad = CSng(sAngle_rad + 6.283185307179586)
+        While sAngle_rad <= -2 * Math.PI
+            sAngle_rad = CSng(sAngle_rad + 2 * Math.PI)
         End While
         If DefaultGTX.objEllipticalGear.intLobes = 1 Then
             ' sB04big is the polar radius of the ellipse at this angle, and ex is what remains of
@@ -311,11 +311,10 @@ Partial Public Class AssyPosition
             If rs1 > 1 Then rs1 = 1
             Dim intBig As Double = (Formulas.ArcCos(rs1) / 1)
             If sAngle_rad > 0 Then
-                ' The decimal literals are multiples of π/4, the same as the 180 * (k) / 180 * π
-                ' forms: 5.4978 = 7π/4, 4.7124 = 3π/2, 3.9270 = 5π/4, 2.3562 = 3π/4, 1.5708 = π/2
-                ' and 0.7854 = π/4. The first threshold exceeded picks the result, so the tests
-                ' must stay in descending order.
-                If sAngle_rad > (5.497787143782138) Then
+                ' The 180 * (k) / 180 * π thresholds are multiples of π/4: 7π/4 = 5.4978, 3π/2 =
+                ' 4.7124, 5π/4 = 3.9270, 3π/4 = 2.3562, π/2 = 1.5708 and π/4 = 0.7854. The first
+                ' threshold exceeded picks the result, so the tests must stay in descending order.
+                If sAngle_rad > (180 * (7 / 4) / 180 * Math.PI) Then
                     Return CSng(-intBig + 2 * Math.PI)
                 ElseIf sAngle_rad > (180 * (3 / 2) / 180 * Math.PI) Then
                     Return CSng(-intBig + 2 * Math.PI)
@@ -331,19 +330,19 @@ Partial Public Class AssyPosition
                     Return CSng(intBig + 2 * Math.PI)
                 End If
             Else
-                If -sAngle_rad > 5.497787143782138 Then
+                If -sAngle_rad > (180 * (7 / 4) / 180 * Math.PI) Then
                     Return CSng(intBig - 2 * Math.PI)
-                ElseIf -sAngle_rad > 4.71238898038469 Then
+                ElseIf -sAngle_rad > (180 * (3 / 2) / 180 * Math.PI) Then
                     Return CSng(intBig - 2 * Math.PI)
-                ElseIf -sAngle_rad > 3.9269908169872414 Then
+                ElseIf -sAngle_rad > (180 * (5 / 4) / 180 * Math.PI) Then
                     Return CSng(intBig - 2 * Math.PI)
                 ElseIf -sAngle_rad > (180 * (1) / 180 * Math.PI) Then
                     Return CSng(intBig - 2 * Math.PI)
-                ElseIf -sAngle_rad > 2.356194490192345 Then
+                ElseIf -sAngle_rad > (180 * (3 / 4) / 180 * Math.PI) Then
                     Return CSng(-intBig - 2 * Math.PI)
-                ElseIf -sAngle_rad > 1.5707963267948966 Then
+                ElseIf -sAngle_rad > (180 * (1 / 2) / 180 * Math.PI) Then
                     Return CSng(-intBig + 2 * Math.PI)
-                ElseIf -sAngle_rad > 0.7853981633974483 Then
+                ElseIf -sAngle_rad > (180 * (1 / 4) / 180 * Math.PI) Then
                     Return CSng(-intBig + 2 * Math.PI)
                 Else
                     Return CSng(-intBig - 2 * Math.PI)
@@ -359,7 +358,7 @@ Partial Public Class AssyPosition
             If rs1 > 1 Then rs1 = 1
             Dim intBig As Double = (Formulas.ArcCos(rs1) / 2)
             If sAngle_rad > 0 Then
-                If sAngle_rad > (5.497787143782138) Then
+                If sAngle_rad > (180 * (7 / 4) / 180 * Math.PI) Then
                     Return CSng(-intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
                 ElseIf sAngle_rad > (180 * (3 / 2) / 180 * Math.PI) Then
                     Return CSng(-intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
@@ -375,19 +374,19 @@ Partial Public Class AssyPosition
                     Return CSng(intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
                 End If
             Else
-                If -sAngle_rad > 5.497787143782138 Then
+                If -sAngle_rad > (180 * (7 / 4) / 180 * Math.PI) Then
                     Return CSng(intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
                 ElseIf -sAngle_rad > (180 * (3 / 2) / 180 * Math.PI) Then
                     Return CSng(intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
-                ElseIf -sAngle_rad > 3.9269908169872414 Then
+                ElseIf -sAngle_rad > (180 * (5 / 4) / 180 * Math.PI) Then
                     Return CSng(-intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
                 ElseIf -sAngle_rad > Math.PI Then
                     Return CSng(-intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
-                ElseIf -sAngle_rad > 2.356194490192345 Then
+                ElseIf -sAngle_rad > (180 * (3 / 4) / 180 * Math.PI) Then
                     Return CSng(intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
-                ElseIf -sAngle_rad > 1.5707963267948966 Then
+                ElseIf -sAngle_rad > (180 * (1 / 2) / 180 * Math.PI) Then
                     Return CSng(intBig - Math.PI / DefaultGTX.objEllipticalGear.intLobes)
-                ElseIf -sAngle_rad > 0.7853981633974483 Then
+                ElseIf -sAngle_rad > (180 * (1 / 4) / 180 * Math.PI) Then
                     Return CSng(-intBig - Math.PI / DefaultGTX.objEllipticalGear.intLobes)
                 Else
                     Return CSng(-intBig + Math.PI / DefaultGTX.objEllipticalGear.intLobes)
