@@ -236,7 +236,7 @@ Partial Public Class AssyPosition
                             ' Rack cases work in radians. Cangle is half a tooth pitch of the
                             ' parent gear, and the mate angle is converted with pi/180.
                             Cangle = CType(Math.PI / objGearB.intNumberOfTeeth, Single)
-                            Aangle = CType(Me.sngMateAngle * 0.017453292519943295, Single)
+                            Aangle = CType(Me.sngMateAngle * DegToRad, Single)
                             If Not IsEven(objGearB.intNumberOfTeeth) Then
                                 Bangle = 0
                             Else
@@ -244,7 +244,7 @@ Partial Public Class AssyPosition
                             End If
                             Return (-objParentAP.sngMateCompensateAngle + Aangle + Bangle - Cangle)
                         ElseIf objGearB.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then
-                            Aangle = CType(objParentAP.sngMateAngle * 0.017453292519943295, Single)
+                            Aangle = CType(objParentAP.sngMateAngle * DegToRad, Single)
                             Bangle = CType(Math.PI / objGearA.intNumberOfTeeth, Single)
 
                             Cangle = CType((20 / objGearA.intNumberOfTeeth) * objParentAP.sngMateCompensateAngle, Single)
@@ -270,7 +270,7 @@ Partial Public Class AssyPosition
                                 'bangle in radian
                                 'convert angle between centers to tooth angle
 
-                                Bangle = CType(Bangle * (0.017453292519943295) + (Math.PI / objGearA.intNumberOfTeeth), Single)
+                                Bangle = CType(Bangle * DegToRad + (Math.PI / objGearA.intNumberOfTeeth), Single)
 
                                 ' Bangle is in radians here. The parent's compensation angle is
                                 ' scaled by the pitch diameter ratio parent/child, normalized by
@@ -293,9 +293,9 @@ Partial Public Class AssyPosition
                                     End If
                                 End If
                                 If objGearA.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
-                                    Me.sngMateCompensateAngle = CType(((Bangle) * (0.017453292519943295) - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
+                                    Me.sngMateCompensateAngle = CType(((Bangle) * DegToRad - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
                                 Else
-                                    Me.sngMateCompensateAngle = CType(((Bangle) * (0.017453292519943295) - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
+                                    Me.sngMateCompensateAngle = CType(((Bangle) * DegToRad - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
                                 End If
 
                             Else
@@ -308,9 +308,9 @@ Partial Public Class AssyPosition
                                 End If
                                 If objGearA.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
                                     'Internal-External
-                                    Me.sngMateCompensateAngle = CType(((Bangle) * (0.017453292519943295) - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
+                                    Me.sngMateCompensateAngle = CType(((Bangle) * DegToRad - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
                                 Else
-                                    Me.sngMateCompensateAngle = CType(((Bangle) * (0.017453292519943295) - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
+                                    Me.sngMateCompensateAngle = CType(((Bangle) * DegToRad - (objParentAP.sngMateCompensateAngle * (objGearB.dblpitchdiameter / objGearB.Inch * objGearA.Inch / objGearA.dblpitchdiameter))), Single)
                                 End If
 
                             End If

@@ -12,7 +12,7 @@ Partial Public Class AssyPosition
     ''' <summary>
     ''' Equals pi / 180. Dividing by it turns radians back into degrees.
     ''' </summary>
-    Private Const DegToRad As Double = 0.017453292519943295
+    Private Const DegToRad As Double = Math.PI / 180
 
 #End Region
 
