@@ -277,7 +277,7 @@ Partial Public Class AssyPosition
                             ' becomes the stored centre distance.
                             Dim dblBIGdia As Double = objActiveAPParent.dblPitchDiameter
                             Dim dblTB As Double = value
-                            Dim dblRAD As Double = dblTB - 3.141592653589793 * (dblSMdia + dblBIGdia) / 2
+                            Dim dblRAD As Double = dblTB - PI * (dblSMdia + dblBIGdia) / 2
                             ' Solves the belt-length formula L = 2C + PI/2*(D+d) + (D-d)^2/(4C)
                             ' for C. With RAD = L - PI*(D+d)/2 this becomes 8C^2 - 4*RAD*C +
                             ' (D-d)^2 = 0, and the larger root is taken. Example: L = 29.5248, D =
@@ -440,7 +440,7 @@ Partial Public Class AssyPosition
                             Dim dblSMdia As Double = objActiveBP.dblPitchDiameter
                             Dim dblBIGdia As Double = objActiveAPParent.dblPitchDiameter
                             Dim dblTB As Double = dblValue
-                            Dim dblRAD As Double = dblTB - 3.141592653589793 * (dblSMdia + dblBIGdia) / 2
+                            Dim dblRAD As Double = dblTB - PI * (dblSMdia + dblBIGdia) / 2
                             ' Same inversion as the chain setter. For example, a 29.5248 length on
                             ' pitch diameters 4 and 2 gives a centre distance of 10. The order of
                             ' the two diameters does not matter, and a length too short for them
@@ -533,7 +533,7 @@ Partial Public Class AssyPosition
                             Dim dblSMdia As Double = objActiveBP.dblPitchDiameter
                             Dim dblBIGdia As Double = objActiveAPParent.dblPitchDiameter
                             Dim dblTB As Double = dblValue
-                            Dim dblRAD As Double = dblTB - 3.141592653589793 * (dblSMdia + dblBIGdia) / 2
+                            Dim dblRAD As Double = dblTB - PI * (dblSMdia + dblBIGdia) / 2
                             ' Same solution as the gear belt setter; Vee_Belt_Length reads this
                             ' stored centre distance back.
                             Dim dblCD As Double = (dblRAD + Math.Sqrt(dblRAD ^ 2 - (2 * ((dblBIGdia - dblSMdia) ^ 2)))) / (2 * 2)
