@@ -240,7 +240,7 @@ Partial Public Class AssyPosition
                             If Not IsEven(objGearB.intNumberOfTeeth) Then
                                 Bangle = 0
                             Else
-                                Bangle = CSng(0)
+                                Bangle = 0
                             End If
                             Return (-objParentAP.sngMateCompensateAngle + Aangle + Bangle - Cangle)
                         ElseIf objGearB.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then

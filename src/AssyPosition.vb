@@ -304,7 +304,7 @@ Partial Public Class AssyPosition
             ' formula gives radius ex. With a = 2 and b = 1: at angle 0 the radius is 4/(3-1) = 2,
             ' ex = 1, rs1 = (4 - 3)/1 = 1, and ArcCos gives 0. At π the radius is 1, ex = 2, rs1 =
             ' -1, and ArcCos gives π.
-            sB04big = 2 * dbla * dblb / (dbla + dblb - (dbla - dblb) * Math.Cos(CDbl(1 * sAngle_rad)))
+            sB04big = 2 * dbla * dblb / (dbla + dblb - (dbla - dblb) * Math.Cos(1 * sAngle_rad))
             Dim ex As Double = dbla + dblb - sB04big
             Dim rs1 As Double = (2 * dbla * dblb / ex - dbla - dblb) / (dbla - dblb)
             ' Keeps rs1 inside the domain of ArcCos at the upper end.
@@ -352,7 +352,7 @@ Partial Public Class AssyPosition
             ' Every lobe count other than 1 takes this branch. It always uses twice the angle in
             ' the cosine and halves the ArcCos, and the lobe count enters only through the π /
             ' intLobes offset.
-            sB04big = 2 * dbla * dblb / (dbla + dblb - (dbla - dblb) * Math.Cos(CDbl(2 * sAngle_rad)))
+            sB04big = 2 * dbla * dblb / (dbla + dblb - (dbla - dblb) * Math.Cos(2 * sAngle_rad))
             Dim ex As Double = dbla + dblb - sB04big
             Dim rs1 As Double = (2 * dbla * dblb / ex - dbla - dblb) / (dbla - dblb)
             If rs1 > 1 Then rs1 = 1
