@@ -146,7 +146,7 @@ Partial Module CadRoutines
       Else
         Dim swModelDocExtension As SldWorks.ModelDocExtension
         swModelDocExtension = swModelActive.Extension
-        swAnnotationTable = swModelDocExtension.InsertGeneralTableAnnotation(True, CDbl(0), CDbl(0), 1, "", intN, 2)
+        swAnnotationTable = swModelDocExtension.InsertGeneralTableAnnotation(True, 0, 0, 1, "", intN, 2)
 
       End If
 
