@@ -621,30 +621,30 @@ Partial Module CadRoutines
     ''' </summary>
     Function AddBevelToAssembly(myCad As Object, myAssy As Object, strName As String, strText As String, X As Double, Y As Double, Z As Double, sngRotationRAD As Single, sngShaftAngleRAD As Single, chrAxis As Char) As Object
         Dim add1 As Object = myAssy
-        Dim num25(0) As String
-        Dim num26(15) As Double
+        Dim strComponentNames(0) As String
+        Dim dblTransform(15) As Double
         Dim addcomp As Object
 
 
-        num25(0) = strName
+        strComponentNames(0) = strName
         'X,Y,Z, 3 columns rotation matrix, translation vector
-        num26(0) = 0
-        num26(1) = 1
-        num26(2) = 0
-        num26(3) = -Math.Cos(sngShaftAngleRAD)
-        num26(4) = 0
-        num26(5) = -Math.Sin(sngShaftAngleRAD)
-        num26(6) = -Math.Sin(sngShaftAngleRAD)
-        num26(7) = 0
-        num26(8) = Math.Cos(sngShaftAngleRAD)
+        dblTransform(0) = 0
+        dblTransform(1) = 1
+        dblTransform(2) = 0
+        dblTransform(3) = -Math.Cos(sngShaftAngleRAD)
+        dblTransform(4) = 0
+        dblTransform(5) = -Math.Sin(sngShaftAngleRAD)
+        dblTransform(6) = -Math.Sin(sngShaftAngleRAD)
+        dblTransform(7) = 0
+        dblTransform(8) = Math.Cos(sngShaftAngleRAD)
         ' Specifie le placement du Component
         ' X,Y,Z
-        num26(9) = X
-        num26(10) = Y
-        num26(11) = Z
-        num26(12) = 1
+        dblTransform(9) = X
+        dblTransform(10) = Y
+        dblTransform(11) = Z
+        dblTransform(12) = 1
         Try
-            addcomp = add1.AddComponents(num25, num26)
+            addcomp = add1.AddComponents(strComponentNames, dblTransform)
             ' AddComponents returns an array whose first element is the added component. An
             ' exception shows a message and leads to Nothing.
             AddBevelToAssembly = addcomp(0)
@@ -652,7 +652,7 @@ Partial Module CadRoutines
 
         Catch exception1 As Exception
 
-            MessageBox.Show("Could Not open " & num25(0).ToString, "GearTrax", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
+            MessageBox.Show("Could Not open " & strComponentNames(0).ToString, "GearTrax", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         End Try
 
         AddBevelToAssembly = Nothing
@@ -664,24 +664,24 @@ Partial Module CadRoutines
     ''' entry 3 is -1. Entries 9–11 hold the translation and 12 the scale.
     ''' </summary>
     Function AddComponentToAssembly(myCad As Object, myAssembly As SldWorks.AssemblyDoc, strName As String, strText As String, X As Double, Y As Double, Z As Double, sngRotationRAD As Single, chrAxis As Char) As Object
-        Dim num1(0) As String
-        Dim num2(15) As Double
+        Dim strComponentNames(0) As String
+        Dim dblTransform(15) As Double
         Dim addcomp As Object
 
         If objAssemblyGearTeq(strText) = True Then Return Nothing
 
 
-        num1(0) = strName
+        strComponentNames(0) = strName
         'X,Y,Z, 3 columns rotation matrix, translation vector
-        num2(0) = Math.Cos(-sngRotationRAD)
-        num2(1) = -Math.Sin(-sngRotationRAD)
-        num2(2) = 0
-        num2(3) = Math.Sin(-sngRotationRAD)
-        num2(4) = Math.Cos(-sngRotationRAD)
-        num2(5) = 0
-        num2(6) = 0
-        num2(7) = 0
-        num2(8) = 1
+        dblTransform(0) = Math.Cos(-sngRotationRAD)
+        dblTransform(1) = -Math.Sin(-sngRotationRAD)
+        dblTransform(2) = 0
+        dblTransform(3) = Math.Sin(-sngRotationRAD)
+        dblTransform(4) = Math.Cos(-sngRotationRAD)
+        dblTransform(5) = 0
+        dblTransform(6) = 0
+        dblTransform(7) = 0
+        dblTransform(8) = 1
         ' Specifie le placement du Component
 
         ' X,Y,Z
@@ -695,13 +695,13 @@ Partial Module CadRoutines
 
         End Select
 
-        num2(9) = X
-        num2(10) = Y
-        num2(11) = Z
-        num2(12) = 1
+        dblTransform(9) = X
+        dblTransform(10) = Y
+        dblTransform(11) = Z
+        dblTransform(12) = 1
         Try
 
-            addcomp = myAssembly.AddComponents(num1, num2)
+            addcomp = myAssembly.AddComponents(strComponentNames, dblTransform)
             ' The first element of the returned array is the component. Failure shows a message
             ' and returns Nothing.
             AddComponentToAssembly = addcomp(0)
@@ -709,7 +709,7 @@ Partial Module CadRoutines
 
         Catch exception1 As Exception
 
-            MessageBox.Show("Could Not open " & num1(0).ToString, "GearTrax", MessageBoxButtons.OK,
+            MessageBox.Show("Could Not open " & strComponentNames(0).ToString, "GearTrax", MessageBoxButtons.OK,
                             MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1,
                             MessageBoxOptions.DefaultDesktopOnly)
         End Try
