@@ -177,26 +177,26 @@ Partial Module CadRoutines
                         If result = Windows.Forms.DialogResult.Yes Then
 
                             myCutEntities = New Microsoft.VisualBasic.Collection
-                            Dim myUnused
-                            myUnused = New Object
+                            Dim objPatternResult
+                            objPatternResult = New Object
                             ' isCut True sweeps the tooth sketch along the helix as a cut. The
                             ' result is Nothing if the sketch or helix is missing, and an empty
                             ' collection if the feature could not be made.
                             myCutEntities = InsertHelixCut(retOpenSketch, retNewSketch, myHelix, myPartFeaturesAll.HelicalGearTooth.CutName, True)
-                            If myCutEntities Is Nothing OrElse myCutEntities.Count = 0 Then myUnused = Nothing
+                            If myCutEntities Is Nothing OrElse myCutEntities.Count = 0 Then objPatternResult = Nothing
 
                             If Not myCutEntities Is Nothing Then
                                 If (myCutEntities.Count > 0) Then
                                     'Add code to attempt to convert the cut to a geometric pattern
                                     If myPartFeaturesAll.Pattern.PatternType = EntitiesCI.PatternType.Circular Then
                                         Try
-                                            ' myUnused starts as a new Object. So return 10 is
+                                            ' objPatternResult starts as a new Object. So return 10 is
                                             ' reached whenever the pattern was not attempted for a
                                             ' non-circular pattern, as well as
                                             ' when the pattern call returns an object. Return 11
                                             ' means the pattern returned Nothing, threw, or the
                                             ' cut produced no features.
-                                            myUnused = PatternCircularCI(swApp, retOpenSketch, myCutEntities(1).Name, myCutEntities,
+                                            objPatternResult = PatternCircularCI(swApp, retOpenSketch, myCutEntities(1).Name, myCutEntities,
                                                                         myZaxis.name, myZaxis,
                                                                         myPartFeaturesAll.Pattern.TeethToPattern,
                                                                         myPartFeaturesAll.Pattern.TeethToPatternGoNoGoSector,
@@ -213,7 +213,7 @@ Partial Module CadRoutines
                             End If
 
                             RestoreStates(swApp, retOpenSketch)
-                            If Not myUnused Is Nothing Then
+                            If Not objPatternResult Is Nothing Then
                                 Return 10
 
                             End If
