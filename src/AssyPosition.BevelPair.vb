@@ -12,7 +12,7 @@ Partial Public Class AssyPosition
     ''' </summary>
     Public Sub SetBevelPairProperties(objB1 As Bevel, objB2 As Bevel)
 
-        Dim radPinionPitchAngle As Double
+        Dim dblPinionPitchAngle As Double
         Dim radGearPitchAngle As Double
         Dim objM As Bevel
         Dim objF As Bevel
@@ -30,14 +30,14 @@ Partial Public Class AssyPosition
                     ' tan of the pinion pitch angle = sin(sum)/(N2/N1 + cos(sum)), then converted
                     ' to degrees. Example: 20 and 40 teeth at 90 gives atan(0.5) = 26.565, leaving
                     ' 63.435 for objB2.
-                    radPinionPitchAngle = Sin(m_dblSumofPitchAngles * Math.PI / 180) / (objB2.intNumberOfTeeth / objB1.intNumberOfTeeth + Cos(m_dblSumofPitchAngles * Math.PI / 180))
-                    radPinionPitchAngle = Math.Atan(radPinionPitchAngle) / (Math.PI / 180)
+                    dblPinionPitchAngle = Sin(m_dblSumofPitchAngles * Math.PI / 180) / (objB2.intNumberOfTeeth / objB1.intNumberOfTeeth + Cos(m_dblSumofPitchAngles * Math.PI / 180))
+                    dblPinionPitchAngle = Math.Atan(dblPinionPitchAngle) / (Math.PI / 180)
                 End If
 
             Case Is < 90 'Angular Bevel Gear Sets with Pitch Angle Less Than 90 Degrees
                 Dim temp2 As Double
                 temp2 = Sin(m_dblSumofPitchAngles * Math.PI / 180) / (objB2.intNumberOfTeeth / objB1.intNumberOfTeeth + Cos(m_dblSumofPitchAngles * Math.PI / 180))
-                radPinionPitchAngle = Math.Atan(temp2) / (Pi / 180)
+                dblPinionPitchAngle = Math.Atan(temp2) / (Pi / 180)
 
             Case Is > 90 'Angular Bevel Gear Sets with Pitch Angle Greater Than 90 Degrees
                 Dim temp4 As Double
@@ -47,22 +47,22 @@ Partial Public Class AssyPosition
                 ' correction.
                 temp4 = Sin(Pi - m_dblSumofPitchAngles * Pi / 180) / (Cos(Pi - m_dblSumofPitchAngles * Pi / 180) - objB2.intNumberOfTeeth / objB1.intNumberOfTeeth)
 
-                radPinionPitchAngle = (Pi - Math.Atan(temp4)) / (Pi / 180)
+                dblPinionPitchAngle = (Pi - Math.Atan(temp4)) / (Pi / 180)
 
                 'Correction
-                If radPinionPitchAngle >= m_dblSumofPitchAngles Then
-                    radPinionPitchAngle = radPinionPitchAngle - 90
+                If dblPinionPitchAngle >= m_dblSumofPitchAngles Then
+                    dblPinionPitchAngle = dblPinionPitchAngle - 90
                 End If
 
-                If radPinionPitchAngle >= m_dblSumofPitchAngles Then
-                    radPinionPitchAngle = radPinionPitchAngle - 90
+                If dblPinionPitchAngle >= m_dblSumofPitchAngles Then
+                    dblPinionPitchAngle = dblPinionPitchAngle - 90
                 End If
 
         End Select
 
-        objB1.dblPitchAngle = radPinionPitchAngle
+        objB1.dblPitchAngle = dblPinionPitchAngle
 
-        radGearPitchAngle = m_dblSumofPitchAngles - radPinionPitchAngle
+        radGearPitchAngle = m_dblSumofPitchAngles - dblPinionPitchAngle
         objB2.dblPitchAngle = radGearPitchAngle
 
         'Calculate Face Angles
