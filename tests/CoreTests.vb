@@ -21,7 +21,7 @@ Public Class CoreTests
         Dim objExport As New CompanyStandards
         objExport.Items.Add(New CompanyStandard)
         objExport.Items.Add(objCS)
-        ' The same formatter and context the export and import buttons use (Form1.13.vb).
+        ' The same formatter and context the export and import buttons use (Form1.ButtonTxtMouseUp.vb).
         Dim objSoap As New SoapFormatter(Nothing, New Runtime.Serialization.StreamingContext(Runtime.Serialization.StreamingContextStates.File))
         Dim ms As New MemoryStream
         objSoap.Serialize(ms, objExport)
