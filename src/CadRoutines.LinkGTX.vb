@@ -535,20 +535,20 @@ TestingCad = False
                 If bolType = True Then
                     GetCustomInfoByActiveConfig(objCadPart, "Code Tooth Thickness", strVal, strResolvedVal)
                     Dim Tooth_Thickness_En As Spur.ToothThicknessCode = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear2.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear2.Code_Tooth_Thickness = Tooth_Thickness_En
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgCode Tooth Thickness", strVal, strResolvedVal)
                     Tooth_Thickness_En = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear1.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear1.Code_Tooth_Thickness = Tooth_Thickness_En
 
                 Else
                     GetCustomInfoByActiveConfig(objCadPart, "Code Tooth Thickness", strVal, strResolvedVal)
                     Dim Tooth_Thickness_En As Spur.ToothThicknessCode = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear1.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear1.Code_Tooth_Thickness = Tooth_Thickness_En
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgCode Tooth Thickness", strVal, strResolvedVal)
                     Tooth_Thickness_En = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear2.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear2.Code_Tooth_Thickness = Tooth_Thickness_En
 
                 End If
 
@@ -556,20 +556,20 @@ TestingCad = False
                 If bolType = True Then
                     GetCustomInfoByActiveConfig(objCadPart, "Gear Tooth Quality", strVal, strResolvedVal)
                     Dim DIN_En As Spur.DIN = [Enum].Parse(GetType(Spur.DIN), strVal)
-                    objSpurGear2.AGMA_Class = DIN_En
+                    objSpurGear2.Gear_Tooth_Quality = DIN_En
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgGear Tooth Quality", strVal, strResolvedVal)
                     DIN_En = [Enum].Parse(GetType(Spur.DIN), strVal)
-                    objSpurGear1.AGMA_Class = DIN_En
+                    objSpurGear1.Gear_Tooth_Quality = DIN_En
 
                 Else
                     GetCustomInfoByActiveConfig(objCadPart, "Gear Tooth Quality", strVal, strResolvedVal)
                     Dim DIN_En As Spur.DIN = [Enum].Parse(GetType(Spur.DIN), strVal)
-                    objSpurGear1.AGMA_Class = DIN_En
+                    objSpurGear1.Gear_Tooth_Quality = DIN_En
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgGear Tooth Quality", strVal, strResolvedVal)
                     DIN_En = [Enum].Parse(GetType(Spur.DIN), strVal)
-                    objSpurGear2.AGMA_Class = DIN_En
+                    objSpurGear2.Gear_Tooth_Quality = DIN_En
 
                 End If
 
@@ -577,41 +577,37 @@ TestingCad = False
                 If bolType = True Then
                     GetCustomInfoByActiveConfig(objCadPart, "Series Allowance", strVal, strResolvedVal)
                     Dim DIN_Allowance_Series_En As Spur.DINAllowanceSeries = [Enum].Parse(GetType(Spur.DINAllowanceSeries), strVal)
-                    objSpurGear2.AGMA_Class = DIN_Allowance_Series_En
+                    objSpurGear2.Series_Allowance = DIN_Allowance_Series_En
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgSeries Allowance", strVal, strResolvedVal)
                     DIN_Allowance_Series_En = [Enum].Parse(GetType(Spur.DINAllowanceSeries), strVal)
-                    objSpurGear1.AGMA_Class = DIN_Allowance_Series_En
+                    objSpurGear1.Series_Allowance = DIN_Allowance_Series_En
 
                 Else
                     GetCustomInfoByActiveConfig(objCadPart, "Series Allowance", strVal, strResolvedVal)
                     Dim DIN_Allowance_Series_En As Spur.DINAllowanceSeries = [Enum].Parse(GetType(Spur.DINAllowanceSeries), strVal)
-                    objSpurGear1.AGMA_Class = DIN_Allowance_Series_En
+                    objSpurGear1.Series_Allowance = DIN_Allowance_Series_En
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgSeries Allowance", strVal, strResolvedVal)
                     DIN_Allowance_Series_En = [Enum].Parse(GetType(Spur.DINAllowanceSeries), strVal)
-                    objSpurGear2.AGMA_Class = DIN_Allowance_Series_En
+                    objSpurGear2.Series_Allowance = DIN_Allowance_Series_En
 
                 End If
 
                 'Series Tolerance
                 If bolType = True Then
                     GetCustomInfoByActiveConfig(objCadPart, "Series Tolerance", strVal, strResolvedVal)
-                    Dim Tooth_Thickness_En As Spur.ToothThicknessCode = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear2.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear2.Series_Tolerance = strVal
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgSeries Tolerance", strVal, strResolvedVal)
-                    Tooth_Thickness_En = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear1.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear1.Series_Tolerance = strVal
 
                 Else
                     GetCustomInfoByActiveConfig(objCadPart, "Series Tolerance", strVal, strResolvedVal)
-                    Dim Tooth_Thickness_En As Spur.ToothThicknessCode = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear1.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear1.Series_Tolerance = strVal
 
                     GetCustomInfoByActiveConfig(objCadPart, "mgSeries Tolerance", strVal, strResolvedVal)
-                    Tooth_Thickness_En = [Enum].Parse(GetType(Spur.ToothThicknessCode), strVal)
-                    objSpurGear2.AGMA_Class = Tooth_Thickness_En
+                    objSpurGear2.Series_Tolerance = strVal
 
                 End If
 

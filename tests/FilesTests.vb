@@ -100,6 +100,35 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub SpurPart_OpenedBySolidWorksPart_KeepsEachToleranceCode()
+        Dim strPart As String = Path.Combine(tmp, "LinkSpurFilesTest.SLDPRT")
+        Using m As New GfxModal(Nothing), kept As New KeptSet(DefaultGTX.objSpurAssy)
+            Dim g1 As Spur = DefaultGTX.objSpurGear1, g2 As Spur = DefaultGTX.objSpurGear2
+            For Each g As Spur In {g1, g2}
+                g.Gear_Standard = Spur.Standards.DIN_867
+            Next
+            g1.AGMA_Class = Spur.AGMA.AGMA_Q8 : g1.Code_Tooth_Thickness = Spur.ToothThicknessCode.B
+            g1.Gear_Tooth_Quality = Spur.DIN.DIN_6 : g1.Series_Allowance = Spur.DINAllowanceSeries.cd : g1.Series_Tolerance = "25"
+            g2.AGMA_Class = Spur.AGMA.AGMA_Q10 : g2.Code_Tooth_Thickness = Spur.ToothThicknessCode.C
+            g2.Gear_Tooth_Quality = Spur.DIN.DIN_7 : g2.Series_Allowance = Spur.DINAllowanceSeries.b : g2.Series_Tolerance = "26"
+            RecalculateALL()
+            CadRoutines.CloseCadDoc(CadRoutines.GetCAD(), Path.GetFileName(strPart))
+            Assert.True(CadRoutines.CreatePartInCad(g2, DefaultGTX.objAPSpurGear2, strPart, 0))
+            g1.AGMA_Class = Spur.AGMA.none : g1.Code_Tooth_Thickness = Spur.ToothThicknessCode.A
+            g1.Gear_Tooth_Quality = Spur.DIN.none : g1.Series_Allowance = Spur.DINAllowanceSeries.none : g1.Series_Tolerance = "none"
+            g2.AGMA_Class = Spur.AGMA.none : g2.Code_Tooth_Thickness = Spur.ToothThicknessCode.A
+            g2.Gear_Tooth_Quality = Spur.DIN.none : g2.Series_Allowance = Spur.DINAllowanceSeries.none : g2.Series_Tolerance = "none"
+            CadRoutines.LinkGTX() ' File > Open by SOLIDWORKS part
+            Assert.Empty(m.Texts)
+            Assert.Equal({Spur.AGMA.AGMA_Q8, Spur.AGMA.AGMA_Q10}, {g1.AGMA_Class, g2.AGMA_Class})
+            Assert.Equal({Spur.ToothThicknessCode.B, Spur.ToothThicknessCode.C}, {g1.Code_Tooth_Thickness, g2.Code_Tooth_Thickness})
+            Assert.Equal({Spur.DIN.DIN_6, Spur.DIN.DIN_7}, {g1.Gear_Tooth_Quality, g2.Gear_Tooth_Quality})
+            Assert.Equal({Spur.DINAllowanceSeries.cd, Spur.DINAllowanceSeries.b}, {g1.Series_Allowance, g2.Series_Allowance})
+            Assert.Equal({"25", "26"}, {g1.Series_Tolerance, g2.Series_Tolerance})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FileOfAnOlderRelease_IsRewrittenToThisAssemblyAndOpens()
         Dim strFile As String = Path.Combine(tmp, "SpurPairSE2021.gtx")
         Using m As New GfxModal(strFile), kept As New KeptSet(DefaultGTX.objSpurAssy)
