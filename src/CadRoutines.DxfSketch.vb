@@ -496,11 +496,12 @@ Partial Module CadRoutines
                     ElseIf TypeOf e Is ArcByCSECI Then
                         Dim ab As ArcByCSECI
                         ab = e
+                        ' A mirror reverses the sweep, so the ends are passed the other way round.
                         If ab.Direction = 1 Then
-                            Call DrawDxfArcByCSE(-ab.Xc, ab.Yc, -ab.Xs, ab.Ys, -ab.Xe, ab.Ye, ab.Layer, 0, tw2)
+                            Call DrawDxfArcByCSE(-ab.Xc, ab.Yc, -ab.Xe, ab.Ye, -ab.Xs, ab.Ys, ab.Layer, 0, tw2)
                         Else
 
-                            Call DrawDxfArcByCSE(-ab.Xc, ab.Yc, -ab.Xe, ab.Ye, -ab.Xs, ab.Ys, ab.Layer, 0, tw2)
+                            Call DrawDxfArcByCSE(-ab.Xc, ab.Yc, -ab.Xs, ab.Ys, -ab.Xe, ab.Ye, ab.Layer, 0, tw2)
                         End If
                     ElseIf TypeOf e Is CircleCI Then
                         Dim cir As CircleCI
@@ -535,10 +536,10 @@ Partial Module CadRoutines
                         Dim ab As ArcByCSECI
                         ab = e
                         If ab.Direction = 1 Then
-                            Call DrawDxfArcByCSE(ab.Xc, -ab.Yc, ab.Xs, -ab.Ys, ab.Xe, -ab.Ye, ab.Layer, 0, tw2)
+                            Call DrawDxfArcByCSE(ab.Xc, -ab.Yc, ab.Xe, -ab.Ye, ab.Xs, -ab.Ys, ab.Layer, 0, tw2)
                         Else
 
-                            Call DrawDxfArcByCSE(ab.Xc, -ab.Yc, ab.Xe, -ab.Ye, ab.Xs, -ab.Ys, ab.Layer, 0, tw2)
+                            Call DrawDxfArcByCSE(ab.Xc, -ab.Yc, ab.Xs, -ab.Ys, ab.Xe, -ab.Ye, ab.Layer, 0, tw2)
                         End If
                     ElseIf TypeOf e Is CircleCI Then
                         Dim cir As CircleCI

@@ -143,6 +143,29 @@ Public Class GraphicsExportTests
     End Function
 
     <Fact>
+    Public Sub DxfSketchMirroredInXAndY_DrawsEachMirroredArcOverTheMirroredSweep()
+        ' One arc from 30 to 60 degrees, counter-clockwise from its start to its end.
+        Dim arc As New ArcByCSECI With {.Direction = 1, .Xs = Math.Cos(Math.PI / 6), .Ys = Math.Sin(Math.PI / 6), .Xe = Math.Cos(Math.PI / 3), .Ye = Math.Sin(Math.PI / 3)}
+        Dim ske As New SketchCI With {.Entities = New Collection}
+        ske.Entities.Add(arc)
+        Dim strFile As String = Path.Combine(tmp, "MirroredArc.DXF")
+        If File.Exists(strFile) Then File.Delete(strFile)
+        Using m As New GfxModal(strFile, DialogResult.No)
+            CadRoutines.DrawDXFSketch(ske, "MirroredArc", ciUnits.Inches, -1, -1)   ' as the elliptical gear's full tooth pattern
+        End Using
+        Dim lines() As String = File.ReadAllLines(strFile)
+        Dim sweeps As New List(Of String)
+        For i As Integer = 1 To lines.Length - 1
+            If lines(i) = "ARC" AndAlso lines(i - 1).Trim = "0" Then
+                Dim j As Integer = Array.IndexOf(lines, "50", i)
+                sweeps.Add(Math.Round(Val(lines(j + 1)), 4) & " to " & Math.Round(Val(lines(j + 3)), 4))
+            End If
+        Next
+        ' The original, its mirror in X, its mirror in Y and the two mirrors together (a half turn).
+        Assert.Equal({"30 to 60", "120 to 150", "-60 to -30", "210 to 240"}, sweeps.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub DxfOfTheExternalSplineIsWrittenWhole()
         ' The entities section is closed and the trailer follows it.
         Dim lines() As String = DxfLines(DefaultGTX.objSplineEXT, "SplineEXT.DXF")
