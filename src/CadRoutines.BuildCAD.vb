@@ -443,9 +443,10 @@ Partial Module CadRoutines
                     DefaultGTX.objBevel02.dblBacklash = GetLinearValueCustomInfo(blnFromFile, "mgBackLash", objCadPart)
                 End If
 
-                DefaultGTX.objBevel01.dblFaceWidth = GetLinearValueCustomInfo(blnFromFile, "MountingDistancePinion", objCadPart)
-
-                DefaultGTX.objBevel02.dblFaceWidth = GetLinearValueCustomInfo(blnFromFile, "MountingDistanceGear", objCadPart)
+                ' "MountingDistancePinion" and "MountingDistanceGear" are not read: a bevel keeps its
+                ' mounting distance as apex-to-crown plus the crown-to-back read above, and its
+                ' Mounting_Distance setter would rework that crown-to-back from the pitch angles and
+                ' spiral that are only read below.
 
                 ' Sum of pitch angles is stored on objAPBevel02, not on the bevel pair.
                 DefaultGTX.objAPBevel02.dblSumofPitchAngles = GetDegreeValueCustomInfo(blnFromFile, "Pitch Angle Sum", objCadPart)

@@ -129,6 +129,32 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub LegacyBevelPart_OpenedBySolidWorksPart_KeepsBothFaceWidths()
+        Using m As New GfxModal(Nothing), kept As New KeptSet(DefaultGTX.objBevelAssy)
+            Dim swApp As Object = CadRoutines.GetCAD()
+            Dim part As Object = swApp.NewDocument(swApp.GetDocumentTemplate(1, "", 0, 0, 0), 0, 0, 0)
+            ' The spur units are judged first from "GearFaceWidth": kept as they are.
+            Dim props As New Dictionary(Of String, String) From {
+                {"GearTrax Build", "7.0"}, {"ProductType", "Bevel Gears"}, {"GearType", "Gear Active"},
+                {"GearFaceWidth", If(DefaultGTX.objSpurGear1.Units = ciUnits.Inches, "1in", "25mm")},
+                {"Pitch Diameter", "4.000in"}, {"Pinion Number of Teeth", "20"}, {"Gear Number of Teeth", "40"},
+                {"Diametral Pitch", "10"}, {"Web", "0.2in"}, {"BevelFaceWidth", "0.5in"}, {"mgBevelFaceWidth", "0.4in"},
+                {"CrowntoBack", "0.6in"}, {"mgCrowntoBack", "0.7in"}, {"Back Lash", "0.002in"}, {"mgBackLash", "0.002in"},
+                {"MountingDistancePinion", "3.25in"}, {"MountingDistanceGear", "2.125in"},
+                {"Pitch Angle Sum", "90deg"}, {"Pressure Angle", "20deg"}, {"Spiral", "No"}}
+            For Each p As KeyValuePair(Of String, String) In props
+                part.CustomInfo(p.Key) = p.Value
+            Next
+            CadRoutines.LinkLegacyGTX(False) ' File > Open legacy by SOLIDWORKS part
+            Assert.Empty(m.Texts)
+            Assert.Equal(0.4, DefaultGTX.objBevel01.dblFaceWidth, 6)
+            Assert.Equal(0.5, DefaultGTX.objBevel02.dblFaceWidth, 6)
+            Assert.Equal(0.7, DefaultGTX.objBevel01.dblCrowntoBack, 6)
+            Assert.Equal(0.6, DefaultGTX.objBevel02.dblCrowntoBack, 6)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FileOfAnOlderRelease_IsRewrittenToThisAssemblyAndOpens()
         Dim strFile As String = Path.Combine(tmp, "SpurPairSE2021.gtx")
         Using m As New GfxModal(strFile), kept As New KeptSet(DefaultGTX.objSpurAssy)
