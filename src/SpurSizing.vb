@@ -475,7 +475,7 @@ Public Class SpurSizing
             If objSpurGear2.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
                 Return 2 * objAPSpurGear2.dblCenterDistanceActual / (dblmg - 1)
             Else
-                Return 2 * objAPSpurGear2.dblCenterDistanceActual / (dblmg - 1)
+                Return 2 * objAPSpurGear2.dblCenterDistanceActual / (dblmg + 1)
             End If
         End Get
     End Property

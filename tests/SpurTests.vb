@@ -123,4 +123,11 @@ Public Class SpurTests
         Assert.Equal(Math.Round(2 * (0.3 * (m + 0.4 * Math.Sqrt(d)) + 4 + 1.6 * Math.Sqrt(2 * m))), s.dblISO_CumulativePitchDeviation_um)
     End Sub
 
+    <Fact>
+    Public Sub Sizing_ExternalPair_PinionDiameterIsTwiceTheCentreDistanceOverRatioPlusOne()
+        UseDefaultSpurPair()
+        ' d = 2C / (mG + 1) for an external pair: 2 x 2.3 / (28 / 18 + 1) = 1.8, the pinion's pitch diameter.
+        Assert.Equal(1.8, objSpurSizingp.dbld, 6)
+    End Sub
+
 End Class
