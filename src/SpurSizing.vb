@@ -961,7 +961,6 @@ Public Class SpurSizing
         Get
             If myS.isHelical Then
                 Dim dblF As Double = myS.dblFaceWidth / myS.Inch * myS.dblNormalPitch
-                dblF = 1
                 Return dblF / dblPx
             Else
                 Return 0

@@ -130,4 +130,19 @@ Public Class SpurTests
         Assert.Equal(1.8, objSpurSizingp.dbld, 6)
     End Sub
 
+    <Fact>
+    Public Sub Sizing_HelicalPair_AxialContactRatioTakesTheFaceWidth()
+        UseDefaultSpurPair()
+        Dim dblWidths() As Double = {DefaultGTX.objSpurGear1.dblFaceWidth, DefaultGTX.objSpurGear2.dblFaceWidth}
+        DefaultGTX.objSpurGear1.dblFaceWidth = 1.5
+        DefaultGTX.objSpurGear2.dblFaceWidth = 1.5
+        DefaultGTX.objSpurGear1.Helix_Angle = "15"
+        ' mF = F / px, with the axial pitch px = pi / (Pn sin 15 deg): 1.5 x 10 x sin 15 / pi = 1.236.
+        Dim dblmF As Double = objSpurSizingg.dblmF
+        DefaultGTX.objSpurGear1.Helix_Angle = "0"
+        DefaultGTX.objSpurGear1.dblFaceWidth = dblWidths(0)
+        DefaultGTX.objSpurGear2.dblFaceWidth = dblWidths(1)
+        Assert.Equal(1.5 * 10 * Math.Sin(15 * Math.PI / 180) / Math.PI, dblmF, 6)
+    End Sub
+
 End Class
