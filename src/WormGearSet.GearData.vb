@@ -511,7 +511,8 @@ Partial Public Class WormGearSet : Inherits Materials
     <Description("Nominal width of the keyway cut into the hub.")>
     Public Property Keyseat_Width_Worm As String
         Get
-            Return Format(dblKeyWidthDworm, strDecimals & LengthUnits)
+            If Me.Keyway_Worm = HubBore.BoreKeyway.Non_Standard Then Return Format(dblKeyWidthDworm, strDecimals & LengthUnits)
+            Return Format(dblKeyWidth(Me.Keyway_Worm, dblWormBore, Inch), strDecimals & LengthUnits)
         End Get
         Set(ByVal Value As String)
             Dim dblKeyWidth As Double
@@ -530,16 +531,16 @@ Partial Public Class WormGearSet : Inherits Materials
                 Case HubBore.BoreKeyway.Non_Standard
                     Return Format(dblKeyDepthEworm, strDecimals & LengthUnits)
                 Case HubBore.BoreKeyway.British_Metric_Keyway
-                    dblKeyHt = dblKeyHeight(Me.Keyway, dblBore(Me), Inch)
-                    dblKeyWth = dblKeyWidth(Me.Keyway, dblBore(Me), Inch)
-                    dblKeyDep = dblKeyHt / 2 + dblBore(Me) / 2
+                    dblKeyHt = dblKeyHeight(Me.Keyway_Worm, dblWormBore, Inch)
+                    dblKeyWth = dblKeyWidth(Me.Keyway_Worm, dblWormBore, Inch)
+                    dblKeyDep = dblKeyHt / 2 + dblWormBore / 2
                     ' Key height / 2 + bore / 2 is the keyseat bottom measured from the bore
                     ' centre. Subtracting the half-chord sqrt(r^2 - (w/2)^2) gives the depth along
                     ' the keyway side. For example, bore 1.0, width 0.25 and height 0.25 give
                     ' 0.625 - 0.4841 = 0.1409.
-                    Return Format(dblKeyDep - Sqrt(((dblBore(Me) / 2) ^ 2 - (dblKeyWth / 2) ^ 2)), strDecimals & LengthUnits)
+                    Return Format(dblKeyDep - Sqrt(((dblWormBore / 2) ^ 2 - (dblKeyWth / 2) ^ 2)), strDecimals & LengthUnits)
                 Case Else
-                    dblKeyHt = dblKeyHeight(Me.Keyway, dblBore(Me), Inch)
+                    dblKeyHt = dblKeyHeight(Me.Keyway_Worm, dblWormBore, Inch)
                     ' Keyways other than Non_Standard and British metric use half the key height
                     ' as the depth.
                     Return Format(dblKeyHt / 2, strDecimals & LengthUnits)

@@ -53,7 +53,7 @@ Partial Public Class WormGearSet
                 Case HubBore.BoreKeyway.Non_Standard
                     DrawBoreRev2(G, HelixPen, "X", .dblWormBore, .dblWormBoreChamfer, -WGS.dblWormLength / 2, WGS.dblWormLength / 2, .Keyway_Worm, .dblKeyWidthDworm, .dblKeyDepthEworm, myAP.sngMateCompensateAngle, 0, 0, 0, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, myAP.dblBevelShaftAngle, 0 + myAP.sngMateCompensateAngle, sngEW, sngNS, Scale / WGS.Inch)
                 Case Else
-                    DrawBoreRev2(G, HelixPen, "X", .dblWormBore, .dblWormBoreChamfer, -WGS.dblWormLength / 2, WGS.dblWormLength / 2, .Keyway_Worm, .dblKeyWidth(.Keyway_Worm, .dblBore(WGS), WGS.Inch), .dblKeyHeight(.Keyway_Worm, .dblBore(WGS), .Inch), myAP.sngMateCompensateAngle, 0, 0, 0, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, myAP.dblBevelShaftAngle, 0 + myAP.sngMateCompensateAngle, sngEW, sngNS, Scale / WGS.Inch)
+                    DrawBoreRev2(G, HelixPen, "X", .dblWormBore, .dblWormBoreChamfer, -WGS.dblWormLength / 2, WGS.dblWormLength / 2, .Keyway_Worm, .dblKeyWidth(.Keyway_Worm, .dblWormBore, WGS.Inch), .dblKeyHeight(.Keyway_Worm, .dblWormBore, .Inch), myAP.sngMateCompensateAngle, 0, 0, 0, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, myAP.dblBevelShaftAngle, 0 + myAP.sngMateCompensateAngle, sngEW, sngNS, Scale / WGS.Inch)
             End Select
         End With
         If Default1.blnMouseDownSmoothing = False Then

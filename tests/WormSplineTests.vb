@@ -66,6 +66,23 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub WormSet_WormKeyseat_TakesTheWormKeywayAndBore_NotTheWheels()
+        Dim w = NewWorm()
+        w.Keyway = HubBore.BoreKeyway.Bore_only
+        w.Keyway_Worm = HubBore.BoreKeyway.ANSI_Square_Keyway
+        w.dblWormBore = 0.5
+        ' ANSI square key for a 0.5 in bore: 0.125 wide and high; the hub keyseat is half the height.
+        Dim intPixels(1) As Integer
+        For i As Integer = 0 To 1
+            w.dblBore(w) = {0.5, 2.0}(i)
+            Assert.Equal(Format(0.0625, w.strDecimals & w.LengthUnits), w.Keyseat_Depth_Worm)
+            Assert.Equal(Format(0.125, w.strDecimals & w.LengthUnits), w.Keyseat_Width_Worm)
+            intPixels(i) = DrawnPixels(Sub(g, p, ap) WormGearSet.DrawWormRevolve(w, ap, g, p, 0, 0, 0, 1))
+        Next
+        Assert.Equal(intPixels(0), intPixels(1))                                   ' the wheel bore leaves the worm as it is
+    End Sub
+
+    <Fact>
     Public Sub AnsiSplinePair_Dimensions_AndDraw()
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         For Each s As Object In {se, si}
