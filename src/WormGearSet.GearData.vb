@@ -331,7 +331,7 @@ Partial Public Class WormGearSet : Inherits Materials
                 ' The backlash is doubled and multiplied by the cosine of the lead angle before it
                 ' reduces the thread space term.
                 Dim dblAa As Double = dblBacklashWorm * (25.4 / Inch) * 2 * Cos(dblWormHelixAngle * DegreesToRadians)
-                Dim dblC As Double = dblWormPitchDiameter * (25.4 / Inch) - (PI * dblModuleNormal + dblAa) / (2 * Tan(dblNormalPressureAngle * DegreesToRadians)) + (dblPinDiameterMM * (1 + 1 / Sin(dblNormalPressureAngle * DegreesToRadians)) - dblPinDiameterMM * Cos(dblNormalPressureAngle * DegreesToRadians) * Sin(dblWormHelixAngle * DegreesToRadians) ^ 2 / (2 * dblPinDiameterMM))
+                Dim dblC As Double = dblWormPitchDiameter * (25.4 / Inch) - (PI * dblModuleNormal + dblAa) / (2 * Tan(dblNormalPressureAngle * DegreesToRadians)) + (dblPinDiameterMM * (1 + 1 / Sin(dblNormalPressureAngle * DegreesToRadians)) - (dblPinDiameterMM * Cos(dblNormalPressureAngle * DegreesToRadians) * Sin(dblWormHelixAngle * DegreesToRadians)) ^ 2 / (2 * dblWormPitchDiameter * (25.4 / Inch)))
                 If Units = ciUnits.Inches Then dblOver3Pins = dblC / 25.4 Else dblOver3Pins = dblC
             Else
                 Dim dblAas As Double = Atan(Tan(dblNormalPressureAngle * DegreesToRadians) / Sin(dblWormHelixAngle * DegreesToRadians)) / DegreesToRadians

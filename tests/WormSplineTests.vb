@@ -83,6 +83,18 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub WormSet_OverThreeWires_WithBacklash_TakesTheLeadAngleTermOverThePitchDiameter()
+        Dim w = NewWorm()
+        w.Backlash_Worm = "0.002in"
+        ' Three wires in the normal plane, in mm: d1 - (pi mn + 2 B cos g) / (2 tan an) + dp (1 + 1 / sin an)
+        ' - (dp cos an sin g)^2 / (2 d1).
+        Dim d1 As Double = 1.5 * 25.4, dp As Double = w.dblPinDiameterMM, B As Double = 0.002 * 25.4
+        Dim g As Double = w.dblWormHelixAngle * Math.PI / 180, an As Double = w.dblNormalPressureAngle * Math.PI / 180
+        Dim M As Double = d1 - (Math.PI * w.dblModuleNormal + 2 * B * Math.Cos(g)) / (2 * Math.Tan(an)) + dp * (1 + 1 / Math.Sin(an)) - (dp * Math.Cos(an) * Math.Sin(g)) ^ 2 / (2 * d1)
+        Assert.Equal(M / 25.4, w.dblOver3Pins, 6)
+    End Sub
+
+    <Fact>
     Public Sub AnsiSplinePair_Dimensions_AndDraw()
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         For Each s As Object In {se, si}
