@@ -156,6 +156,8 @@ Partial Module Formulas
                     Case Is <= 82 : GetSpanNumberOfTeethDIN5480 = 7
                     Case Is <= 98 : GetSpanNumberOfTeethDIN5480 = 8
                     Case Is <= 110 : GetSpanNumberOfTeethDIN5480 = 9
+                    ' No series size lies between 110 and 120; 120 x 2 x 58 (x = +0.45) takes 11.
+                    Case Is <= 119 : GetSpanNumberOfTeethDIN5480 = 10
                     Case Is <= 130 : GetSpanNumberOfTeethDIN5480 = 11
                     Case Is <= 140 : GetSpanNumberOfTeethDIN5480 = 12
                     Case Else : GetSpanNumberOfTeethDIN5480 = 13

@@ -150,6 +150,20 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub DinSpline_Module2_56Teeth_GagesOverTenTeeth()
+        Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
+        For Each s As Object In {se, si}
+            s.Standard = SplineInherit.InternationalStandard.DIN_5480
+            s.intNumberOfTeeth = 56                                                ' outside the series: x = 0, as the screen sets it
+            s.dblAddModCoef = 0
+        Next
+        Assert.Equal(114, se.dblDINReferenceDiameter, 6)                          ' module 2: 112 + 2.2
+        ' k = z * 30 / 180 + 0.5 = 9.8; over 11 teeth the flanks would be met beyond the tip.
+        Assert.Equal(" 10", se.Chordal_Measurement_Teeth_to_Gage_Over)
+        Assert.Equal(10, si.intNumberOfTeethtoGageOver)
+    End Sub
+
+    <Fact>
     Public Sub DinSplinePair_35x2x16_Dimensions()
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         se.Standard = SplineInherit.InternationalStandard.DIN_5480
