@@ -5,8 +5,8 @@ Partial Module Formulas
     ''' <summary>
     ''' Finds the circular tooth thickness at the pitch circle that gives InputMeasurement as the
     ''' span over BetweenTeeth teeth. It does this by scanning K rather than inverting the span
-    ''' formula. Returns -99 for helical gears, and in the external branch also when the span
-    ''' calculation throws.
+    ''' formula. Returns -99 for helical gears, when no thickness up to dblMaxTT reaches
+    ''' InputMeasurement, and in the external branch also when the span calculation throws.
     ''' </summary>
     Public Function GetToothThicknessBySpan(ByVal PitchDiameter As Double, ByVal Addendum As Double, ByVal BaseDiameter As Double, ByVal PA As Double, ByVal NormalDP As Double, ByVal Teeth As Integer, ByVal dblHelicalAngle As Double, ByVal BetweenTeeth As Integer, ByVal blnExternal As Boolean, ByVal InputMeasurement As Double, ByVal dblMaxTT As Double) As Double
         'Get Tooth Thickness based on Span Measurement
@@ -36,7 +36,7 @@ Partial Module Formulas
                 StartK = -dblMaxTT / 10
                 ' Passes run at steps of about 0.01, 0.001, and so on down to about 0.0000001,
                 ' then stop. The step i only shrinks when some K in the range gives a span above
-                ' InputMeasurement.
+                ' InputMeasurement; a pass where none does returns -99.
                 Do Until i < 0.0000001
                     ' The span rises linearly with K because Cos(PA) > 0 for PA below 90. So the
                     ' first K that overshoots marks the crossing for this step size.
@@ -61,6 +61,8 @@ Partial Module Formulas
                             Exit For
                         End If
                     Next
+                    ' No K up to dblMaxTT overshoots, so no thickness reaches InputMeasurement.
+                    If K > dblMaxTT Then Return -99
                 Loop
                 ' K is the first value whose span exceeds InputMeasurement on the finest pass. It
                 ' sits at most one final step above the exact thickness.
@@ -84,6 +86,7 @@ Partial Module Formulas
                             Exit For
                         End If
                     Next
+                    If K > dblMaxTT Then Return -99
                 Loop
                 GetToothThicknessBySpan = K
             End If

@@ -569,9 +569,17 @@ Partial Public Class Spur
                     Dim myThickness As Double
                     If External_Internal_Rack = ExternalInternalRack.External Then
                         myThickness = Formulas.GetToothThicknessBySpan(dblPitchDiameter, dblAddendum, dblBaseDiameter, dblPressureAngle, dblNormalPitch, intNumberOfTeeth, dblHelicalAngle, intNumberOfTeethtoGageOver, True, dblValue, dblCirclePitch)
+                        If myThickness = -99 Then
+                            System.Windows.Forms.MessageBox.Show("GearTrax was not able to compute the information specified.", "GearTrax", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Exit Property
+                        End If
                         System.Windows.Forms.MessageBox.Show("A " + Pitch_Diametral + " diametral pitch gear with " + intNumberOfTeeth.ToString + " teeth and a span measurement of " + Format(Math.Round(dblValue, 5), "0.00000") + " will have a tooth thickness of " + Format(Math.Round(myThickness, 5), "0.00000"), "GearTrax", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     ElseIf External_Internal_Rack = ExternalInternalRack.Internal Then
                         myThickness = Formulas.GetToothThicknessBySpan(dblPitchDiameter, dblAddendum, dblBaseDiameter, dblPressureAngle, dblNormalPitch, intNumberOfTeeth, dblHelicalAngle, intNumberOfTeethtoGageOver, False, dblValue, dblCirclePitch)
+                        If myThickness = -99 Then
+                            System.Windows.Forms.MessageBox.Show("GearTrax was not able to compute the information specified.", "GearTrax", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Exit Property
+                        End If
                         Dim spaceWidth As Double
                         ' For internal gears the message labels this complement as tooth thickness
                         ' and the GetToothThicknessBySpan result as space width.

@@ -72,6 +72,20 @@ Public Class SpurTests
     End Sub
 
     <Fact>
+    Public Sub SpanMeasurement_Unreachable_SaysSoAndReturns()
+        Dim s As New Spur("SpurSpan")
+        s.Units = ciUnits.Inches
+        s.intNumberOfTeeth = 18
+        Using m As New GfxModal(Nothing)
+            s.Span_Measurement = "100"                                                 ' no tooth up to the circular pitch reaches 100 in
+            s.External_Internal_Rack = Spur.ExternalInternalRack.Internal
+            s.Span_Measurement = "100"
+            Assert.Equal(2, m.Texts.Count)
+            Assert.All(m.Texts, Sub(t) Assert.StartsWith("GearTrax was not able to compute", t))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub BevelPair_TakesItsPitchAnglesFromTheToothCounts()
         If DefaultGTX.objBevelAssy.colAssyPositions.Count = 0 Then DefaultGTX.CreateAssemblies()
         Default1.objAssemblyGearTeq = DefaultGTX.objBevelAssy
