@@ -368,7 +368,7 @@ Public MustInherit Class HubBore
             ' Any error while updating the spline bore returns the stored bore instead of raising.
             On Error GoTo Whoa
 
-            Select Case objMe
+            Select Case True
                 Case TypeOf objMe Is SplineInternal
                     With objMe
                         objMe.dblBore(objMe) = ((.dblMinorDiameter / .Inch) * objMe.Inch)
