@@ -56,90 +56,90 @@ Partial Class SplineExternal
                     ' previous bound. Module 0.55 lands in the 0.6 band and module 0.7 in the 0.75
                     ' band. Modules above 10 reach Case Else and get 0.
                     Select Case dblModule
-                        ' These table values are returned as they stand. No Inch / 25.4 scaling is
-                        ' applied to them, unlike the formula branches.
+                        ' These table values are in millimetres and take the same Inch / 25.4
+                        ' scaling as the formula branches.
                         Case Is <= 0.5
-                            If intNumberOfTeeth < 17 Then Return 1.25
-                            Return 1
+                            If intNumberOfTeeth < 17 Then Return 1.25 * Inch / 25.4
+                            Return 1 * Inch / 25.4
                         Case Is <= 0.6
                             Select Case intNumberOfTeeth
                                 Case 8
-                                    Return 1.75
+                                    Return 1.75 * Inch / 25.4
                                 Case 10, 13, 18
-                                    Return 1.5
+                                    Return 1.5 * Inch / 25.4
                                 Case Else
-                                    Return 1.25
+                                    Return 1.25 * Inch / 25.4
                             End Select
                         Case Is <= 0.75
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 2.75
+                                    Return 2.75 * Inch / 25.4
                                 Case 8, 9, 14
-                                    Return 1.75
+                                    Return 1.75 * Inch / 25.4
                                 Case 10
-                                    Return 2
+                                    Return 2 * Inch / 25.4
                                 Case Else
-                                    Return 1.5
+                                    Return 1.5 * Inch / 25.4
                             End Select
                         Case Is <= 0.8
                             Select Case intNumberOfTeeth
                                 Case 6, 7, 8
-                                    Return 2.25
+                                    Return 2.25 * Inch / 25.4
                                 Case 10, 11, 12, 16, 17, 18, 23
-                                    Return 1.75
+                                    Return 1.75 * Inch / 25.4
                                 Case 13
-                                    Return 2
+                                    Return 2 * Inch / 25.4
                                 Case Else
-                                    Return 1.5
+                                    Return 1.5 * Inch / 25.4
                             End Select
                         Case Is <= 1
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                                 Case 7
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case 8
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 ' Teeth 6, 7 and 8 are caught above, so this band covers 9 and 10
                                 ' and any count under 6.
                                 Case Is <= 10
-                                    Return 2.75
+                                    Return 2.75 * Inch / 25.4
                                 Case Is <= 14
-                                    Return 2.5
+                                    Return 2.5 * Inch / 25.4
                                 ' Covers 15 to 22. A count of 23 skips to Case Else and gets 2,
                                 ' and 24 is handled separately.
                                 Case Is <= 22
-                                    Return 2.25
+                                    Return 2.25 * Inch / 25.4
                                 Case 24
                                     ' The reference diameter is compared for exact equality. Only
                                     ' a value stored as exactly 25 takes the alternative pin;
                                     ' 25.0001 gets 2.25.
-                                    If dblDINReferenceDiameter = 25 Then Return 2
-                                    Return 2.25
+                                    If dblDINReferenceDiameter = 25 Then Return 2 * Inch / 25.4
+                                    Return 2.25 * Inch / 25.4
                                 Case Else
-                                    Return 2
+                                    Return 2 * Inch / 25.4
                             End Select
                         Case Is <= 1.25
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case 7
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case 8, 11
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case 9, 12, 15, 19
-                                    Return 2.75
+                                    Return 2.75 * Inch / 25.4
                                 Case 14
-                                    If dblDINReferenceDiameter = 19 Then Return 2.5
-                                    Return 3
+                                    If dblDINReferenceDiameter = 19 Then Return 2.5 * Inch / 25.4
+                                    Return 3 * Inch / 25.4
                                 Case 18
-                                    If dblDINReferenceDiameter = 24 Then Return 2.5
-                                    Return 2.75
+                                    If dblDINReferenceDiameter = 24 Then Return 2.5 * Inch / 25.4
+                                    Return 2.75 * Inch / 25.4
                                 Case 22
-                                    If dblDINReferenceDiameter = 29 Then Return 2.5
-                                    Return 2.75
+                                    If dblDINReferenceDiameter = 29 Then Return 2.5 * Inch / 25.4
+                                    Return 2.75 * Inch / 25.4
                                 Case Else
-                                    Return 2.5
+                                    Return 2.5 * Inch / 25.4
                             End Select
                         Case Is <= 1.5
                             ' For modules above 1.25 up to 1.5, the pin depends on the reference
@@ -148,138 +148,138 @@ Partial Class SplineExternal
                             ' 4.
                             Select Case dblDINReferenceDiameter
                                 Case Is <= 12
-                                    Return 5.5
+                                    Return 5.5 * Inch / 25.4
                                 Case Is <= 13
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                                 Case Is <= 14
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 15
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case Is <= 16
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 17
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 18
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                                 Case Is <= 19
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 20
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case Is <= 21
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 22
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 23
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case Is <= 24
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 25
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 26
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case Is <= 27
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 28
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 29
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case Is <= 30
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 ' This band covers diameters above 30 up to 32, and the same
                                 ' skip-one pattern repeats at 35 and 38.
                                 Case Is <= 32
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case Is <= 33
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 35
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case Is <= 36
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 38
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                                 Case Is <= 39
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Else
-                                    Return 3
+                                    Return 3 * Inch / 25.4
                             End Select
                         Case Is <= 1.75
                             ' Modules above 1.5 up to 1.75 are also keyed by reference diameter.
                             ' The wider bands from 40 upward cover several diameters each.
                             Select Case dblDINReferenceDiameter
                                 Case Is <= 13
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case Is <= 14
-                                    Return 6
+                                    Return 6 * Inch / 25.4
                                 Case Is <= 15
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case Is <= 16
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 17
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case Is <= 18
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 19
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case Is <= 20
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 21
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case Is <= 22
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 23
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 24
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                                 Case Is <= 25
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 26
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                                 Case Is <= 27
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 28
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                                 Case Is <= 29
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 30
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 31
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 32
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case Is <= 33
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 34
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 35
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                                 Case Is <= 40
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 42
-                                    Return 3.75
+                                    Return 3.75 * Inch / 25.4
                                 Case Is <= 55
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 65
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 70
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 72
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 82
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 95
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 98
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                                 Case Is <= 100
-                                    Return 3.25
+                                    Return 3.25 * Inch / 25.4
                                 Case Is <= 120
                                     ' In the band above 100 up to 120, only a 67-tooth spline
                                     ' takes 3.25. Every other count gets 3.5, the same as Case
                                     ' Else.
-                                    If intNumberOfTeeth = 67 Then Return 3.25
-                                    Return 3.5
+                                    If intNumberOfTeeth = 67 Then Return 3.25 * Inch / 25.4
+                                    Return 3.5 * Inch / 25.4
                                 Case Else
-                                    Return 3.5
+                                    Return 3.5 * Inch / 25.4
                             End Select
                         Case Is <= 2
                             ' From module 2 upward the selection goes back to tooth count, with
@@ -287,246 +287,246 @@ Partial Class SplineExternal
                             ' counts.
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    If dblDINReferenceDiameter = 15 Then Return 5.5
-                                    Return 8
+                                    If dblDINReferenceDiameter = 15 Then Return 5.5 * Inch / 25.4
+                                    Return 8 * Inch / 25.4
                                 Case 7
-                                    If dblDINReferenceDiameter = 17 Then Return 5
-                                    Return 6
+                                    If dblDINReferenceDiameter = 17 Then Return 5 * Inch / 25.4
+                                    Return 6 * Inch / 25.4
                                 Case 8
-                                    Return 6
+                                    Return 6 * Inch / 25.4
                                 Case 9
-                                    Return 5.5
+                                    Return 5.5 * Inch / 25.4
                                 Case 11
-                                    Return 4.5
+                                    Return 4.5 * Inch / 25.4
                                 Case 12, 13
-                                    Return 5
+                                    Return 5 * Inch / 25.4
                                 Case 14
-                                    If dblDINReferenceDiameter = 30 Then Return 4
-                                    Return 4.5
+                                    If dblDINReferenceDiameter = 30 Then Return 4 * Inch / 25.4
+                                    Return 4.5 * Inch / 25.4
                                 Case Else
-                                    Return 4
+                                    Return 4 * Inch / 25.4
                             End Select
                         Case Is <= 2.5
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 9
+                                    Return 9 * Inch / 25.4
                                 Case 7, 8
-                                    Return 7
+                                    Return 7 * Inch / 25.4
                                 Case 10
-                                    If dblDINReferenceDiameter = 28 Then Return 5
-                                    Return 6.5
+                                    If dblDINReferenceDiameter = 28 Then Return 5 * Inch / 25.4
+                                    Return 6.5 * Inch / 25.4
                                 Case 11, 12
-                                    Return 6
+                                    Return 6 * Inch / 25.4
                                 Case 13
-                                    Return 5.5
+                                    Return 5.5 * Inch / 25.4
                                 Case 14
-                                    If dblDINReferenceDiameter = 38 Then Return 5
-                                    Return 6
+                                    If dblDINReferenceDiameter = 38 Then Return 5 * Inch / 25.4
+                                    Return 6 * Inch / 25.4
                                 Case 18
-                                    If dblDINReferenceDiameter = 48 Then Return 5
-                                    Return 5.5
+                                    If dblDINReferenceDiameter = 48 Then Return 5 * Inch / 25.4
+                                    Return 5.5 * Inch / 25.4
                                 Case 22
-                                    If dblDINReferenceDiameter = 58 Then Return 5
-                                    Return 5.5
+                                    If dblDINReferenceDiameter = 58 Then Return 5 * Inch / 25.4
+                                    Return 5.5 * Inch / 25.4
                                 Case Else
-                                    Return 5
+                                    Return 5 * Inch / 25.4
                             End Select
                         Case Is <= 3
                             Select Case intNumberOfTeeth
                                 Case 6, 7, 9, 10, 13
-                                    Return 7
+                                    Return 7 * Inch / 25.4
                                 Case 8
-                                    If dblDINReferenceDiameter = 28 Then Return 7
-                                    Return 8
+                                    If dblDINReferenceDiameter = 28 Then Return 7 * Inch / 25.4
+                                    Return 8 * Inch / 25.4
                                 Case 11
-                                    If dblDINReferenceDiameter = 37 Then Return 6
-                                    Return 7
+                                    If dblDINReferenceDiameter = 37 Then Return 6 * Inch / 25.4
+                                    Return 7 * Inch / 25.4
                                 Case 12
-                                    If dblDINReferenceDiameter = 40 Then Return 6
-                                    Return 7
+                                    If dblDINReferenceDiameter = 40 Then Return 6 * Inch / 25.4
+                                    Return 7 * Inch / 25.4
                                 Case 14
-                                    If dblDINReferenceDiameter = 45 Then Return 6
-                                    If dblDINReferenceDiameter = 47 Then Return 6
-                                    Return 7
+                                    If dblDINReferenceDiameter = 45 Then Return 6 * Inch / 25.4
+                                    If dblDINReferenceDiameter = 47 Then Return 6 * Inch / 25.4
+                                    Return 7 * Inch / 25.4
                                 Case 18
-                                    If dblDINReferenceDiameter = 58 Then Return 6
-                                    Return 7
+                                    If dblDINReferenceDiameter = 58 Then Return 6 * Inch / 25.4
+                                    Return 7 * Inch / 25.4
                                 Case Else
-                                    Return 6
+                                    Return 6 * Inch / 25.4
                             End Select
                         Case Is <= 4
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 15
+                                    Return 15 * Inch / 25.4
                                 Case 7
-                                    Return 11
+                                    Return 11 * Inch / 25.4
                                 Case 8
-                                    If dblDINReferenceDiameter = 37 Then Return 9
-                                    If dblDINReferenceDiameter = 38 Then Return 10
-                                    Return 12
+                                    If dblDINReferenceDiameter = 37 Then Return 9 * Inch / 25.4
+                                    If dblDINReferenceDiameter = 38 Then Return 10 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 9, 12
-                                    Return 6
+                                    Return 6 * Inch / 25.4
                                 Case 10
-                                    If dblDINReferenceDiameter = 45 Then Return 8
-                                    Return 10
+                                    If dblDINReferenceDiameter = 45 Then Return 8 * Inch / 25.4
+                                    Return 10 * Inch / 25.4
                                 Case 11
-                                    If dblDINReferenceDiameter = 50 Then Return 9
-                                    Return 10
+                                    If dblDINReferenceDiameter = 50 Then Return 9 * Inch / 25.4
+                                    Return 10 * Inch / 25.4
                                 Case 13
-                                    If dblDINReferenceDiameter = 58 Then Return 8
-                                    Return 10
+                                    If dblDINReferenceDiameter = 58 Then Return 8 * Inch / 25.4
+                                    Return 10 * Inch / 25.4
                                 Case 15
-                                    If dblDINReferenceDiameter = 65 Then Return 8
-                                    Return 9
+                                    If dblDINReferenceDiameter = 65 Then Return 8 * Inch / 25.4
+                                    Return 9 * Inch / 25.4
                                 Case 16
-                                    If dblDINReferenceDiameter = 72 Then Return 9
-                                    Return 8
+                                    If dblDINReferenceDiameter = 72 Then Return 9 * Inch / 25.4
+                                    Return 8 * Inch / 25.4
                                 Case 18
-                                    If dblDINReferenceDiameter = 78 Then Return 8
-                                    Return 9
+                                    If dblDINReferenceDiameter = 78 Then Return 8 * Inch / 25.4
+                                    Return 9 * Inch / 25.4
                                 Case 20
-                                    If dblDINReferenceDiameter = 85 Then Return 8
-                                    Return 9
+                                    If dblDINReferenceDiameter = 85 Then Return 8 * Inch / 25.4
+                                    Return 9 * Inch / 25.4
                                 Case Else
-                                    Return 8
+                                    Return 8 * Inch / 25.4
                             End Select
                         Case Is <= 5
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 18
+                                    Return 18 * Inch / 25.4
                                 Case 7
-                                    If dblDINReferenceDiameter = 42 Then Return 12
-                                    Return 16
+                                    If dblDINReferenceDiameter = 42 Then Return 12 * Inch / 25.4
+                                    Return 16 * Inch / 25.4
                                 Case 8
-                                    If dblDINReferenceDiameter = 50 Then Return 14
-                                    Return 12
+                                    If dblDINReferenceDiameter = 50 Then Return 14 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 9
-                                    If dblDINReferenceDiameter = 52 Then Return 11
-                                    Return 14
+                                    If dblDINReferenceDiameter = 52 Then Return 11 * Inch / 25.4
+                                    Return 14 * Inch / 25.4
                                 Case 10
-                                    If dblDINReferenceDiameter = 58 Then Return 12
-                                    Return 14
+                                    If dblDINReferenceDiameter = 58 Then Return 12 * Inch / 25.4
+                                    Return 14 * Inch / 25.4
                                 Case 11
-                                    If dblDINReferenceDiameter = 62 Then Return 11
-                                    Return 12
+                                    If dblDINReferenceDiameter = 62 Then Return 11 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 12
-                                    If dblDINReferenceDiameter = 68 Then Return 11
-                                    Return 12
+                                    If dblDINReferenceDiameter = 68 Then Return 11 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 13
-                                    If dblDINReferenceDiameter = 72 Then Return 10
-                                    Return 12
+                                    If dblDINReferenceDiameter = 72 Then Return 10 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 14
-                                    If dblDINReferenceDiameter = 75 Then Return 10
-                                    If dblDINReferenceDiameter = 78 Then Return 11
-                                    Return 12
+                                    If dblDINReferenceDiameter = 75 Then Return 10 * Inch / 25.4
+                                    If dblDINReferenceDiameter = 78 Then Return 11 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 15
-                                    If dblDINReferenceDiameter = 82 Then Return 10
-                                    Return 12
+                                    If dblDINReferenceDiameter = 82 Then Return 10 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 16
-                                    If dblDINReferenceDiameter = 90 Then Return 11
-                                    Return 10
+                                    If dblDINReferenceDiameter = 90 Then Return 11 * Inch / 25.4
+                                    Return 10 * Inch / 25.4
                                 Case 18
-                                    If dblDINReferenceDiameter = 100 Then Return 11
-                                    Return 10
+                                    If dblDINReferenceDiameter = 100 Then Return 11 * Inch / 25.4
+                                    Return 10 * Inch / 25.4
                                 Case 20
-                                    If dblDINReferenceDiameter = 105 Then Return 10
-                                    Return 11
+                                    If dblDINReferenceDiameter = 105 Then Return 10 * Inch / 25.4
+                                    Return 11 * Inch / 25.4
                                 Case Else
-                                    Return 10
+                                    Return 10 * Inch / 25.4
                             End Select
                         Case Is <= 6
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 22
+                                    Return 22 * Inch / 25.4
                                 Case 7
-                                    If dblDINReferenceDiameter = 50 Then Return 14
-                                    Return 16
+                                    If dblDINReferenceDiameter = 50 Then Return 14 * Inch / 25.4
+                                    Return 16 * Inch / 25.4
                                 Case 8
-                                    If dblDINReferenceDiameter = 55 Then Return 12
-                                    If dblDINReferenceDiameter = 58 Then Return 16
-                                    Return 18
+                                    If dblDINReferenceDiameter = 55 Then Return 12 * Inch / 25.4
+                                    If dblDINReferenceDiameter = 58 Then Return 16 * Inch / 25.4
+                                    Return 18 * Inch / 25.4
                                 Case 9
-                                    If dblDINReferenceDiameter = 62 Then Return 14
-                                    Return 16
+                                    If dblDINReferenceDiameter = 62 Then Return 14 * Inch / 25.4
+                                    Return 16 * Inch / 25.4
                                 Case 10
-                                    If dblDINReferenceDiameter = 72 Then Return 16
-                                    Return 14
+                                    If dblDINReferenceDiameter = 72 Then Return 16 * Inch / 25.4
+                                    Return 14 * Inch / 25.4
                                 Case 11
-                                    If dblDINReferenceDiameter = 75 Then Return 14
-                                    Return 15
+                                    If dblDINReferenceDiameter = 75 Then Return 14 * Inch / 25.4
+                                    Return 15 * Inch / 25.4
                                 Case 12
-                                    If dblDINReferenceDiameter = 82 Then Return 14
-                                    Return 12
+                                    If dblDINReferenceDiameter = 82 Then Return 14 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 13
-                                    If dblDINReferenceDiameter = 85 Then Return 12
-                                    Return 14
+                                    If dblDINReferenceDiameter = 85 Then Return 12 * Inch / 25.4
+                                    Return 14 * Inch / 25.4
                                 Case 14
-                                    If dblDINReferenceDiameter = 95 Then Return 14
-                                    Return 12
+                                    If dblDINReferenceDiameter = 95 Then Return 14 * Inch / 25.4
+                                    Return 12 * Inch / 25.4
                                 Case 18
-                                    Return 14
+                                    Return 14 * Inch / 25.4
                                 ' This case is reached only by counts not matched above, so the
                                 ' specific counts 6 to 14 and 18 keep their own values even though
                                 ' Is > 48 comes later.
                                 Case Is > 48
-                                    Return 11
+                                    Return 11 * Inch / 25.4
                                 Case Else
-                                    Return 12
+                                    Return 12 * Inch / 25.4
                             End Select
                         Case Is <= 8
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 22
+                                    Return 22 * Inch / 25.4
                                 Case 7
-                                    If dblDINReferenceDiameter = 65 Then Return 16
-                                    Return 22
+                                    If dblDINReferenceDiameter = 65 Then Return 16 * Inch / 25.4
+                                    Return 22 * Inch / 25.4
                                 Case 8
-                                    If dblDINReferenceDiameter = 75 Then Return 18
-                                    Return 22
+                                    If dblDINReferenceDiameter = 75 Then Return 18 * Inch / 25.4
+                                    Return 22 * Inch / 25.4
                                 Case 9, 13
-                                    Return 20
+                                    Return 20 * Inch / 25.4
                                 Case 10
-                                    If dblDINReferenceDiameter = 90 Then Return 16
-                                    Return 20
+                                    If dblDINReferenceDiameter = 90 Then Return 16 * Inch / 25.4
+                                    Return 20 * Inch / 25.4
                                 Case 11, 17, 18
-                                    Return 18
+                                    Return 18 * Inch / 25.4
                                 Case 12
-                                    If dblDINReferenceDiameter = 105 Then Return 16
-                                    Return 18
+                                    If dblDINReferenceDiameter = 105 Then Return 16 * Inch / 25.4
+                                    Return 18 * Inch / 25.4
                                 Case Else
-                                    Return 16
+                                    Return 16 * Inch / 25.4
                             End Select
                         Case Is <= 10
                             Select Case intNumberOfTeeth
                                 Case 6
-                                    Return 35
+                                    Return 35 * Inch / 25.4
                                 Case 7
-                                    If dblDINReferenceDiameter = 85 Then Return 25
-                                    Return 30
+                                    If dblDINReferenceDiameter = 85 Then Return 25 * Inch / 25.4
+                                    Return 30 * Inch / 25.4
                                 Case 8
-                                    If dblDINReferenceDiameter = 95 Then Return 25
-                                    Return 28
+                                    If dblDINReferenceDiameter = 95 Then Return 25 * Inch / 25.4
+                                    Return 28 * Inch / 25.4
                                 Case 9
-                                    If dblDINReferenceDiameter = 105 Then Return 25
-                                    Return 28
+                                    If dblDINReferenceDiameter = 105 Then Return 25 * Inch / 25.4
+                                    Return 28 * Inch / 25.4
                                 Case 10, 11, 13
-                                    Return 25
+                                    Return 25 * Inch / 25.4
                                 Case 12
-                                    If dblDINReferenceDiameter = 130 Then Return 22
-                                    Return 25
+                                    If dblDINReferenceDiameter = 130 Then Return 22 * Inch / 25.4
+                                    Return 25 * Inch / 25.4
                                 Case 14
-                                    If dblDINReferenceDiameter = 150 Then Return 22
-                                    Return 25
+                                    If dblDINReferenceDiameter = 150 Then Return 22 * Inch / 25.4
+                                    Return 25 * Inch / 25.4
                                 Case 15, 16, 17, 22
-                                    Return 22
+                                    Return 22 * Inch / 25.4
                                 Case 18
-                                    If dblDINReferenceDiameter = 190 Then Return 20
-                                    Return 22
+                                    If dblDINReferenceDiameter = 190 Then Return 20 * Inch / 25.4
+                                    Return 22 * Inch / 25.4
                                 Case 20
-                                    If dblDINReferenceDiameter = 210 Then Return 20
-                                    Return 22
+                                    If dblDINReferenceDiameter = 210 Then Return 20 * Inch / 25.4
+                                    Return 22 * Inch / 25.4
                                 Case Else
-                                    Return 20
+                                    Return 20 * Inch / 25.4
                             End Select
                         Case Else
                             ' Modules above 10 have no table entry. Zero is returned, and every

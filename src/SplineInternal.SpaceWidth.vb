@@ -471,100 +471,100 @@ Partial Class SplineInternal
                         ' Case and end at Return 0.
                         Select Case dblModule
                             Case Is <= 0.5
-                                Return 1.0
+                                Return 1.0 * Inch / 25.4
                             Case Is <= 0.6
-                                Return 1.0
+                                Return 1.0 * Inch / 25.4
                             Case Is <= 0.75
                                 Select Case intNumberOfTeeth
                                     Case 6, 10, 14, 22, 26
-                                        Return 1.5
+                                        Return 1.5 * Inch / 25.4
                                     Case Else
-                                        Return 1.25
+                                        Return 1.25 * Inch / 25.4
                                 End Select
                             Case Is <= 0.8
                                 Select Case intNumberOfTeeth
                                     Case 6, 10
-                                        Return 1.4
+                                        Return 1.4 * Inch / 25.4
                                     Case Else
-                                        Return 1.5
+                                        Return 1.5 * Inch / 25.4
                                 End Select
                             Case Is <= 1.0
                                 Select Case intNumberOfTeeth
                                     Case 11, 13
-                                        Return 2.0
+                                        Return 2.0 * Inch / 25.4
                                     Case 23, 27
-                                        Return 1.5
+                                        Return 1.5 * Inch / 25.4
                                     Case Else
-                                        Return 1.75
+                                        Return 1.75 * Inch / 25.4
                                 End Select
                             Case Is <= 1.25
-                                Return 2.25
+                                Return 2.25 * Inch / 25.4
                             Case Is <= 1.5
-                                Return 2.75
+                                Return 2.75 * Inch / 25.4
                             Case Is <= 1.75
                                 Select Case dblDINReferenceDiameter
                                     Case 13, 16, 18, 20, 23, 25, 30, 32, 37, 39, 58
-                                        Return 3.0
+                                        Return 3.0 * Inch / 25.4
                                     Case 110
-                                        If intNumberOfTeeth = 60 Then Return 3.5 Else Return 3.25
+                                        If intNumberOfTeeth = 60 Then Return 3.5 * Inch / 25.4 Else Return 3.25 * Inch / 25.4
                                     Case 120
-                                        If intNumberOfTeeth = 66 Then Return 3.5 Else Return 3.25
+                                        If intNumberOfTeeth = 66 Then Return 3.5 * Inch / 25.4 Else Return 3.25 * Inch / 25.4
                                     Case Else
-                                        Return 3.25
+                                        Return 3.25 * Inch / 25.4
                                 End Select
                             Case Is <= 2.0
-                                Return 3.5
+                                Return 3.5 * Inch / 25.4
                             Case Is <= 2.5
                                 Select Case dblDINReferenceDiameter
                                     Case 28
-                                        Return 4.25
+                                        Return 4.25 * Inch / 25.4
                                     Case Else
-                                        Return 4.5
+                                        Return 4.5 * Inch / 25.4
                                 End Select
                             Case Is <= 3.0
                                 Select Case intNumberOfTeeth
                                     Case 6, 7
-                                        Return 5.0
+                                        Return 5.0 * Inch / 25.4
                                     ' In this branch, 160 or more teeth select the larger pin.
                                     Case Is >= 160
-                                        Return 5.5
+                                        Return 5.5 * Inch / 25.4
                                     Case Else
-                                        Return 5.25
+                                        Return 5.25 * Inch / 25.4
                                 End Select
                             Case Is <= 4.0
-                                Return 7.0
+                                Return 7.0 * Inch / 25.4
                             Case Is <= 5.0
-                                Return 9.0
+                                Return 9.0 * Inch / 25.4
                             Case Is <= 6.0
                                 Select Case intNumberOfTeeth
                                     Case 7
                                         Select Case dblDINReferenceDiameter
                                             Case 50
-                                                Return 10.0
+                                                Return 10.0 * Inch / 25.4
                                             Case Else
-                                                Return 10.5
+                                                Return 10.5 * Inch / 25.4
                                         End Select
                                     Case 8
                                         Select Case dblDINReferenceDiameter
                                             Case 55
-                                                Return 10.0
+                                                Return 10.0 * Inch / 25.4
                                             Case Else
-                                                Return 10.5
+                                                Return 10.5 * Inch / 25.4
                                         End Select
                                     Case Is >= 320
-                                        Return 11.0
+                                        Return 11.0 * Inch / 25.4
                                     Case Else
-                                        Return 10.5
+                                        Return 10.5 * Inch / 25.4
                                 End Select
                             Case Is <= 8.0
                                 Select Case dblDINReferenceDiameter
                                     Case 65
-                                        Return 13.0
+                                        Return 13.0 * Inch / 25.4
                                     Case Else
-                                        Return 14.0
+                                        Return 14.0 * Inch / 25.4
                                 End Select
                             Case Is <= 10.0
-                                Return 18.0
+                                Return 18.0 * Inch / 25.4
                         End Select
 
                     Case SplineInherit.InternationalStandard.JIS_B_1603

@@ -218,4 +218,17 @@ Public Class WormSplineTests
         Assert.Equal(100.0, CDbl(c.Y1h), 6)
     End Sub
 
+    <Fact>
+    Public Sub DinSplineAutoPin_InInches_IsTheMillimetrePinOver25_4()
+        Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
+        For Each s As Object In {se, si}
+            s.Units = ciUnits.Inches
+            s.Standard = SplineInherit.InternationalStandard.DIN_5480               ' stays in inches until Units is read
+            Dim dblPinInches As Double = s.dblPinDiameter
+            Assert.Equal(ciUnits.Metric, s.Units)
+            Assert.True(s.dblPinDiameter > 0)
+            Assert.Equal(s.dblPinDiameter / 25.4, dblPinInches, 6)
+        Next
+    End Sub
+
 End Class
