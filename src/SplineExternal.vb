@@ -45,9 +45,8 @@ Partial Public Class SplineExternal
         Set(value As ciUnits)
             ' Every setter in this class returns without change while blnLocked is set.
             If blnLocked Then Return
-            ' DIN 5480 and DIN 5482 keep their units; a request to change them is ignored
-            ' silently.
-            If Standard <> InternationalStandard.DIN_5480 And Standard <> InternationalStandard.DIN_5482 Then
+            ' DIN 5480 and DIN 5482 stay metric; a request for inches is ignored silently.
+            If (Standard <> InternationalStandard.DIN_5480 And Standard <> InternationalStandard.DIN_5482) Or value = ciUnits.Metric Then
                 ' SwitchUnits runs only on a real change, so choosing the current unit again does
                 ' no conversion.
                 If value <> m_intUnits Then

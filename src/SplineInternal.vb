@@ -528,9 +528,9 @@ Partial Public Class SplineInternal
         End Get
         Set(ByVal Value As ciUnits)
             If blnLocked = False Then
-                ' Unit changes are ignored while locked or under either DIN standard. Conversion
-                ' runs only when the value actually changes.
-                If Not Standard = SplineInherit.InternationalStandard.DIN_5480 And Not Standard = SplineInherit.InternationalStandard.DIN_5482 Then
+                ' Unit changes are ignored while locked, and either DIN standard takes no change to
+                ' inches. Conversion runs only when the value actually changes.
+                If (Not Standard = SplineInherit.InternationalStandard.DIN_5480 And Not Standard = SplineInherit.InternationalStandard.DIN_5482) Or Value = ciUnits.Metric Then
                     If Not Value = m_intUnits Then
                         m_intUnits = Value
                         SwitchUnits(m_intUnits)

@@ -223,11 +223,25 @@ Public Class WormSplineTests
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         For Each s As Object In {se, si}
             s.Units = ciUnits.Inches
-            s.Standard = SplineInherit.InternationalStandard.DIN_5480               ' stays in inches until Units is read
+            s.MateGroup = 99                                                        ' locked: it keeps inches when it turns DIN
+            s.Standard = SplineInherit.InternationalStandard.DIN_5480
             Dim dblPinInches As Double = s.dblPinDiameter
-            Assert.Equal(ciUnits.Metric, s.Units)
+            s.MateGroup = 0
+            s.Units = ciUnits.Metric
             Assert.True(s.dblPinDiameter > 0)
             Assert.Equal(s.dblPinDiameter / 25.4, dblPinInches, 6)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub InchSpline_TurnedDin5480_FaceWidthConvertsToMillimetres()
+        Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
+        For Each s As Object In {se, si}
+            s.Units = ciUnits.Inches
+            s.dblFaceWidth = 2
+            s.Standard = SplineInherit.InternationalStandard.DIN_5480
+            Assert.Equal(ciUnits.Metric, s.Units)
+            Assert.Equal(50.8, s.dblFaceWidth, 4)                                   ' 2 in
         Next
     End Sub
 
