@@ -147,6 +147,7 @@ Public Class AnnotationCycloidal
         ' Each line is the label, then strHeader, then the quoted item name, then a newline. When
         ' strHeader is Nothing, the & operator treats it as an empty string.
         If Number_of_Lobes = True Then strReturn = strReturn & Default1.CadCase("Lobes:".PadRight(intJustify)) & strHeader & """Lobes""" & vbNewLine
+        If Ratio = True Then strReturn = strReturn & Default1.CadCase("Ratio:".PadRight(intJustify)) & strHeader & """Ratio""" & vbNewLine
         If Pin_Diameter = True Then strReturn = strReturn & Default1.CadCase("Pin Diameter:".PadRight(intJustify)) & strHeader & """Pin Diameter""" & vbNewLine
         If Pitch_Diameter = True Then strReturn = strReturn & Default1.CadCase("Pitch Diameter:".PadRight(intJustify)) & strHeader & """Pitch Diameter""" & vbNewLine
         If r1 = True Then strReturn = strReturn & Default1.CadCase("r1:".PadRight(intJustify)) & strHeader & """r1""" & vbNewLine

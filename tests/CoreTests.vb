@@ -60,6 +60,13 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub AnnotationCycloidal_RatioSwitchWritesTheRatioLine()
+        Dim strNote As String = (New AnnotationCycloidal).CreateAnnotationString("$PRP:")
+        Assert.Contains("$PRP:""Ratio""", strNote)
+        Assert.DoesNotContain("Ratio", (New AnnotationCycloidal With {.Ratio = False}).CreateAnnotationString("$PRP:"))
+    End Sub
+
+    <Fact>
     Public Sub AnnotationSpurAndWorm_ListEachSelectedValueOnce()
         Dim strSpur As String = (New AnnotationSpur With {.DIN_Tolerances = True}).CreateAnnotationString("$PRP:", False, Spur.ExternalInternalRack.External, False)
         Assert.Single(strSpur.Split({vbNewLine}, StringSplitOptions.None), Function(l) l.Contains("""Gear Tooth Quality"""))
