@@ -1023,9 +1023,10 @@ Partial Module DrawRoutines
         CY2 = CY2 - arcRadius
         ArcWidth = arcRadius * 2
         ArcHeight = arcRadius * 2
-        ' An end angle of 0 is read as 360, so start 270 and end 0 gives a CCW sweep of 90, not
-        ' -270.
-        If EndAngle = 0 Then EndAngle = 360
+        ' Both angles are taken into 0 to 360, an end angle of 0 being read as 360, so start 270
+        ' and end 0 gives a CCW sweep of 90, not -270, and start -45 and end 0 gives 45.
+        If StartAngle < 0 Then StartAngle += 360
+        If EndAngle <= 0 Then EndAngle += 360
         Select Case intDir
             Case 1 'CCW
                 If StartAngle < EndAngle Then
@@ -1038,12 +1039,12 @@ Partial Module DrawRoutines
                     End If
                 End If
             Case Else
-                ' The other direction gives a negative sweep when start exceeds end, so 90 to 30
-                ' gives -60.
+                ' The other direction gives a negative sweep, so 90 to 30 gives -60 and 30 to 90
+                ' gives -300.
                 If StartAngle > EndAngle Then
                     SweepAngle = EndAngle - StartAngle
                 Else
-                    SweepAngle = EndAngle - StartAngle + 360
+                    SweepAngle = EndAngle - StartAngle - 360
                 End If
         End Select
         If SweepAngle > 180 Then
@@ -1089,7 +1090,8 @@ Partial Module DrawRoutines
         CY2 = cy - arcRadius
         ArcWidth = arcRadius * 2
         ArcHeight = arcRadius * 2
-        If EndAngle = 0 Then EndAngle = 360
+        If StartAngle < 0 Then StartAngle += 360
+        If EndAngle <= 0 Then EndAngle += 360
         Select Case intDir
             Case 1 'CCW
                 If StartAngle < EndAngle Then
@@ -1101,12 +1103,10 @@ Partial Module DrawRoutines
                     End If
                 End If
             Case Else
-                ' Both directions here give a sweep from 0 to 360, so start 300 and end 60 gives
-                ' 120.
-                If StartAngle < EndAngle Then
+                If StartAngle > EndAngle Then
                     SweepAngle = EndAngle - StartAngle
                 Else
-                    SweepAngle = EndAngle - StartAngle + 360
+                    SweepAngle = EndAngle - StartAngle - 360
                 End If
         End Select
         If SweepAngle > 180 Then

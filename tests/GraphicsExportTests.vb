@@ -78,6 +78,16 @@ Public Class GraphicsExportTests
     End Sub
 
     <Fact>
+    Public Sub ArcByCenter_ClockwiseDrawsTheSameQuarterAsCounterClockwiseTheOtherWay()
+        ' The quarter from 0 degrees clockwise to 270 degrees is the one from 270 counter-clockwise to 0.
+        Dim intCCW As Integer = DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawArcByCenter2d(g, p, 0, 0, 0, -2, 2, 0, 1, 0, 1))
+        Assert.InRange(DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawArcByCenter2d(g, p, 0, 0, 2, 0, 0, -2, 1, 0, -1)), intCCW * 0.9, intCCW * 1.1)
+        Assert.InRange(DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawArcByCenter(g, p, 0, 0, 2, 0, 0, -2, 1, 0, -1)), intCCW * 0.9, intCCW * 1.1)
+        ' From -45 degrees counter-clockwise to 0 is an eighth, not the whole circle.
+        Assert.InRange(DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawArcByCenter2d(g, p, 0, 0, Math.Sqrt(2), -Math.Sqrt(2), 2, 0, 1, 0, 1)), intCCW * 0.4, intCCW * 0.6)
+    End Sub
+
+    <Fact>
     Public Sub InvoluteXYTextFileHoldsTheToothPointsOfThePinion()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
