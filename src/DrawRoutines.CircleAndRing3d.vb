@@ -1056,8 +1056,7 @@ Partial Module DrawRoutines
     End Sub
 
     ''' <summary>
-    ''' Same steps as DrawArcByCenter2d with myRotation in radians. The corner of the bounding box
-    ''' is taken from cx, cy and the scaled radius.
+    ''' Same steps as DrawArcByCenter2d with myRotation in radians.
     ''' </summary>
     Public Sub DrawArcByCenter(ByVal g As Graphics, ByVal myPen As Pen, ByVal cx As Double, ByVal cy As Double, ByVal sx As Double, ByVal sy As Double, ByVal ex As Double, ByVal ey As Double, ByVal myScale As Double, ByVal myRotation As Single, ByVal intDir As Integer)
         Dim StartAngle As Single
@@ -1086,8 +1085,8 @@ Partial Module DrawRoutines
         StartAngle = Formulas.CalculateLineAngle(CX2, CY2, SX2, SY2)
         EndAngle = Formulas.CalculateLineAngle(CX2, CY2, EX2, EY2)
         arcRadius *= myScale
-        CX2 = cx - arcRadius
-        CY2 = cy - arcRadius
+        CX2 = CX2 - arcRadius
+        CY2 = CY2 - arcRadius
         ArcWidth = arcRadius * 2
         ArcHeight = arcRadius * 2
         If StartAngle < 0 Then StartAngle += 360

@@ -85,6 +85,8 @@ Public Class GraphicsExportTests
         Assert.InRange(DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawArcByCenter(g, p, 0, 0, 2, 0, 0, -2, 1, 0, -1)), intCCW * 0.9, intCCW * 1.1)
         ' From -45 degrees counter-clockwise to 0 is an eighth, not the whole circle.
         Assert.InRange(DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawArcByCenter2d(g, p, 0, 0, Math.Sqrt(2), -Math.Sqrt(2), 2, 0, 1, 0, 1)), intCCW * 0.4, intCCW * 0.6)
+        ' Scaled by 0.1, the arc about (5, 0) is drawn about (0.5, 0), inside the bitmap.
+        Assert.InRange(DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawArcByCenter(g, p, 5, 0, 5, -20, 25, 0, 0.1, 0, 1)), intCCW * 0.9, intCCW * 1.1)
     End Sub
 
     <Fact>
