@@ -715,14 +715,14 @@ Partial Public Class LanguageGTX
     <Category("Language"), PropertyOrder(100), Description("")>
     Public Property CavityCuts As String
         Get
-            If m_strProperty(467) Is Nothing Then
+            If m_strProperty(468) Is Nothing Then
                 Return "Cavity_Cuts".Replace("_", " ")
             Else
-                Return m_strProperty(467)
+                Return m_strProperty(468)
             End If
         End Get
         Set(value As String)
-            m_strProperty(467) = Replace(value, ":", "")
+            m_strProperty(468) = Replace(value, ":", "")
         End Set
     End Property
 

@@ -67,6 +67,13 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub LanguageGTX_CavityCutHobsAndCavityCutsKeepTheirOwnText()
+        Dim objLanguage As New LanguageGTX With {.CavityCutHobs = "Hobs text", .CavityCuts = "Cuts text"}
+        Assert.Equal("Hobs text", objLanguage.CavityCutHobs)
+        Assert.Equal("Cuts text", objLanguage.CavityCuts)
+    End Sub
+
+    <Fact>
     Public Sub AnnotationSpurAndWorm_ListEachSelectedValueOnce()
         Dim strSpur As String = (New AnnotationSpur With {.DIN_Tolerances = True}).CreateAnnotationString("$PRP:", False, Spur.ExternalInternalRack.External, False)
         Assert.Single(strSpur.Split({vbNewLine}, StringSplitOptions.None), Function(l) l.Contains("""Gear Tooth Quality"""))
