@@ -294,7 +294,7 @@ Partial Public Class Form1
                             Dim objSoapFormatter As New SoapFormatter(Nothing,
                                                                       New System.Runtime.Serialization.StreamingContext(
                                                                       System.Runtime.Serialization.StreamingContextStates.File))
-                            objSoapFormatter.Binder = New CompanyStandardsBinder()
+                            objSoapFormatter.Binder = New GearTraxFileBinder()
                             Dim fs As System.IO.FileStream = Nothing
                             fs = New System.IO.FileStream(.FileName, FileMode.Open)
                             Try
@@ -358,7 +358,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private NotInheritable Class CompanyStandardsBinder
+    Private NotInheritable Class GearTraxFileBinder
         Inherits System.Runtime.Serialization.SerializationBinder
 
         Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
@@ -374,7 +374,7 @@ Partial Public Class Form1
             If t.Assembly Is GetType(CompanyStandards).Assembly Then Return True
             If t.Assembly Is GetType(Microsoft.VisualBasic.Collection).Assembly Then Return True
             If t.IsPrimitive OrElse t.IsEnum OrElse t Is GetType(String) OrElse t Is GetType(Object) OrElse
-               t Is GetType(Decimal) OrElse t Is GetType(DateTime) Then Return True
+               t Is GetType(Decimal) OrElse t Is GetType(DateTime) OrElse t Is GetType(Color) OrElse t Is GetType(Font) Then Return True
             Return t Is GetType(System.Collections.ArrayList) OrElse t.Namespace = "System.Globalization"
         End Function
     End Class

@@ -295,6 +295,7 @@ Partial Public Class Form1
                     Try
                         Dim strImportFile As String = .FileName
                         Dim SFO As New SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
+                        SFO.Binder = New GearTraxFileBinder()
                         Try
                             If DetermineIfFileExists(strImportFile) Then
                                 ConvertFile(strImportFile)
@@ -380,6 +381,7 @@ Partial Public Class Form1
         cboLanguages.Text = objOptions.CurrentLanguage.ToString
 
         Dim SF As New SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
+        SF.Binder = New GearTraxFileBinder()
         Try
             If DetermineIfFileExists(strImportFile) Then
                 ConvertFile(strImportFile)

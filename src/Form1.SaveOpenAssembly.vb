@@ -534,6 +534,7 @@ Partial Public Class Form1
 
         Dim formatter As SoapFormatter =
                 New System.Runtime.Serialization.Formatters.Soap.SoapFormatter(Nothing, New StreamingContext(StreamingContextStates.File))
+        formatter.Binder = New GearTraxFileBinder()
 
         Dim fs As FileStream = Nothing
         Dim objItem As Object

@@ -217,6 +217,66 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub ColorStyle_SavedAndLoaded_ComesBackWithItsColoursAndFonts()
+        Dim strFile As String = Path.Combine(tmp, "FilesTest.gtxcsf")
+        File.Delete(strFile)
+        Dim objOld As Style = Default1.objOptions.Style
+        Try
+            Default1.objOptions.Style.Color_Component_1 = Color.Olive
+            Dim strFont As String = Default1.objOptions.Style.FontLabel.Name
+            Using m As New GfxModal(strFile)
+                Run("SaveColorStyle")
+                Default1.objOptions.Style = New Style With {.Color_Component_1 = Color.Red}
+                Run("LoadColorStyle")
+                Assert.Empty(m.Texts)
+            End Using
+            Assert.Equal(Color.Olive.ToArgb, Default1.objOptions.Style.Color_Component_1.ToArgb)
+            Assert.Equal(strFont, Default1.objOptions.Style.FontLabel.Name)
+        Finally
+            Default1.objOptions.Style = objOld
+        End Try
+    End Sub
+
+    ''' <summary>A type that none of the program's files holds; Made tells that a file built one.</summary>
+    <Serializable>
+    Public Class Outsider
+        Public Shared Made As Boolean
+        <Runtime.Serialization.OnDeserialized>
+        Private Sub Built(c As Runtime.Serialization.StreamingContext)
+            Made = True
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub ProjectColorStyleAndLanguageFiles_NamingATypeOutsideTheProgram_AreRefused()
+        Dim strLanguage As String = (Default1.Path_Options() & "\Languages\Language" & Default1.objOptions.CurrentLanguage.ToString & ".gtxlng").Replace("\", "/")
+        Dim bytOld() As Byte = File.ReadAllBytes(strLanguage)
+        Dim objOld As Style = Default1.objOptions.Style
+        Dim strCsf As String = Path.Combine(tmp, "Outsider.gtxcsf"), strGtx As String = Path.Combine(tmp, "Outsider.gtx")
+        For Each strFile As String In {strGtx, strCsf, strLanguage}
+            Using fs As New FileStream(strFile, FileMode.Create)
+                Call New Runtime.Serialization.Formatters.Soap.SoapFormatter().Serialize(fs, New Outsider)
+            End Using
+        Next
+        Try
+            Using m As New GfxModal(strCsf, DialogResult.OK, DialogResult.OK, DialogResult.OK)
+                Outsider.Made = False
+                frm.OpenAssembly(strGtx)
+                Assert.False(Outsider.Made)
+                Run("LoadColorStyle")
+                Assert.False(Outsider.Made)
+                Run("OpenLanguage")
+                Assert.False(Outsider.Made)
+            End Using
+            Assert.Same(objOld, Default1.objOptions.Style)
+        Finally
+            File.WriteAllBytes(strLanguage, bytOld)
+            Run("OpenLanguage")
+            Default1.objOptions.Style = objOld
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Options_SavedAndLoadedAtTheNextStart_KeepTheirValues()
         Dim strFile As String = Default1.Path_Options() & "\" & frm.OptionsFileName()
         Dim bytOld() As Byte = If(File.Exists(strFile.Replace("\", "/")), File.ReadAllBytes(strFile.Replace("\", "/")), Nothing)
