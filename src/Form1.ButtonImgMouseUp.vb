@@ -51,12 +51,12 @@ Partial Public Class Form1
                                 Exit Sub
                             End If
                         Case BevelCreateInCAD.Pinion_only
-                            If objBevel01.dblMountingDistance - objBevel01.dblHubProjectionSide(1) = objBevel01.dblPitchApexToCrown = False Then
+                            If objBevel01.dblMountingDistance - objBevel01.dblHubProjectionSide(1) < objBevel01.dblPitchApexToCrown Then
                                 MessageBox.Show("The hub projection or mounting distance is invalid for the pinion.", "GearTrax", MessageBoxButtons.OK)
                                 Exit Sub
                             End If
                         Case BevelCreateInCAD.Gear_only
-                            If objBevel02.dblMountingDistance - objBevel02.dblHubProjectionSide(1) = objBevel02.dblPitchApexToCrown = False Then
+                            If objBevel02.dblMountingDistance - objBevel02.dblHubProjectionSide(1) < objBevel02.dblPitchApexToCrown Then
                                 MessageBox.Show("The hub projection or mounting distance is invalid for the gear.", "GearTrax", MessageBoxButtons.OK)
                                 Exit Sub
                             End If

@@ -163,6 +163,33 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub BevelCreateInCadForOneMemberChecksOnlyThatMembersHubProjection()
+        Dim b1 As Bevel = DefaultGTX.objBevel01, b2 As Bevel = DefaultGTX.objBevel02
+        Dim dblOld() As Double = {b1.dblHubProjectionSide(1), b2.dblHubProjectionSide(1)}, strOld As String = Module1.cboBevelCreate.Text
+        Dim press As Func(Of String, List(Of String)) =
+            Function(strChoice)
+                Module1.cboBevelCreate.Text = strChoice
+                Using m As New GfxModal(Nothing)
+                    GetType(Form1).GetMethod("ButtonImgKC_MouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {Module1.btnBevelCreateInCAD})
+                    Return m.Texts
+                End Using
+            End Function
+        Try
+            ' Only the gear's hub reaches past its back: the pinion alone may be made, and the reverse.
+            b2.dblHubProjectionSide(1) = b2.dblCrowntoBack + 0.1
+            Assert.DoesNotContain("The hub projection or mounting distance is invalid for the pinion.", press("Pinion only"))
+            b2.dblHubProjectionSide(1) = 0
+            b1.dblHubProjectionSide(1) = b1.dblCrowntoBack + 0.1
+            Assert.DoesNotContain("The hub projection or mounting distance is invalid for the gear.", press("Gear only"))
+            Assert.Contains("The hub projection or mounting distance is invalid for the pinion.", press("Pinion only"))
+        Finally
+            b1.dblHubProjectionSide(1) = dblOld(0)
+            b2.dblHubProjectionSide(1) = dblOld(1)
+            Module1.cboBevelCreate.Text = strOld
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PlanetSideTabOpensThePanelAndItsSetUpGivesTheFiguresRatio()
         PlanetPanel(
             Sub(a As AssemblyGTX)
