@@ -285,6 +285,11 @@ Partial Public Class AssyPosition
                             Dim dblCD As Double = (dblRAD + Math.Sqrt(dblRAD ^ 2 - (2 * ((dblBIGdia - dblSMdia) ^ 2)))) / (2 * 2)
 
                             dblCenterDistanceChain = dblCD
+                            ' That belt-formula C is only the start: the getter reads the length
+                            ' back by the sprocket formula, so C is stepped until that gives value.
+                            For intStep As Integer = 1 To 50
+                                dblCenterDistanceChain += (dblTB - dblChainLength) / 2
+                            Next
 
                         End If
                     Else

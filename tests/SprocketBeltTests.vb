@@ -180,4 +180,32 @@ Public Class SprocketBeltTests
         Assert.Equal(1.0, s.dblHubProjectionSide(1), 6)
     End Sub
 
+    <Fact>
+    Public Sub ChainLengthOrPitchesSet_ReadBackTheSame()
+        ' A 20 and a 40 tooth ANSI 40 sprocket on one chain: the length set is the length shown.
+        Dim objSmall As New Sprocket("TestSprocketA") With {.Units = ciUnits.Inches, .Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 20}
+        Dim objBig As New Sprocket("TestSprocketB") With {.Units = ciUnits.Inches, .Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 40}
+        Dim apBig As New AssyPosition("apTestSprocketB") With {.strComponentName = "TestSprocketB"}
+        Dim apSmall As New AssyPosition("apTestSprocketA") With {.strComponentName = "TestSprocketA", .Mate_Type = MateType.Belt_or_Chain}
+        apSmall.strMate = apBig.strName          ' the constructor numbers the name
+        Dim objAssy As New AssemblyGTX
+        objAssy.colAssyPositions.Add(apBig)
+        objAssy.colAssyPositions.Add(apSmall)
+        Dim objSaved As AssemblyGTX = Default1.objAssemblyGearTeq
+        Default1.colGears.Add(objSmall)
+        Default1.colGears.Add(objBig)
+        Try
+            Default1.objAssemblyGearTeq = objAssy
+            apSmall.dblChainLength = 40
+            Assert.Equal(40, apSmall.dblChainLength, 6)
+            apSmall.Even_Full_Pitches = "50"
+            Assert.Equal("50.00", apSmall.Even_Full_Pitches)
+            Assert.Equal(50, apSmall.dblChainLength, 6)
+        Finally
+            Default1.objAssemblyGearTeq = objSaved
+            Default1.colGears.Remove(Default1.colGears.Count)
+            Default1.colGears.Remove(Default1.colGears.Count)
+        End Try
+    End Sub
+
 End Class
