@@ -33,6 +33,11 @@ Partial Public Class AssyPosition
                                         ' teeth offset × circular pitch. Example: C=2, a=90°, n=3,
                                         ' p=0.5 gives 0 + parent X − 1.5.
                                         Return dblCenterDistanceActual * Math.Cos((sngMateAngle) * (System.Math.PI / 180)) + objParentAssyPosition.dblX - intRackTeethOffset * objComponent.dblCirclePitch * Math.Sin((sngMateAngle) * (System.Math.PI / 180))
+                                    ElseIf obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack And objComponent.External_Internal_Rack = Spur.ExternalInternalRack.External Then
+                                        ' An external gear on a rack parent is placed by the
+                                        ' rack's mate angle turned 180°, and slides along the rack
+                                        ' by its teeth offset, as in dblY.
+                                        Return dblCenterDistanceActual * Math.Cos((objParentAssyPosition.sngMateAngle + 180) * (System.Math.PI / 180)) + objParentAssyPosition.dblX + intRackTeethOffset * objComponent.dblCirclePitch * Math.Sin((objParentAssyPosition.sngMateAngle) * (System.Math.PI / 180))
                                     ElseIf obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then
                                         ' A gear on a rack parent is placed by the rack's mate
                                         ' angle turned 180°.
@@ -219,9 +224,10 @@ Partial Public Class AssyPosition
                                     ' a=0, n=3, p=0.5 gives 0 + parent Y + 1.5.
                                     Return dblCenterDistanceActual * Math.Sin((sngMateAngle) * (System.Math.PI / 180)) + objParentAssyPosition.dblY + intRackTeethOffset * objComponent.dblCirclePitch * Math.Cos((sngMateAngle) * (System.Math.PI / 180))
                                 ElseIf obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack And objComponent.External_Internal_Rack = Spur.ExternalInternalRack.External Then
-                                    ' A gear on a rack parent subtracts the tooth offset here.
+                                    ' A gear on a rack parent is placed by the rack's mate angle
+                                    ' turned 180°, as in dblX, and subtracts the tooth offset here.
                                     ' This is the opposite sign to a rack on a gear parent.
-                                    Return dblCenterDistanceActual * Math.Sin((sngMateAngle) * (System.Math.PI / 180)) + objParentAssyPosition.dblY - intRackTeethOffset * objComponent.dblCirclePitch * Math.Cos((sngMateAngle) * (System.Math.PI / 180))
+                                    Return dblCenterDistanceActual * Math.Sin((objParentAssyPosition.sngMateAngle + 180) * (System.Math.PI / 180)) + objParentAssyPosition.dblY - intRackTeethOffset * objComponent.dblCirclePitch * Math.Cos((objParentAssyPosition.sngMateAngle) * (System.Math.PI / 180))
                                 ElseIf obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then
                                     Return dblCenterDistanceActual * Math.Sin((objParentAssyPosition.sngMateAngle + 180) * (System.Math.PI / 180)) + objParentAssyPosition.dblY
                                 ElseIf obj.External_Internal_Rack = Spur.ExternalInternalRack.Face Then 'face gear

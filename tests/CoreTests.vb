@@ -194,4 +194,37 @@ Public Class CoreTests
         Assert.Equal(-8.0, dblValue, 9)
     End Sub
 
+    <Fact>
+    Public Sub GearOnARack_SitsOffTheRackLine_AndSlidesAlongIt()
+        ' A rack meshed above a gear (mate angle 90) runs along X; a second gear on that rack sits
+        ' on the first gear's side of it, C below, and two teeth of offset slide it along X.
+        Dim objGear1 As New Spur("TestGear1") With {.intNumberOfTeeth = 20}
+        Dim objRack As New Spur("TestRack") With {.External_Internal_Rack = Spur.ExternalInternalRack.Rack}
+        Dim objGear2 As New Spur("TestGear2") With {.intNumberOfTeeth = 30}
+        Dim apGear1 As New AssyPosition("apTestGear1") With {.strComponentName = "TestGear1"}
+        Dim apRack As New AssyPosition("apTestRack") With {.strComponentName = "TestRack", .Mate_Type = MateType.Gear, .sngMateAngle = 90}
+        Dim apGear2 As New AssyPosition("apTestGear2") With {.strComponentName = "TestGear2", .Mate_Type = MateType.Gear, .Rack_Teeth_Offset = 2}
+        Dim objAssy As New AssemblyGTX
+        For Each ap In {apGear1, apRack, apGear2}
+            objAssy.colAssyPositions.Add(ap)
+        Next
+        Dim objSaved As AssemblyGTX = Default1.objAssemblyGearTeq
+        For Each c In New Object() {objGear1, objRack, objGear2}
+            Default1.colGears.Add(c)
+        Next
+        Try
+            Default1.objAssemblyGearTeq = objAssy
+            apRack.strMate = apGear1.strName
+            apGear2.strMate = apRack.strName
+            Assert.True(apGear2.dblCenterDistanceActual > 0)
+            Assert.Equal(apRack.dblY - apGear2.dblCenterDistanceActual, apGear2.dblY, 6)
+            Assert.Equal(apRack.dblX + 2 * objGear2.dblCirclePitch, apGear2.dblX, 6)
+        Finally
+            Default1.objAssemblyGearTeq = objSaved
+            For i As Integer = 1 To 3
+                Default1.colGears.Remove(Default1.colGears.Count)
+            Next
+        End Try
+    End Sub
+
 End Class
