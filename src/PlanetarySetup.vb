@@ -247,10 +247,9 @@ Public Class PlanetarySetup
                 Next sngAngleRev
             End If
 
-            ' Each line was prefixed with vbCrLf, so the first two characters are dropped. At
-            ' least one angle must have been written, otherwise the length passed to Right is
-            ' negative and it throws.
-            Return Microsoft.VisualBasic.Right(strOutput, strOutput.Length - 2)
+            ' Each line was prefixed with vbCrLf, so the first two characters are dropped. With
+            ' no angle written (zero planets in Figures 5 to 12) the list is empty.
+            Return Microsoft.VisualBasic.Mid(strOutput, 3)
         End Get
     End Property
 

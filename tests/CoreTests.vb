@@ -227,4 +227,13 @@ Public Class CoreTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PlanetPositions_ZeroPlanetsInFigure5_ReadEmpty()
+        ' Figure 5 is the default; a 0 typed into the planets box leaves no position to list.
+        Dim objSetup As New PlanetarySetup With {.intNumberPlanets = 0}
+        Assert.Equal("", objSetup.RepeatAngles)
+        objSetup.intNumberPlanets = 1
+        Assert.Equal("0.00000", objSetup.RepeatAngles)
+    End Sub
+
 End Class
