@@ -112,10 +112,10 @@ Partial Public Class WormGearSet : Inherits Materials
             Dim dblValue As Double, blnOk As Boolean
             If blnLocked Then Exit Property
             Call ExtractLinearValue(Value, dblValue, 4, LengthUnits, blnOk)
-            ' The length is turned into a coefficient by dividing by 1 / DP in internal units. For
-            ' example, DP 10 with Inch 1 gives 0.02 / 0.1 = 0.2. A zero pitch leaves the value
-            ' unchanged.
-            If blnOk Then If dblDiametralPitch <> 0 Then dblAddModCoef_Wheel = dblValue / (1 / dblDiametralPitch * Inch)
+            ' The length is turned into a coefficient by dividing by the normal addendum, which the
+            ' getter multiplies it by. For example, axial DP 10, addendum 1 and Inch 1 give 0.02 / 0.1
+            ' = 0.2. A zero addendum leaves the value unchanged.
+            If blnOk Then If dblNormalAddendum <> 0 Then dblAddModCoef_Wheel = dblValue / dblNormalAddendum
         End Set
     End Property
 
@@ -146,9 +146,9 @@ Partial Public Class WormGearSet : Inherits Materials
             Dim dblValue As Double, blnOk As Boolean
             If blnLocked Then Exit Property
             Call ExtractLinearValue(Value, dblValue, 4, LengthUnits, blnOk)
-            ' This uses the same conversion as the wheel: the length divided by 1 / DP. A zero
-            ' pitch leaves the coefficient unchanged.
-            If blnOk Then If dblDiametralPitch <> 0 Then dblAddModCoef_Worm = dblValue / (1 / dblDiametralPitch * Inch)
+            ' This uses the same conversion as the wheel: the length divided by the normal
+            ' addendum. A zero addendum leaves the coefficient unchanged.
+            If blnOk Then If dblNormalAddendum <> 0 Then dblAddModCoef_Worm = dblValue / dblNormalAddendum
         End Set
     End Property
 

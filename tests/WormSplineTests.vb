@@ -95,6 +95,20 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub WormSet_AddendumModificationLengths_ReadBackAsEntered_AndMoveTheCenter()
+        For Each blnStub As Boolean In {False, True}
+            Dim w = NewWorm()
+            If blnStub Then w.Gear_Standard = WormGearSet.Standards.Stub_Involute_20deg Else w.Gear_System = WormGearSet.GearSystem.Normal_System
+            Dim dblCenter As Double = w.dblCenterDistance
+            w.Addendum_Modification_Wheel = "0.02in"
+            w.Addendum_Modification_Worm = "-0.01in"
+            Assert.Equal(Format(0.02, w.strDecimals & w.LengthUnits), w.Addendum_Modification_Wheel)
+            Assert.Equal(Format(-0.01, w.strDecimals & w.LengthUnits), w.Addendum_Modification_Worm)
+            Assert.Equal(dblCenter + 0.01, w.dblCenterDistance, 6)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AnsiSplinePair_Dimensions_AndDraw()
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         For Each s As Object In {se, si}
