@@ -128,10 +128,10 @@ Public Class ACMEScrewThreadSet
             If blnLocked Then Exit Property
             Try
                 ExtractSimpleValue(value, dblValue, 4, blnIsNumeric)
-                If blnIsNumeric Then
-                    ' No range check: zero or negative pitch is stored as entered. Parse errors
-                    ' from ExtractSimpleValue reach the user as a message box rather than
-                    ' propagating.
+                If blnIsNumeric And dblValue <> 0 Then
+                    ' A zero pitch is ignored, as the starts ignore 20 or more; the
+                    ' helix and plane counts divide by it. Parse errors from ExtractSimpleValue
+                    ' reach the user as a message box rather than propagating.
                     Me.dblPitch = dblValue
                 End If
             Catch ex As System.Exception

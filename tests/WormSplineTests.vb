@@ -109,6 +109,14 @@ Public Class WormSplineTests
     End Sub
 
     <Fact>
+    Public Sub AcmeScrew_ZeroPitchEntry_LeavesThePitch_AndThePartsBuild()
+        Dim a As New ACMEScrewThreadSet("ACME01")
+        a.Pitch = "0"                                                              ' the CAD plane count would overflow a Short
+        Assert.Equal(0.1, a.PartCADScrew.WormHelix.dblWormLead, 6)
+        Assert.Equal(0.1, a.PartCADNut.WormHelix.dblWormLead, 6)
+    End Sub
+
+    <Fact>
     Public Sub AnsiSplinePair_Dimensions_AndDraw()
         Dim se As New SplineExternal("SplineEXT"), si As New SplineInternal("SplineINT")
         For Each s As Object In {se, si}
