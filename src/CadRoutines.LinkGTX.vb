@@ -1138,9 +1138,8 @@ TestingCad = False
                         GetCustomInfoByActiveConfig(objCadPart, "Tolerance Class JIS", strVal, strResolvedVal)
                         Dim Tole_Class As SplineInternal.enumTolerance_Class = [Enum].Parse(GetType(SplineInternal.enumTolerance_Class), strVal)
                         .Tolerance_Class_JIS = Tole_Class
-                        GetCustomInfoByActiveConfig(objCadPart, "Spline Fit Class JIS", strVal, strResolvedVal)
-                        Dim Tole_Class2 As SplineInternal.enumTolerance_Class = [Enum].Parse(GetType(SplineInternal.enumTolerance_Class), strVal)
-                        .Tolerance_Class_JIS = Tole_Class2
+                        ' The fit class of an internal spline is always H (Spline_Fit_Class_JIS is
+                        ' read-only), so "Spline Fit Class JIS" is not read back.
 
                         'TOLERANCE CLASS
                     ElseIf .Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 Or
@@ -1263,8 +1262,8 @@ TestingCad = False
                         Dim Tole_Class As SplineInternal.enumTolerance_Class = [Enum].Parse(GetType(SplineInternal.enumTolerance_Class), strVal)
                         .Tolerance_Class_JIS = Tole_Class
                         GetCustomInfoByActiveConfig(objCadPart, "Spline Fit Class JIS", strVal, strResolvedVal)
-                        Dim Tole_Class2 As SplineInternal.enumTolerance_Class = [Enum].Parse(GetType(SplineInternal.enumTolerance_Class), strVal)
-                        .Tolerance_Class_JIS = Tole_Class2
+                        Dim Fit_Class As SplineExternal.enmSplineFitClassJIS = [Enum].Parse(GetType(SplineExternal.enmSplineFitClassJIS), strVal)
+                        .Spline_Fit_Class_JIS = Fit_Class
                     ElseIf .Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 Or
                             .Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                         'TOLERANCE CLASS

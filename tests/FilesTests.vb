@@ -129,6 +129,28 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub JisSplineParts_OpenedBySolidWorksPart_KeepTheirToleranceAndFitClasses()
+        Dim strPart As String = Path.Combine(tmp, "LinkSplineFilesTest.SLDPRT")
+        Using m As New GfxModal(Nothing), kept As New KeptSet(DefaultGTX.objSplineAssy)
+            Dim si As SplineInternal = DefaultGTX.objSplineINT, se As SplineExternal = DefaultGTX.objSplineEXT
+            Default1.objAssemblyGearTeq = DefaultGTX.objSplineAssy
+            si.Standard = SplineInherit.InternationalStandard.JIS_B_1603 : se.Standard = SplineInherit.InternationalStandard.JIS_B_1603
+            For Each S As Object In New Object() {si, se}
+                S.Tolerance_Class_JIS = 5
+                If S Is se Then se.Spline_Fit_Class_JIS = SplineExternal.enmSplineFitClassJIS.H_f
+                RecalculateALL()
+                CadRoutines.CloseCadDoc(CadRoutines.GetCAD(), Path.GetFileName(strPart))
+                Assert.True(CadRoutines.CreatePartInCad(S, If(S Is si, DefaultGTX.objAPSplineINT, DefaultGTX.objAPSplineEXT), strPart, 0))
+                S.Tolerance_Class_JIS = 7 : se.Spline_Fit_Class_JIS = SplineExternal.enmSplineFitClassJIS.H_h
+                CadRoutines.LinkGTX() ' File > Open by SOLIDWORKS part
+                Assert.Empty(m.Texts)
+                Assert.Equal(5, CInt(S.Tolerance_Class_JIS))
+            Next
+            Assert.Equal(SplineExternal.enmSplineFitClassJIS.H_f, se.Spline_Fit_Class_JIS)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LegacyBevelPart_OpenedBySolidWorksPart_KeepsBothFaceWidths()
         Using m As New GfxModal(Nothing), kept As New KeptSet(DefaultGTX.objBevelAssy)
             Dim swApp As Object = CadRoutines.GetCAD()
