@@ -603,6 +603,13 @@ Module CreateModelsGTX
             Dim add As Object = Nothing
             Dim i2 As Short = 0
             Dim strCarrierFN As String = ""
+            ' A carrier plate is made from its template in the assembly's folder, before the
+            ' assembly starts so that the assembly stays the active document. strCarrierFN takes
+            ' the plate's name, which the insert and the carrier mates below use.
+            If Not objAssemblyGearTeq.apPlanet_Carrier Is Nothing Then
+                m_strCadFileLocation = strPath1
+                cModelDoc2 = ModifyCarrierPlate(swApp, objCadAssy, strPath1, objAssemblyGearTeq.apPlanet_1.objComponent, objAssemblyGearTeq.apPlanet_Carrier.objComponent, objAssemblyGearTeq.apPlanet_Carrier, CadRoutines.GetCadScaling(objC), strCarrierFN)
+            End If
             'Now create the assembly
             objCadAssy = CadRoutines.StartNewAssembly(swApp, objC.LengthUnits.ToString())
             If objCadAssy Is Nothing Then
