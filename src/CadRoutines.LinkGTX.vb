@@ -1254,7 +1254,7 @@ TestingCad = False
                         ExtractSimpleValue(strVal, dblValue, 4, blnConvertFlag)
                         .Tolerance_Grade = dblValue
                         GetCustomInfoByActiveConfig(objCadPart, "Deviation", strVal, strResolvedVal)
-                        Dim Tole_DIN As SplineInternal.enmTolerance_Position = [Enum].Parse(GetType(SplineInternal.enmTolerance_Position), strVal)
+                        Dim Tole_DIN As SplineExternal.enmTolerance_Position = [Enum].Parse(GetType(SplineExternal.enmTolerance_Position), strVal)
                         .Deviation = Tole_DIN
                     ElseIf .Standard = SplineInherit.InternationalStandard.JIS_B_1603 Then
                         'TOLERANCE CLASS

@@ -151,6 +151,24 @@ Public Class FilesTests
     End Sub
 
     <Fact>
+    Public Sub DinExternalSplinePart_OpenedBySolidWorksPart_KeepsItsDeviation()
+        Dim strPart As String = Path.Combine(tmp, "LinkSplineFilesTest.SLDPRT")
+        Using m As New GfxModal(Nothing), kept As New KeptSet(DefaultGTX.objSplineAssy)
+            Dim se As SplineExternal = DefaultGTX.objSplineEXT
+            Default1.objAssemblyGearTeq = DefaultGTX.objSplineAssy
+            se.Standard = SplineInherit.InternationalStandard.DIN_5480 : DefaultGTX.objSplineINT.Standard = SplineInherit.InternationalStandard.DIN_5480
+            se.Deviation = SplineExternal.enmTolerance_Position.f
+            RecalculateALL()
+            CadRoutines.CloseCadDoc(CadRoutines.GetCAD(), Path.GetFileName(strPart))
+            Assert.True(CadRoutines.CreatePartInCad(se, DefaultGTX.objAPSplineEXT, strPart, 0))
+            se.Deviation = SplineExternal.enmTolerance_Position.h
+            CadRoutines.LinkGTX() ' File > Open by SOLIDWORKS part
+            Assert.Empty(m.Texts)
+            Assert.Equal(SplineExternal.enmTolerance_Position.f, se.Deviation)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LegacyBevelPart_OpenedBySolidWorksPart_KeepsBothFaceWidths()
         Using m As New GfxModal(Nothing), kept As New KeptSet(DefaultGTX.objBevelAssy)
             Dim swApp As Object = CadRoutines.GetCAD()
