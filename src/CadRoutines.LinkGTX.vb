@@ -1268,7 +1268,7 @@ TestingCad = False
                             .Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
                         'TOLERANCE CLASS
                         GetCustomInfoByActiveConfig(objCadPart, "Tolerance Class", strVal, strResolvedVal)
-                        Dim Tole_Class As SplineInternal.enumTolerance_Class = [Enum].Parse(GetType(SplineInternal.enumTolerance_Class), strVal)
+                        Dim Tole_Class As SplineExternal.enumTolerance_Class = [Enum].Parse(GetType(SplineExternal.enumTolerance_Class), strVal)
                         .Tolerance_Class = Tole_Class
                     ElseIf .Standard = SplineInherit.InternationalStandard.SAE Then
 
@@ -1289,7 +1289,7 @@ TestingCad = False
                         ' For an ANSI external spline with No_Class, the explicit diameters and
                         ' tooth thickness limits come from the file. Otherwise these fields are
                         ' left unchanged.
-                        If .Tolerance_Class = SplineInternal.enumTolerance_Class.No_Class Then
+                        If .Tolerance_Class = SplineExternal.enumTolerance_Class.No_Class Then
                             'DIAMETER MAJOR MAXIMUM
                             GetCustomInfoByActiveConfig(objCadPart, "Diameter Major Maximum", strVal, strResolvedVal)
                             ExtractLinearValue(strVal, dblValue, 6, Strings.Right(strVal, 2), blnConvertFlag)

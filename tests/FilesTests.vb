@@ -151,7 +151,7 @@ Public Class FilesTests
     End Sub
 
     <Fact>
-    Public Sub DinExternalSplinePart_OpenedBySolidWorksPart_KeepsItsDeviation()
+    Public Sub ExternalSplineParts_OpenedBySolidWorksPart_KeepTheirDinDeviationAndAnsiNoClass()
         Dim strPart As String = Path.Combine(tmp, "LinkSplineFilesTest.SLDPRT")
         Using m As New GfxModal(Nothing), kept As New KeptSet(DefaultGTX.objSplineAssy)
             Dim se As SplineExternal = DefaultGTX.objSplineEXT
@@ -165,6 +165,16 @@ Public Class FilesTests
             CadRoutines.LinkGTX() ' File > Open by SOLIDWORKS part
             Assert.Empty(m.Texts)
             Assert.Equal(SplineExternal.enmTolerance_Position.f, se.Deviation)
+            ' An ANSI external spline with no class keeps No_Class.
+            se.Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996 : DefaultGTX.objSplineINT.Standard = se.Standard
+            se.Tolerance_Class = SplineExternal.enumTolerance_Class.No_Class
+            RecalculateALL()
+            CadRoutines.CloseCadDoc(CadRoutines.GetCAD(), Path.GetFileName(strPart))
+            Assert.True(CadRoutines.CreatePartInCad(se, DefaultGTX.objAPSplineEXT, strPart, 0))
+            se.Tolerance_Class = SplineExternal.enumTolerance_Class.Class_5
+            CadRoutines.LinkGTX()
+            Assert.Empty(m.Texts)
+            Assert.Equal(SplineExternal.enumTolerance_Class.No_Class, se.Tolerance_Class)
         End Using
     End Sub
 
