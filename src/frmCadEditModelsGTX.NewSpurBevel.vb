@@ -438,9 +438,11 @@ Partial Public Class frmCadEditModelsGTX
 
             strTemp = strCustomInfo(Part, vConfigName, False, "Units")
             If strTemp = "mm" Then
-                mySplineINT.Units = ciUnits.Metric
+                myBevelEdit01.Units = ciUnits.Metric
+                myBevelEdit02.Units = ciUnits.Metric
             Else
-                mySplineINT.Units = ciUnits.Inches
+                myBevelEdit01.Units = ciUnits.Inches
+                myBevelEdit02.Units = ciUnits.Inches
             End If
 
             Dim pinionTeeth As String = strCustomInfo(Part, vConfigName, False, "Number of Teeth")

@@ -131,6 +131,21 @@ Public Class CadTests
     End Sub
 
     <Fact>
+    Public Sub EditBevel_PartStoredInMillimetres_IsShownInMillimetres()
+        Using New GfxModal(Nothing)
+            Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objBevelAssy, DefaultGTX.objBevel01, DefaultGTX.objAPBevel01)
+            Dim dblFace As Double = Val(Box(f, "txtBevelFaceWidth"))
+            f.Close()
+            CadRoutines.GetCAD().ActiveDoc.ConfigurationManager.ActiveConfiguration.CustomPropertyManager.Set("Units", "mm")
+            f = New frmCadEditModelsGTX
+            f.Show()
+            Assert.EndsWith("mm", Box(f, "txtBevelFaceWidth"))
+            Assert.Equal(dblFace * 25.4, Val(Box(f, "txtBevelFaceWidth")), 2)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EditExternalSpline_UpdateAllRewritesTheBlankRadius()
         Using New GfxModal(Nothing)
             Dim f As frmCadEditModelsGTX = EditDialog(DefaultGTX.objSplineAssy, DefaultGTX.objSplineEXT, DefaultGTX.objAPSplineEXT)
