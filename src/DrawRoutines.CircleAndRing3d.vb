@@ -844,8 +844,9 @@ Partial Module DrawRoutines
         For i = 0 To 360 * DegToRad + (180 * DegToRad / NumOfPnts) Step Deg
             X = Cos(i) * Radius + Xc
             Y = Sin(i) * Radius + Yc
+            ' The outer circle takes Zid in both terms, as callers pass DiaID's depth first.
             Z2 = e * Zid + s * Y
-            Y = e * Y - s * Zod
+            Y = e * Y - s * Zid
 
             Z1 = Z2
             X1 = X * c - Z1 * b

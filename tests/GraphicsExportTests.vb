@@ -90,6 +90,17 @@ Public Class GraphicsExportTests
     End Sub
 
     <Fact>
+    Public Sub RingFace_DrawsTheSameTwoCirclesWhicheverIsNamedInner()
+        ' Under a mate turn of 30 degrees, the circles of diameter 1 at depth 0.5 and 2 at -0.5
+        ' are the same whichever one is passed first.
+        Dim intOne As Integer = DrawnPixels(Sub(g, p, ap) DrawRoutines.DrawRingFace3dOLD(g, p, 1, 2, 0, 0, 0.5, -0.5, True, 30, 0, 0, 60, 1, 0.25, False, 0))
+        Assert.Equal(intOne, DrawnPixels(Sub(g, p, ap)
+                                             DrawRoutines.DrawRingFace3dOLD(g, p, 1, 2, 0, 0, 0.5, -0.5, True, 30, 0, 0, 60, 1, 0.25, False, 0)
+                                             DrawRoutines.DrawRingFace3dOLD(g, p, 2, 1, 0, 0, -0.5, 0.5, True, 30, 0, 0, 60, 1, 0.25, False, 0)
+                                         End Sub))
+    End Sub
+
+    <Fact>
     Public Sub InvoluteXYTextFileHoldsTheToothPointsOfThePinion()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
