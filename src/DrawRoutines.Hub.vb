@@ -134,7 +134,7 @@ Partial Module DrawRoutines
 
                         Dim threads As Single = CType(objCom, WormGearSet).intThreads / CType(objCom, WormGearSet).intNumberOfTeeth * myAP.sngMateCompensateAngle
 
-                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + sngKeywayAngleOffset, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, -myAP.dblBevelShaftAngle, threads + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
+                        DrawBoreRev2(g, penSL, "X", objCom.dblBore(objCom), objCom.dblBoreChamfer, -objCom.dblMidPlane, objCom.dblMidPlane, objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), -threads + sngKeywayAngleOffset, 0, Yadder, 0, 0, 0, -myAP.dblZ, Y, myAP.dblX, -myAP.dblBevelShaftAngle, -threads + sngKeywayAngleOffset, sngEW, sngNS, sngScale)
                     Else
                         ' DIN 6885 keyways take the hub depth from dblKeyHeightDIN6885t2;
                         ' every other bore call uses dblKeyHeight. This is the only branch

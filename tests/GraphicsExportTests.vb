@@ -101,6 +101,25 @@ Public Class GraphicsExportTests
     End Sub
 
     <Fact>
+    Public Sub WormWheelWithoutHubs_DrawsItsBoreByTheKeywayAngleAlone()
+        Dim w As New WormGearSet("HubWorm") With {.Units = ciUnits.Inches, .Number_of_Teeth = "40", .Number_of_Threads = "2", .Bore = "1", .Keyway = HubBore.BoreKeyway.ANSI_Square_Keyway}
+        w.dblHubDiameterSide(1) = 0
+        w.dblHubDiameterSide(2) = 0
+        ' A turn of pi/4 moves the keyway by -pi/4 * 2/40 = -pi/80; on a tooth centre (pi/40 on)
+        ' it lies at pi/80, where a turn of -pi/4 puts it on a space centre.
+        Dim draw = Sub(g As Drawing.Graphics, p As Drawing.Pen, ap As AssyPosition, sngTurn As Single, pos As KeywayPos)
+                       ap.sngMateCompensateAngle = sngTurn
+                       w.Keyway_Position = pos
+                       DrawRoutines.DrawHub(g, w, ap, w.dblCenterDistance, 0, 0, 120, 30, 0.5, p, 1)
+                   End Sub
+        Dim intOne As Integer = DrawnPixels(Sub(g, p, ap) draw(g, p, ap, Math.PI / 4, KeywayPos.On_Tooth_Center))
+        Assert.InRange(DrawnPixels(Sub(g, p, ap)
+                                       draw(g, p, ap, Math.PI / 4, KeywayPos.On_Tooth_Center)
+                                       draw(g, p, ap, -Math.PI / 4, KeywayPos.On_Space_Center)
+                                   End Sub), intOne, intOne * 1.02)
+    End Sub
+
+    <Fact>
     Public Sub InvoluteXYTextFileHoldsTheToothPointsOfThePinion()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
