@@ -1850,9 +1850,8 @@ Whoa:
                 Dim dblKeyoutsideX As Double
                 Dim dblKeyOutside As Double
                 ' Cases 4 and 5 are the numeric values of British_Metric_Keyway and
-                ' DIN_6885_Keyway. The choice always follows objCom.Keyway, even when intWorm is
-                ' 2.
-                Select Case CShort(objCom.Keyway)
+                ' DIN_6885_Keyway. The choice follows Keyway_Worm when intWorm is 2.
+                Select Case CShort(If(intWorm = 2, objCom.Keyway_Worm, objCom.Keyway))
 
                     Case 4  'British Metric
                         ' The British metric key is centred on the bore radius. Its outer face is

@@ -120,6 +120,17 @@ Public Class GraphicsExportTests
     End Sub
 
     <Fact>
+    Public Sub WormKeywaySketchFollowsTheWormKeyway()
+        ' The worm keyway sketch, ANSI square in a 1 inch worm bore, is the wheel's own sketch for
+        ' that keyway and bore, whatever keyway the wheel has.
+        Dim w As New WormGearSet("KeyWorm") With {.Units = ciUnits.Inches, .Bore = "1", .Keyway = HubBore.BoreKeyway.ANSI_Square_Keyway, .Keyway_Worm = HubBore.BoreKeyway.ANSI_Square_Keyway, .dblWormBore = 1}
+        Dim sketch = Function(intWorm As Short) String.Join(" ", w.colKeyway(w, intWorm).Cast(Of LineCI).Select(Function(l) l.Xs & "," & l.Ys & "," & l.Xe & "," & l.Ye))
+        Dim strWheel As String = sketch(0)
+        w.Keyway = HubBore.BoreKeyway.British_Metric_Keyway
+        Assert.Equal(strWheel, sketch(2))
+    End Sub
+
+    <Fact>
     Public Sub InvoluteXYTextFileHoldsTheToothPointsOfThePinion()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
