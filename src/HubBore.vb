@@ -245,9 +245,11 @@ Public MustInherit Class HubBore
         Get
             ' The non-standard keyseat width is kept in slot 4 of the hub diameter array, so it is
             ' saved with that array.
+            If m_dblHubDiameterSide.Length < 5 Then ReDim Preserve m_dblHubDiameterSide(4)
             Return m_dblHubDiameterSide(4)
         End Get
         Set(Value As Double)
+            If m_dblHubDiameterSide.Length < 5 Then ReDim Preserve m_dblHubDiameterSide(4)
             m_dblHubDiameterSide(4) = Value
         End Set
     End Property
@@ -256,13 +258,14 @@ Public MustInherit Class HubBore
     Public Property dblKeyDepthE As Double
         Get
             ' An array with fewer than four elements is grown to indices 0..3, keeping its
-            ' contents, before slot 3 is read.
+            ' contents, before slot 3 is read or written.
             If m_dblHubDiameterSide.Length < 4 Then
                 ReDim Preserve m_dblHubDiameterSide(3)
             End If
             Return m_dblHubDiameterSide(3)
         End Get
         Set(Value As Double)
+            If m_dblHubDiameterSide.Length < 4 Then ReDim Preserve m_dblHubDiameterSide(3)
             m_dblHubDiameterSide(3) = Value
         End Set
     End Property

@@ -131,6 +131,19 @@ Public Class GraphicsExportTests
     End Sub
 
     <Fact>
+    Public Sub PartFromAnOlderFileTakesTheNonStandardKeyseat()
+        ' A part from an older file holds only the hub diameters of sides 1 and 2 (indices 0 to 2);
+        ' the non-standard keyseat width and depth are still written and read back.
+        Dim w As New Spur("OldHub") With {.Units = ciUnits.Inches}
+        GetType(HubBore).GetField("m_dblHubDiameterSide", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(w, New Double(2) {})
+        w.Keyway = HubBore.BoreKeyway.Non_Standard
+        w.Keyseat_Width = "0.25"
+        w.Keyseat_Depth = "0.1"
+        Assert.Equal(0.25, w.dblKeyWidthD, 6)
+        Assert.Equal(0.1, w.dblKeyDepthE, 6)
+    End Sub
+
+    <Fact>
     Public Sub InvoluteXYTextFileHoldsTheToothPointsOfThePinion()
         SpurScreen()
         Dim s As Spur = DefaultGTX.objSpurGear1
