@@ -19,9 +19,9 @@ Partial Public Class Sprocket : Inherits HubBore
                                        ByVal Scale As Single)
         'Local variable declaration
         Dim dblRtC_X As Double, dblRtC_Y As Double
-        ' Rows 0–5 hold profile points as (x, y). Row 0 is the tip-radius centre, rows 1 and 2 are
+        ' Rows 0–6 hold profile points as (x, y). Row 0 is the tip-radius centre, rows 1 and 2 are
         ' the tip arc ends, row 3 is the root-fillet centre, row 4 is the fillet tangent on the
-        ' flank and row 5 is its tangent on the root line.
+        ' flank, row 5 is its tangent on the root line and row 6 starts the tooth end arc.
         Dim dblXY(6, 1) As Double
         Dim dblY As Double
         Dim dblArc_ThetaOffset As Double
@@ -58,6 +58,11 @@ Partial Public Class Sprocket : Inherits HubBore
         dblXY(4, 1) = SP.dblBW / 2.0 + Math.Sin(SP.dblSC_SideAngle_Rad) * dblOffset
         dblXY(5, 1) = SP.dblBW / 2.0 - dblOffset
         dblXY(5, 0) = SP.MHD / 2.0 - SP.dblThk
+        ' Point 6 starts the tooth end arc about the origin: point 1 mirrored in y and turned one
+        ' tooth pitch on, as colASMESilentChainToothEntities builds it. Point 1 lies on the
+        ' half-pitch line, so that is point 1 itself and the arc has no sweep.
+        dblXY(6, 0) = dblXY(1, 0)
+        dblXY(6, 1) = dblXY(1, 1)
         'Draw ASME Silent Chain Tooth Cut
         For intIndex = 0 To SP.intNumberofTeeth - 1 Step 1
             ' The arc routine takes this angle in degrees, built from the tooth step 2π/N plus
