@@ -223,13 +223,13 @@ Public Class SpurSizing
         End Get
     End Property
     ''' <summary>
-    ''' Tangential load is the pinion torque over this member's working radius, with the diameter
-    ''' first divided by Inch; 100 in-lb on a 2.0 in working diameter is 100 lb. The setter works
-    ''' the other way and writes this member's dblTorque.
+    ''' Tangential load is the pinion torque over the pinion's working radius, the same for both
+    ''' members, with the diameter first divided by Inch; 100 in-lb on a 2.0 in working diameter is
+    ''' 100 lb. The setter works the other way and writes this member's dblTorque.
     ''' </summary>
     Public Property dblToothLoad() As Double
         Get
-            Return objSpurSizingp.dblTorque / (0.5 * dblWorkingPitchDiameter / myS.Inch)
+            Return objSpurSizingp.dblTorque / (0.5 * objSpurSizingp.dblWorkingPitchDiameter / myS.Inch)
         End Get
         Set(ByVal value As Double)
             dblTorque = value * (0.5 * dblWorkingPitchDiameter / myS.Inch)

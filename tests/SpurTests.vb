@@ -159,4 +159,14 @@ Public Class SpurTests
         Assert.Equal(1.5 * 10 * Math.Sin(15 * Math.PI / 180) / Math.PI, dblmF, 6)
     End Sub
 
+    <Fact>
+    Public Sub Sizing_GearToothLoad_IsThePinionsTangentialLoad()
+        UseDefaultSpurPair()
+        objSpurSizingp.blnPinion = True
+        objSpurSizingg.blnPinion = False
+        ' Wt = T / (d / 2) with the pinion's torque and working diameter 2C x 18 / 46 = 1.8; the gear carries the same load.
+        Assert.Equal(objSpurSizingp.dblTorque / 0.9, objSpurSizingp.dblToothLoad, 3)
+        Assert.Equal(objSpurSizingp.dblTorque / 0.9, objSpurSizingg.dblToothLoad, 3)
+    End Sub
+
 End Class
