@@ -1785,8 +1785,8 @@ Public Class SpurSizing
         TheData(TheData.Length - 1) = Format(objSpurGear2.dblSac, "#,##0.0")
 
         If FileType = DataFileType.Excel Then
-            strCell3 = "a2:d" & TheData.Length / 4
-            strCell1 = "a1:d" & TheData.Length / 4
+            strCell3 = "a2:d" & TheData.Length / 4 + 1
+            strCell1 = "a1:d" & TheData.Length / 4 + 1
             ' Fewer than five cells means only the first row exists, so nothing is exported.
             If TheData.Length < 5 Then
                 Threading.Thread.CurrentThread.CurrentCulture = CultureInfo

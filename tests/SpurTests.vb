@@ -169,4 +169,16 @@ Public Class SpurTests
         Assert.Equal(objSpurSizingp.dblTorque / 0.9, objSpurSizingg.dblToothLoad, 3)
     End Sub
 
+    <Fact>
+    Public Sub Sizing_ExcelExport_WritesEveryRow()
+        UseDefaultSpurPair()
+        objSpurSizingp.blnPinion = True
+        objSpurSizingg.blnPinion = False
+        Using New GfxModal(Nothing, Windows.Forms.DialogResult.Yes)                     ' Yes: a new workbook
+            objSpurSizingp.CreateDataFile(DataFileType.Excel)
+        End Using
+        Dim f As FileInfo = New DirectoryInfo(Path.Combine(Path.GetTempPath(), "Excel stand-in")).GetFiles().OrderBy(Function(x) x.LastWriteTimeUtc).Last()
+        Assert.StartsWith("Allowable Contact Stress, PSI" & vbTab & "sac" & vbTab, File.ReadAllLines(f.FullName).Last())
+    End Sub
+
 End Class
