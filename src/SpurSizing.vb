@@ -1707,8 +1707,8 @@ Public Class SpurSizing
         ReDim Preserve TheData(TheData.Length - 1 + 4)
         TheData(TheData.Length - 4) = "Bending Stress, PSI"
         TheData(TheData.Length - 3) = "st"
-        TheData(TheData.Length - 2) = Format(objSpurGear1.dblSF, "0.00")
-        TheData(TheData.Length - 1) = Format(objSpurGear2.dblSF, "0.00")
+        TheData(TheData.Length - 2) = objSpurSizingp.st
+        TheData(TheData.Length - 1) = objSpurSizingg.st
 
 
         ' HEADING

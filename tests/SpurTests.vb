@@ -170,15 +170,23 @@ Public Class SpurTests
     End Sub
 
     <Fact>
-    Public Sub Sizing_ExcelExport_WritesEveryRow()
+    Public Sub Sizing_ExcelExport_WritesEveryRowAndTheBendingStress()
         UseDefaultSpurPair()
         objSpurSizingp.blnPinion = True
         objSpurSizingg.blnPinion = False
+        For Each g As Spur In {DefaultGTX.objSpurGear1, DefaultGTX.objSpurGear2}
+            g.dblKo = 1 : g.dblKv = 1 : g.dblKs = 1 : g.dblKm = 1 : g.dblKB = 1 : g.dblSF = 1.2
+        Next
+        objSpurSizingp.Recalculate()
+        objSpurSizingg.Recalculate()
         Using New GfxModal(Nothing, Windows.Forms.DialogResult.Yes)                     ' Yes: a new workbook
             objSpurSizingp.CreateDataFile(DataFileType.Excel)
         End Using
         Dim f As FileInfo = New DirectoryInfo(Path.Combine(Path.GetTempPath(), "Excel stand-in")).GetFiles().OrderBy(Function(x) x.LastWriteTimeUtc).Last()
-        Assert.StartsWith("Allowable Contact Stress, PSI" & vbTab & "sac" & vbTab, File.ReadAllLines(f.FullName).Last())
+        Dim strRows() As String = File.ReadAllLines(f.FullName)
+        Assert.StartsWith("Allowable Contact Stress, PSI" & vbTab & "sac" & vbTab, strRows.Last())
+        ' The bending stress row holds st, not the bending safety factor SF = 1.2.
+        Assert.Contains("Bending Stress, PSI" & vbTab & "st" & vbTab & objSpurSizingp.st & vbTab & objSpurSizingg.st, strRows)
     End Sub
 
 End Class
