@@ -628,9 +628,11 @@ Partial Public Class WormGearSet : Inherits Materials
     <Browsable(False)>
     Public Property dblKeyDepthEworm As Double
         Get
+            If m_dblStream.Length < 13 Then ReDim Preserve m_dblStream(12)
             Return m_dblStream(11)
         End Get
         Set(value As Double)
+            If m_dblStream.Length < 13 Then ReDim Preserve m_dblStream(12)
             m_dblStream(11) = value
         End Set
     End Property

@@ -80,6 +80,11 @@ Public Class WormSplineTests
             intPixels(i) = DrawnPixels(Sub(g, p, ap) WormGearSet.DrawWormRevolve(w, ap, g, p, 0, 0, 0, 1))
         Next
         Assert.Equal(intPixels(0), intPixels(1))                                   ' the wheel bore leaves the worm as it is
+        ' A set from an older file holds a shorter stream; a non-standard keyseat depth still reads and writes.
+        GetType(WormGearSet).GetField("m_dblStream", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(w, New Double(9) {})
+        w.Keyway_Worm = HubBore.BoreKeyway.Non_Standard
+        w.Keyseat_Depth_Worm = "0.1"
+        Assert.Equal(Format(0.1, w.strDecimals & w.LengthUnits), w.Keyseat_Depth_Worm)
     End Sub
 
     <Fact>
