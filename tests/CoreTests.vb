@@ -149,28 +149,15 @@ Public Class CoreTests
         Dim apSun As New AssyPosition("apTestSun") With {.strComponentName = "TestSun", .GearType = Spur.GearType.Sun_Follower}
         Dim apPlanet As New AssyPosition("apTestPlanet") With {.strComponentName = "TestPlanet", .GearType = Spur.GearType.Planet_Revolving_Follower}
         Dim apArm As New AssyPosition("apTestArm") With {.strComponentName = "TestCarrier", .GearType = Spur.GearType.Planet_Carrier_Driver}
-        Dim objAssy As New AssemblyGTX
-        For Each ap In {apSun, apPlanet, apArm}
-            objAssy.colAssyPositions.Add(ap)
-        Next
-        Dim objSaved As AssemblyGTX = Default1.objAssemblyGearTeq
-        For Each c In New Object() {objSun, objPlanet, objCarrier}
-            Default1.colGears.Add(c)
-        Next
-        Try
-            Default1.objAssemblyGearTeq = objAssy
-            objAssy.PlanetMode = Options.PlanetMode.Figure_1
-            Assert.Equal("1.5000:1", objAssy.Gear_Ratio)
-            ' Turning the carrier by 0.2 rad turns the planet by -0.2 * 1.5 (plus half a tooth, 40 is even).
-            apArm.sngMateCompensateAngle = 0.2
-            objAssy.SetPlanetaryAPs()
-            Assert.Equal(-0.2 * 1.5 + Math.PI / 40, apPlanet.sngMateCompensateAngle, 5)
-        Finally
-            Default1.objAssemblyGearTeq = objSaved
-            For i As Integer = 1 To 3
-                Default1.colGears.Remove(Default1.colGears.Count)
-            Next
-        End Try
+        InAssembly({apSun, apPlanet, apArm}, {objSun, objPlanet, objCarrier},
+            Sub(objAssy)
+                objAssy.PlanetMode = Options.PlanetMode.Figure_1
+                Assert.Equal("1.5000:1", objAssy.Gear_Ratio)
+                ' Turning the carrier by 0.2 rad turns the planet by -0.2 * 1.5 (plus half a tooth, 40 is even).
+                apArm.sngMateCompensateAngle = 0.2
+                objAssy.SetPlanetaryAPs()
+                Assert.Equal(-0.2 * 1.5 + Math.PI / 40, apPlanet.sngMateCompensateAngle, 5)
+            End Sub)
     End Sub
 
     <Fact>
@@ -204,27 +191,14 @@ Public Class CoreTests
         Dim apGear1 As New AssyPosition("apTestGear1") With {.strComponentName = "TestGear1"}
         Dim apRack As New AssyPosition("apTestRack") With {.strComponentName = "TestRack", .Mate_Type = MateType.Gear, .sngMateAngle = 90}
         Dim apGear2 As New AssyPosition("apTestGear2") With {.strComponentName = "TestGear2", .Mate_Type = MateType.Gear, .Rack_Teeth_Offset = 2}
-        Dim objAssy As New AssemblyGTX
-        For Each ap In {apGear1, apRack, apGear2}
-            objAssy.colAssyPositions.Add(ap)
-        Next
-        Dim objSaved As AssemblyGTX = Default1.objAssemblyGearTeq
-        For Each c In New Object() {objGear1, objRack, objGear2}
-            Default1.colGears.Add(c)
-        Next
-        Try
-            Default1.objAssemblyGearTeq = objAssy
-            apRack.strMate = apGear1.strName
-            apGear2.strMate = apRack.strName
-            Assert.True(apGear2.dblCenterDistanceActual > 0)
-            Assert.Equal(apRack.dblY - apGear2.dblCenterDistanceActual, apGear2.dblY, 6)
-            Assert.Equal(apRack.dblX + 2 * objGear2.dblCirclePitch, apGear2.dblX, 6)
-        Finally
-            Default1.objAssemblyGearTeq = objSaved
-            For i As Integer = 1 To 3
-                Default1.colGears.Remove(Default1.colGears.Count)
-            Next
-        End Try
+        InAssembly({apGear1, apRack, apGear2}, {objGear1, objRack, objGear2},
+            Sub(objAssy)
+                apRack.strMate = apGear1.strName
+                apGear2.strMate = apRack.strName
+                Assert.True(apGear2.dblCenterDistanceActual > 0)
+                Assert.Equal(apRack.dblY - apGear2.dblCenterDistanceActual, apGear2.dblY, 6)
+                Assert.Equal(apRack.dblX + 2 * objGear2.dblCirclePitch, apGear2.dblX, 6)
+            End Sub)
     End Sub
 
     <Fact>

@@ -188,24 +188,14 @@ Public Class SprocketBeltTests
         Dim apBig As New AssyPosition("apTestSprocketB") With {.strComponentName = "TestSprocketB"}
         Dim apSmall As New AssyPosition("apTestSprocketA") With {.strComponentName = "TestSprocketA", .Mate_Type = MateType.Belt_or_Chain}
         apSmall.strMate = apBig.strName          ' the constructor numbers the name
-        Dim objAssy As New AssemblyGTX
-        objAssy.colAssyPositions.Add(apBig)
-        objAssy.colAssyPositions.Add(apSmall)
-        Dim objSaved As AssemblyGTX = Default1.objAssemblyGearTeq
-        Default1.colGears.Add(objSmall)
-        Default1.colGears.Add(objBig)
-        Try
-            Default1.objAssemblyGearTeq = objAssy
-            apSmall.dblChainLength = 40
-            Assert.Equal(40, apSmall.dblChainLength, 6)
-            apSmall.Even_Full_Pitches = "50"
-            Assert.Equal("50.00", apSmall.Even_Full_Pitches)
-            Assert.Equal(50, apSmall.dblChainLength, 6)
-        Finally
-            Default1.objAssemblyGearTeq = objSaved
-            Default1.colGears.Remove(Default1.colGears.Count)
-            Default1.colGears.Remove(Default1.colGears.Count)
-        End Try
+        InAssembly({apBig, apSmall}, {objSmall, objBig},
+            Sub(objAssy)
+                apSmall.dblChainLength = 40
+                Assert.Equal(40, apSmall.dblChainLength, 6)
+                apSmall.Even_Full_Pitches = "50"
+                Assert.Equal("50.00", apSmall.Even_Full_Pitches)
+                Assert.Equal(50, apSmall.dblChainLength, 6)
+            End Sub)
     End Sub
 
 End Class

@@ -79,6 +79,24 @@ Friend Module TestProgram
             Return n
         End Using
     End Function
+
+    ''' <summary>
+    ''' Runs body with the positions as the active assembly and the gears added to colGears, as the
+    ''' program holds a set; the assembly and colGears are put back afterwards.
+    ''' </summary>
+    Public Sub InAssembly(aps() As AssyPosition, gears() As Object, body As Action(Of AssemblyGTX))
+        Dim objAssy As New AssemblyGTX
+        For Each ap In aps : objAssy.colAssyPositions.Add(ap) : Next
+        Dim objSaved As AssemblyGTX = Default1.objAssemblyGearTeq
+        For Each c In gears : Default1.colGears.Add(c) : Next
+        Try
+            Default1.objAssemblyGearTeq = objAssy
+            body(objAssy)
+        Finally
+            Default1.objAssemblyGearTeq = objSaved
+            For Each c In gears : Default1.colGears.Remove(Default1.colGears.Count) : Next
+        End Try
+    End Sub
 End Module
 
 ''' <summary>
